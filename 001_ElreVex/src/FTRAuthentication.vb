@@ -1,0 +1,3 @@
+Public Class FTRAuthentication
+
+End Class

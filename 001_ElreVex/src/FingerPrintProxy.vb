@@ -1,0 +1,2 @@
+Public Class FingerPrintProxy
+End Class

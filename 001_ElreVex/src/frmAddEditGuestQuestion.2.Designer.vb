@@ -1,0 +1,53 @@
+Partial Class frmAddEditGuestQuestion
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblError As Label
+    Friend WithEvents cmdCancel As HelperLibrary.AdvButton
+    Friend WithEvents cmdSave As HelperLibrary.AdvButton
+    Friend WithEvents txtQuestion As TextBox
+    Friend WithEvents chkShow As YesNoToggle
+    Friend WithEvents chkRequired As YesNoToggle
+    Friend WithEvents lblQuestionText As Label
+    Friend WithEvents btnCustomOptionDelete As HelperLibrary.AdvButton
+    Friend WithEvents btnCustomOptionEdit As HelperLibrary.AdvButton
+    Friend WithEvents btnCustomOptionNew As HelperLibrary.AdvButton
+    Friend WithEvents lstOptions As ListView
+    Friend WithEvents bwLoadQuestion As System.ComponentModel.BackgroundWorker
+    Friend WithEvents cmbCustomFields As HelperLibrary.AdvComboBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents btnCustomOptionDown As HelperLibrary.AdvButton
+    Friend WithEvents btnCustomOptionUp As HelperLibrary.AdvButton
+    Friend WithEvents txtOptionCaption As TextBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents lblDefaultValue As Label
+    Friend WithEvents pnlDefaultValue As Panel
+    Friend WithEvents cmbTextAlignment As HelperLibrary.AdvComboBox
+    Friend WithEvents lblTextAlignment As Label
+    Friend WithEvents chkAutoProceed As YesNoToggle
+    Friend WithEvents bwLoadFile As System.ComponentModel.BackgroundWorker
+    Friend WithEvents ofdFileUpload As OpenFileDialog
+    Friend WithEvents sfdFileDownload As SaveFileDialog
+    Friend WithEvents chkAutoPopulate As YesNoToggle
+    Friend WithEvents btnOpenManageTranslations As HelperLibrary.AdvButton
+    Friend WithEvents btnDecisions As HelperLibrary.AdvButton
+    Friend WithEvents tcQuestionTypes As TabControl
+    Friend WithEvents tpGeneral As TabPage
+    Friend WithEvents tpCustomOptions As TabPage
+    Friend WithEvents tpVideo As TabPage
+    Friend WithEvents tpCamera As TabPage
+    Friend WithEvents tpSignature As TabPage
+    Friend WithEvents tpWebViewer As TabPage
+    Friend WithEvents tpContactName As TabPage
+    Friend WithEvents chkSplitNameField As YesNoToggle
+    Friend WithEvents chkNameSearchEnabled As YesNoToggle
+    Friend WithEvents tpHereToSee As TabPage
+    Friend WithEvents btnHereToSeeProfileEdit As HelperLibrary.AdvButton
+    Friend WithEvents btnHereToSeeProfileClone As HelperLibrary.AdvButton
+    Friend WithEvents btnHereToSeeProfileDelete As HelperLibrary.AdvButton
+    Friend WithEvents btnHereToSeeProfileNew As HelperLibrary.AdvButton
+    Friend WithEvents lstHereToSeeProfiles As ListView
+    Friend WithEvents tpAgreement As TabPage
+    Friend WithEvents lblIfAccepted As Label
+    Friend WithEvents cmbFileAcceptedOptions As HelperLibrary.AdvComboBox
+    Friend WithEvents lblGuestSignatureExists As Label
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmAddEditGuestQuestion
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmbSignatureExistOptions As HelperLibrary.AdvComboBox
+    Friend WithEvents cmbGuestPictureExistOptions As HelperLibrary.AdvComboBox
+    Friend WithEvents numPictureCountdown As System.Windows.Forms.NumericUpDown
+    Friend WithEvents chkEnablePictureCountdown As YesNoToggle
+    Friend WithEvents lblGuestPictureExists As System.Windows.Forms.Label
+    Friend WithEvents numGuestVideoDaysUntilShownAgain As NumericUpDown
+    Friend WithEvents lblGuestVideoDays As Label
+    Friend WithEvents chkGuestVideoAllowSkipIfAlreadyWatched As YesNoToggle
+    Friend WithEvents chkGuestVideoAutoProgressPageOnCompletion As YesNoToggle
+    Friend WithEvents lblGuestVideoMinutes As Label
+    Friend WithEvents numGuestVideoMinutesToAllowSkip As NumericUpDown
+    Friend WithEvents chkGuestVideoDontShowIfWatchedRecently As YesNoToggle
+    Friend WithEvents chkGuestVideoPlayFullscreen As YesNoToggle
+    Friend WithEvents chkGuestVideoPlayImmediately As YesNoToggle
+    Friend WithEvents chkGuestVideoAllowMediaControl As YesNoToggle
+    Friend WithEvents chkGuestVideoForceWatch As YesNoToggle
+    Friend WithEvents chkGuestVideoAllowSkipIfWatchedXMinutes As YesNoToggle
+    Private WithEvents txtWebPageViewerUrl As TextBox
+    Private WithEvents rbWebPageViewerUrl As RadioButton
+    Private WithEvents rbWebPageViewerStaticFile As RadioButton
+    Private WithEvents btnWebPageViewerDeleteFile As HelperLibrary.AdvButton
+    Private WithEvents txtWebPageViewerStaticFile As System.Windows.Forms.TextBox
+    Private WithEvents btnWebPageViewerUpload As HelperLibrary.AdvButton
+    Private WithEvents btnWebPageViewerDownload As HelperLibrary.AdvButton
+    Friend WithEvents lblAgreement As Label
+    Private WithEvents btnAgreementDelete As HelperLibrary.AdvButton
+    Private WithEvents txtAgreement As TextBox
+    Private WithEvents btnAgreementUpload As HelperLibrary.AdvButton
+    Private WithEvents btnAgreementDownload As HelperLibrary.AdvButton
+    Friend WithEvents chCustomOptionDefault As ColumnHeader
+    Friend WithEvents chCustomOptionName As ColumnHeader
+    Friend WithEvents lblVideoLocation As Label
+    Private WithEvents txtVideoLocation As TextBox
+    Private WithEvents btnVideoBrowse As HelperLibrary.AdvButton
+    Friend WithEvents ofdVideo As OpenFileDialog
+    Private WithEvents btnVideoClear As HelperLibrary.AdvButton
+    Friend WithEvents chHereToSeeCheck As ColumnHeader
+    Friend WithEvents chHereToSeeName As ColumnHeader
+    Friend WithEvents chHereToSeeFilterType As ColumnHeader
+    Friend WithEvents chHereToSeeFilter As ColumnHeader
+    Friend WithEvents chHereToSeeDisplayAs As ColumnHeader
+    Friend WithEvents chHereToSeeProfileName As ColumnHeader
+    Friend WithEvents chHereToSeeDefault As ColumnHeader
+    Friend WithEvents tpCompany As TabPage
+    Friend WithEvents chkCompanySearchEnabled As YesNoToggle
+    Friend WithEvents intHoursToSkip As NumericUpDown
+    Friend WithEvents intDaysToSkip As NumericUpDown
+    Friend WithEvents lblHrs As Label
+    Friend WithEvents lblDays As Label
+    Friend WithEvents chkSkipAnswered As YesNoToggle
+    Friend WithEvents chkRenewAnswerAfter As YesNoToggle
+    Friend WithEvents chkShowToFirstPreReg As YesNoToggle
+    Friend WithEvents chkRequireTemperature As YesNoToggle
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmAddEditGuestQuestion
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmAddEditView
+    Inherits System.Windows.Forms.Form
+
+End Class

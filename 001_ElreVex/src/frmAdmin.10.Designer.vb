@@ -1,0 +1,50 @@
+Partial Class frmAdmin
+    Inherits ElreVex.frmBase
+
+    Friend WithEvents cmbShowLocationSelection As System.Windows.Forms.ComboBox
+    Friend WithEvents chkAllowKeypadLogin As YesNoToggle
+    Friend WithEvents chkShowPaidUnPaid As YesNoToggle
+    Friend WithEvents txtPassword As System.Windows.Forms.TextBox
+    Friend WithEvents lblPassword As System.Windows.Forms.Label
+    Friend WithEvents txtUserName As System.Windows.Forms.TextBox
+    Friend WithEvents lblUserName As System.Windows.Forms.Label
+    Friend WithEvents chkMaskUserId As YesNoToggle
+    Friend WithEvents chkEnableLog As YesNoToggle
+    Friend WithEvents chkRequireComment As YesNoToggle
+    Friend WithEvents chkShowUserPicture As YesNoToggle
+    Friend WithEvents chkShowTimeRecords As YesNoToggle
+    Friend WithEvents chkShowNotes As YesNoToggle
+    Friend WithEvents chkShowServerTime As YesNoToggle
+    Friend WithEvents TabCustomTexts As System.Windows.Forms.TabPage
+    Friend WithEvents btnAdminPassword As HelperLibrary.AdvButton
+    Friend WithEvents TabControlCustomTexts As System.Windows.Forms.TabControl
+    Friend WithEvents TabPageLabels As System.Windows.Forms.TabPage
+    Friend WithEvents TabPageButtons As System.Windows.Forms.TabPage
+    Friend WithEvents TabPagePrompts As System.Windows.Forms.TabPage
+    Friend WithEvents chkAllowStatusChangesFromTheStatusView As YesNoToggle
+    Friend WithEvents tabOptions As System.Windows.Forms.TabPage
+    Friend WithEvents chkRequirePINwithStatusViewUpdate As YesNoToggle
+    Friend WithEvents chkRequirePINwithBadge As YesNoToggle
+    Friend WithEvents chkAllowPunchSoftwareToRefreshStatusView As YesNoToggle
+    Friend WithEvents chkSignOutEnabled As YesNoToggle
+    Friend WithEvents chkGuestLoginEnabled As YesNoToggle
+    Friend WithEvents tabGuestQuestions As System.Windows.Forms.TabPage
+    Friend WithEvents btnUpQuestion As HelperLibrary.AdvButton
+    Friend WithEvents btnDownQuestion As HelperLibrary.AdvButton
+    Friend WithEvents btnDeleteQuestion As HelperLibrary.AdvButton
+    Friend WithEvents btnNewQuestion As HelperLibrary.AdvButton
+    Friend WithEvents btnEditQuestion As HelperLibrary.AdvButton
+    Friend WithEvents lstGuestQuestions As System.Windows.Forms.ListView
+    Friend WithEvents chkValidateUserLoginAgainstUserPINOnly As YesNoToggle
+    Friend WithEvents TabVisitorManagement As System.Windows.Forms.TabPage
+    Friend WithEvents TabControlVisitor As System.Windows.Forms.TabControl
+    Friend WithEvents tabLabelPrinting As System.Windows.Forms.TabPage
+    Friend WithEvents lblTemplatePath As System.Windows.Forms.Label
+    Private WithEvents dgvTemplateFields As HelperLibrary.AdvDataGridView
+    Friend WithEvents PictureBoxTemplate As PictureBox
+    Friend WithEvents txtTemplatePath As TextBox
+    Friend WithEvents cmbPrinter As ComboBox
+    Friend WithEvents chkEnablePrinting As YesNoToggle
+    Friend WithEvents tabGuestAdvancedOptions As TabPage
+    Friend WithEvents cboGuestStatusOut As ComboBox
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmAdmin
+    Inherits frmBase
+
+    Friend WithEvents chkPromptLocationForStatusUpdate As YesNoToggle
+    Friend WithEvents lblDefaultLocationStatus As Label
+    Friend WithEvents lblUniqueVisitor As Label
+    Friend WithEvents rbtnGuestUniqueVisitorNameAndDOB As RadioButton
+    Friend WithEvents rbtnGuestUniqueVisitorNameOnly As RadioButton
+    Friend WithEvents lblQuestionTimeout As Label
+    Friend WithEvents lblQuestionTimeoutSec As Label
+    Friend WithEvents chkGuestSignInAutoConfirmEnabled As YesNoToggle
+    Friend WithEvents TabScreenLocking As TabPage
+    Friend WithEvents chkScreenLockingEnabled As YesNoToggle
+    Friend WithEvents lblScreenLockingUnlockSeq As Label
+    Friend WithEvents cmbScreenLockingUnlockSeqKey As ComboBox
+    Friend WithEvents lblScreenLockingTimeoutSec As Label
+    Friend WithEvents txtScreenLockingTimeout As TextBox
+    Friend WithEvents lblScreenLockingTimeout As Label
+    Friend WithEvents chkScreenLockingUponUnlockScreenUseAuthUserForAuditTrail As YesNoToggle
+    Friend WithEvents chkScreenLockingShowOnStartup As YesNoToggle
+    Friend WithEvents chkScreenLockingUnlockSeqCtrl As YesNoToggle
+    Friend WithEvents chkScreenLockingUnlockSeqAlt As YesNoToggle
+    Friend WithEvents chkScreenLockingUnlockSeqShift As YesNoToggle
+    Friend WithEvents chkAllowLoginWithUserNameAndPassword As YesNoToggle
+    Friend WithEvents Label3 As Label
+    Friend WithEvents cmbPreferredEmployeeLoginMode As HelperLibrary.AdvComboBox
+    Friend WithEvents chkEnableMarquee As YesNoToggle
+    Friend WithEvents tabAlerts As TabPage
+    Friend WithEvents PanelUniqueVisitor As Panel
+    Friend WithEvents chkGuestAlertSendTextDefault As YesNoToggle
+    Friend WithEvents chkGuestAlertSendEmailDefault As YesNoToggle
+    Friend WithEvents chkGuestAlertSendNoteDefault As YesNoToggle
+    Friend WithEvents rbtnGuestDefaultAlertOverrideOptions As RadioButton
+    Friend WithEvents rbtnGuestCustomAlertOverrideOptions As RadioButton
+    Friend WithEvents chkGuestAlertSendTextCustom As YesNoToggle
+    Friend WithEvents chkGuestAlertSendEmailCustom As YesNoToggle
+    Friend WithEvents chkGuestAlertSendNoteCustom As YesNoToggle
+    Friend WithEvents chkGuestAlertOverrideEnabled As YesNoToggle
+    Friend WithEvents btnGuestSignInAlertCustomList As HelperLibrary.AdvButton
+    Friend WithEvents lblVisitorAlertTabError As Label
+    Friend WithEvents pnlGuestWhoToSeeDisplayAs As Panel
+    Friend WithEvents tabResources As TabPage
+    Friend WithEvents chkResourceReservationReqAuth As YesNoToggle
+    Friend WithEvents chkResourceReservationEnabled As YesNoToggle
+    Friend WithEvents chkResourceEventEditEnabled As YesNoToggle
+    Friend WithEvents chkResourceEventEditReqAuth As YesNoToggle
+    Friend WithEvents lblResourceScheduleDays As Label
+    Friend WithEvents lblResourceScheduleDaysText As Label
+    Friend WithEvents txtResourceScheduleDays As TextBox
+    Friend WithEvents lblRoomViewRefreshInterval As Label
+    Friend WithEvents lblRoomViewRefreshIntervalMins As Label
+    Friend WithEvents txtRoomViewRefreshInterval As TextBox
+    Friend WithEvents cmbMeetingRoomResource As ComboBox
+End Class

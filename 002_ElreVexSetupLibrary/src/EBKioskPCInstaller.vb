@@ -1,0 +1,95 @@
+Imports HelperLibrary
+Imports System.ComponentModel
+Imports System.Configuration.Install
+Imports Microsoft.Win32
+
+Public Class EBKioskPCInstaller
+        Inherits Installer
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Component Designer.
+        InitializeComponent()
+
+        'Add any initialization after the InitializeComponent() call.
+
+    End Sub
+
+    Public Overrides Sub Install(ByVal stateSaver As System.Collections.IDictionary)
+        MyBase.Install(stateSaver)
+
+        Dim key As String
+
+        Dim UserStartup As String = Context.Parameters("USERSTARTUP")
+        Dim MachineStartup As String = Context.Parameters("MACHINESTARTUP")
+        Dim AppDir As String = Context.Parameters("TARGETDIR")
+
+        Try
+            ' Machine scope wins when both options are "1"; a missing parameter matches neither,
+            ' so nothing is written.
+            If MachineStartup = "1" Then                ''Mutually exclusive options
+                key = "HKEY_LOCAL_MACHINE\Software\Microsoft\Windows\CurrentVersion\Run"
+
+                Registry.SetValue(key, "EIOBoardKiosk", AppDir)
+                ' Only one Run entry should remain, so the current-user one is cleared once the
+                ' machine one is set.
+                Dim regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
+
+                If regKey.GetValue("EIOBoardKiosk") IsNot Nothing Then
+                    regKey.DeleteValue("EIOBoardKiosk")
+                End If
+            ElseIf UserStartup = "1" Then
+                key = "HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Run"
+
+                Registry.SetValue(key, "EIOBoardKiosk", AppDir)
+
+                ' Clearing the machine entry needs write access to HKLM; a failure here is only
+                ' traced, and the current-user entry stays.
+                Try
+                    Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
+
+                    If regKey.GetValue("EIOBoardKiosk") IsNot Nothing Then
+                        regKey.DeleteValue("EIOBoardKiosk")
+                    End If
+                Catch ex As Exception
+                        Trace.WriteLine(AdvMessageBox.PrintExceptionRec(ex))
+                End Try
+            End If
+        Catch ex As Exception
+            ' Errors from the machine branch are shown, not rethrown, so setup carries on.
+            AdvMessageBox.Show(ex, "Admin privelege required")
+        End Try
+
+    End Sub
+
+    Public Overrides Sub Uninstall(ByVal savedState As System.Collections.IDictionary)
+        MyBase.Uninstall(savedState)
+
+        Dim regkey As Microsoft.Win32.RegistryKey
+        Dim regkey2 As Microsoft.Win32.RegistryKey
+
+
+        Dim keyname As String = "Software\Microsoft\Windows\CurrentVersion\Run"
+        regkey2 = Registry.LocalMachine.OpenSubKey(keyname, True)
+        regkey = Registry.CurrentUser.OpenSubKey(keyname, True)
+
+        Try
+            ' Both deletes share one Try, so an error on the machine key skips the current-user
+            ' one.
+            If regkey2.GetValue("EIOBoardKiosk") IsNot Nothing Then        ''need to check both hklm and hkcu
+                regkey2.DeleteValue("EIOBoardKiosk")
+            End If
+
+            If regkey.GetValue("EIOBoardKiosk") IsNot Nothing Then
+                regkey.DeleteValue("EIOBoardKiosk")
+            End If
+
+        Catch ex As Exception
+            Trace.WriteLine(AdvMessageBox.PrintExceptionRec(ex))
+        End Try
+
+    End Sub
+
+
+End Class
