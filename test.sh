@@ -1,0 +1,36 @@
+#!/usr/bin/env bash
+# Builds the solution and runs every test assembly in it under Mono (windows under Xvfb).
+# Ends with one line "N passed, N failed"; exits non-zero on a build error or a failed test.
+set -u
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+missing=""
+command -v mono >/dev/null || missing="$missing mono-devel"
+command -v xvfb-run >/dev/null || missing="$missing xvfb xauth"
+command -v socat >/dev/null || missing="$missing socat"
+if [ -n "$missing" ]; then
+  apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $missing >/dev/null || exit 1
+fi
+if ! dotnet build ElreVex.sln -c Release -nologo -v q; then
+  echo "0 passed, 1 failed"; exit 1
+fi
+runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+results=$(mktemp -d)
+for proj in $(dotnet sln ElreVex.sln list | grep -E '/tests/.*\.(cs|vb)proj$' | tr '\\' '/'); do
+  name=$(basename "${proj%.*}")
+  asm="$(dirname "$proj")/bin/Release/net48/$name.dll"
+  xvfb-run -a mono "$runner" "$asm" -noshadow -nologo -xml "$results/$name.xml"
+done
+python3 - "$results" <<'PY'
+import glob, sys, xml.etree.ElementTree as ET
+p = f = 0
+for x in glob.glob(sys.argv[1] + "/*.xml"):
+    for a in ET.parse(x).getroot().iter("assembly"):
+        p += int(a.get("passed", 0)); f += int(a.get("failed", 0)) + int(a.get("errors", 0))
+print(f"{p} passed, {f} failed")
+sys.exit(1 if f else 0)
+PY
+status=$?
+n=$(dotnet sln ElreVex.sln list | grep -cE '/tests/.*\.(cs|vb)proj$')
+[ "$(ls "$results"/*.xml 2>/dev/null | wc -l)" -eq "$n" ] || { echo "a test assembly did not run"; exit 1; }
+exit $status
