@@ -427,6 +427,54 @@ Partial Public Class GlobalMessages
     End Function
 
     ''' <summary>
+    ''' Built-in English wording for buttons. It works like the LabelMessages overload: a member
+    ''' with no case here shows its own name, split into words at each capital and without the
+    ''' trailing underscore of the keyword names (Exit_, New_, Next_).
+    ''' </summary>
+    Public Shared Function GetDefaultText(ByVal msg As ButtonMessages) As String
+        Select Case msg
+            Case ButtonMessages.AdminPassword
+                Return "Admin PIN"
+            Case ButtonMessages.DateTimePickerSave
+                Return "Save"
+            Case ButtonMessages.ExitApp
+                Return "Exit App"
+            Case ButtonMessages.NextForward, ButtonMessages.PageForward
+                Return "Next >"
+            Case ButtonMessages.PreviousBackward, ButtonMessages.PageBackward
+                Return "< Previous"
+            Case ButtonMessages.Removeenrollment
+                Return "Remove Enrollment"
+            Case ButtonMessages.ReEnroll
+                Return "Re-Enroll"
+            Case ButtonMessages.OneWeek
+                Return "1 Week"
+            Case ButtonMessages.TwoWeeks
+                Return "2 Weeks"
+            Case ButtonMessages.ResourceEvent30Minutes
+                Return "30 Minutes"
+            Case ButtonMessages.ResourceEvent1Hour
+                Return "1 Hour"
+            Case ButtonMessages.GuestTakePictureTake
+                Return "Take Picture"
+            Case ButtonMessages.GuestTakePictureRetake
+                Return "Retake"
+            Case ButtonMessages.GuestRadioButtonFieldYes
+                Return "Yes"
+            Case ButtonMessages.GuestRadioButtonFieldNo
+                Return "No"
+            Case ButtonMessages.GuestCancelSignInOK, ButtonMessages.ResourceOK
+                Return "OK"
+            Case ButtonMessages.ResourceBack
+                Return "Back"
+            Case ButtonMessages.ResourceEdit
+                Return "Edit"
+            Case Else
+                Return System.Text.RegularExpressions.Regex.Replace(msg.ToString.TrimEnd("_"c), "([a-z])([A-Z])", "$1 $2")
+        End Select
+    End Function
+
+    ''' <summary>
     ''' Built-in English wording for prompt dialogs. It works like the LabelMessages overload,
     ''' including falling back to the member name. Several members share names with LabelMessages
     ''' members but have their own texts, which differ in capitalisation, for example "A value is

@@ -16,6 +16,8 @@ Friend NotInheritable Class Globals
     Public Const ManufacturerUrl As String = "https://www.kiosk-vendor.example/"
     Public Const ErrorEmailSubject As String = "Sytaria Help Desk Notification"
     Public Const SuppressMessages As Boolean = False
+    Public Const KIOSKFingerPrintEnabled As Boolean = True
+    Public Const PCFingerPrintEnabled As Boolean = True
 
     ' Main File Dialogs file filters:
     Public Const FileDialogFilterAgreement As String = "PDF/TIFF Files (*.pdf;*.tiff)|*.pdf;*.tif;*.tiff"
@@ -90,6 +92,8 @@ Friend NotInheritable Class Globals
     Public Const MsgLoadNoteForm As String = "Loading Note Form"
     Public Const MsgLoadReadNotesForm As String = "Loading Read Notes Form"
     Public Const MsgLoadRegistrationForm As String = "Loading Registration Form"
+    Public Const MsgLoadFingerPrintRegistrationForm As String = "Loading Fingerprint Registration Form"
+    Public Const MsgConfirmFingerPrintRegForm As String = "Loading Fingerprint Registration Confirmation Form"
     Public Const MsgConfirmationMessageForm As String = "Loading Confirmation Message Form"
     Public Const MsgLoadStatusBoardForm As String = "Loading StatusBoard Form"
     Public Const MsgLoadStatusDetailsForm As String = "Loading StatusDetails Form"
@@ -98,6 +102,7 @@ Friend NotInheritable Class Globals
     Public Const MsgLoadResourceSelectionForm As String = "Loading Resource Selection Form"
     Public Const MsgLoadAddEditEventForm As String = "Loading Add/Edit Event Form"
     Public Const MsgLoadMeetingRoomDisplayForm As String = "Loading Meeting Room Display Form"
+    Public Const MsgLoadFingerPrintEnrollment As String = "Loading Fingerprint Enrollment"
     'Uses by Meeting Modules
 
     Public Const MsgConfirmRestartSyetmForm As String = "Confirm Restarting System Form"

@@ -2081,6 +2081,26 @@ Public Class LoadForm
         End Try
     End Sub
 
+    Public Sub FingerPrintEnrollment(ByVal isAdmin As Boolean, Optional ByVal user As User = Nothing, Optional ByVal allowEdit As Boolean = False)
+        FingerPrintsEnrollmentForm = New frmFingerPrintEnrollment(isAdmin, user, allowEdit)
+        FPAuthenticationHandlers.SetActiveForm(FingerPrintsEnrollmentForm)
+
+        Try
+            FingerPrintsEnrollmentForm.AssignEvents()
+            FingerPrintsEnrollmentForm.Show()
+            FingerPrintsEnrollmentForm.Activate()
+            FingerPrintsEnrollmentForm.BringToFront()
+        Catch ex As Exception
+            Log.WriteLine(ex)
+            ShowDefaultMainScreen()
+        End Try
+    End Sub
+
+    Public Sub FingerPrintRegConfirm()
+        FingerPrintRegConfirmForm = New frmFingerPrintRegConfirm
+        FPAuthenticationHandlers.SetActiveForm(FingerPrintRegConfirmForm)
+    End Sub
+
     Public Sub GuestSignIn(ByVal question As BasicData.BDQuestion)
 
         If GuestSignInForm Is Nothing OrElse GuestSignInForm.IsDisposed Then
@@ -2855,6 +2875,17 @@ Public Class LoadForm
 #End Region
 
     Public Sub MainBackground(Optional ByVal frmCurrent As Form = Nothing)
+        If MainBackgroundForm Is Nothing Then
+            MainBackgroundForm = New frmMainBackground
+        End If
+
+        Try
+            MainBackgroundForm.Show()
+            MainBackgroundForm.SendToBack()
+            If frmCurrent IsNot Nothing Then frmCurrent.BringToFront()
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
     End Sub
 
     Public Sub MainScreen(Optional ByVal dontLoadStartupForm As Boolean = False, Optional ByRef previousForm As frmBase = Nothing)

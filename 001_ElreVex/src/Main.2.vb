@@ -44,7 +44,15 @@ Partial Module Main
 
 #Region "Forms and MasterClass Initialization"
 
-    Dim o As New MasterClass
+    Public o As New MasterClass
+    Public ReadOnly Property objApp As MasterClass
+        Get
+            Return o
+        End Get
+    End Property
+    Public Sub AdjustGrid(grid As DataGridView)
+        grid.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
+    End Sub
     Public g_DeviceInfoSys As Integer = 0
     Public g_DeviceSettingSys As Integer = 0
     Public g_TextBoxErrorTimerInterval As Integer = 2000
@@ -235,7 +243,7 @@ Partial Module Main
 #Region " Current User "
 
     ' In case of staff log-in, holds EmployeeInfo object. Holds Nothing otherwize
-    Public currentUser As Object = New Object
+    Public currentUser As MasterClass = o
 
 #End Region
 

@@ -57,6 +57,10 @@ Partial Module Main
     Public WithEvents GuestCancelSignInForm As frmGuestCancelSignIn
     Public WithEvents GuestPictureWebcamForm As frmGuestPictureWebcam
     Public WithEvents LanguageSelectForm As frmLanguageSelect
+    Public WithEvents FingerPrintsEnrollmentForm As frmFingerPrintEnrollment
+    Public WithEvents FingerPrintRegConfirmForm As frmFingerPrintRegConfirm
+    Public g_EnableFingerPrint As Boolean
+    Public UrUSDKInstalled As Boolean
 
 #Region "temperature sensor"
 

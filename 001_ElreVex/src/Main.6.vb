@@ -4,6 +4,81 @@ Imports Newtonsoft.Json
 
 Partial Module Main
 
+    Public Sub LoadAvailableLocations(Optional dsLocations As DataSet = Nothing)
+        Try
+            If colAvailableLocations.Count > 0 Then
+                colAvailableLocations.Clear()
+            End If
+
+            If dsLocations Is Nothing OrElse dsLocations.Tables.Count = 0 Then
+                If Not g_ConnectionInteruption Then
+                    g_strSQL = "EXECUTE eb_GetOrganizationLocations " & g_OrganizationSys
+                    dsLocations = o.DataAccess.LoadSQLFromWeb_Async(g_strSQL)
+                    If dsLocations IsNot Nothing AndAlso dsLocations.Tables.Count > 0 Then
+                        If g_EnableOfflineCaching Then SaveToCache(DSName.OrganizationLocations, dsLocations)
+                    Else
+                        If g_EnableOfflineCaching Then
+                            dsLocations = LoadFromCache(DSName.OrganizationLocations)
+                            If MainScreenForm IsNot Nothing AndAlso MainScreenForm.tmrOfflineCacheCheck IsNot Nothing Then MainScreenForm.tmrOfflineCacheCheck.Change(g_CheckConnectionInterval, -1)
+                        End If
+                    End If
+                Else
+                    If g_EnableOfflineCaching Then
+                        dsLocations = LoadFromCache(DSName.OrganizationLocations)
+                    End If
+                End If
+            Else
+                If g_EnableOfflineCaching Then
+                    dsLocations = LoadFromCache(DSName.OrganizationLocations)
+                End If
+            End If
+
+            If dsLocations IsNot Nothing AndAlso dsLocations.Tables.Count > 0 AndAlso dsLocations.Tables(0).Rows.Count >= 1 Then
+                Dim i As Long
+                Dim location As Location
+                For i = 0 To dsLocations.Tables(0).Rows.Count - 1
+                    location = New Location()
+                    location.LocationSys = o.DataAccess.DBOLong(dsLocations.Tables(0).Rows(i)("OrganizationLocationSys"))
+                    location.LocationName = o.DataAccess.DBOStr(dsLocations.Tables(0).Rows(i)("LocationName"))
+                    If Not colAvailableLocations.Contains(location.LocationSys) Then
+                        colAvailableLocations.Add(location, location.LocationSys)
+                    End If
+
+                    location = Nothing
+                Next
+            End If
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    Public Sub LoadAvailableStatuses(Optional dsStatuses As DataSet = Nothing)
+        Try
+            If colAvailableStatuses.Count > 0 Then
+                colAvailableStatuses.Clear()
+            End If
+
+            If dsStatuses Is Nothing OrElse dsStatuses.Tables.Count = 0 Then
+                g_strSQL = "EXEC eb_GetAvailableStatuses @OrganizationSys = " & g_OrganizationSys
+                dsStatuses = o.DataAccess.LoadSQLFromWeb(g_strSQL)
+            End If
+
+            Dim i As Long
+            Dim statuses As List(Of DAEIOBoard.BasicData.BDStatus) = dsStatuses.ToList(Of DAEIOBoard.BasicData.BDStatus)()
+            If statuses.Count > 0 AndAlso statuses.Count >= 1 Then
+                For i = 0 To statuses.Count - 1
+                    If Not colAvailableStatuses.Contains(statuses(i).StatusSys) Then
+                        colAvailableStatuses.Add(statuses(i), statuses(i).StatusSys)
+                    End If
+                Next
+            End If
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+
+
+    End Sub
+
   Public Sub LoadLocales(Optional dsLocales As DataSet = Nothing)
     Try
 
@@ -682,7 +757,7 @@ Partial Module Main
 
   End Sub
 
-  Public Function ValidateKeyEx(loginCheckData As DataSet) As EBLP.EBApplicationSecurity
+  Public Function ValidateKeyEx(loginCheckData As DataSet) As EBApplicationSecurity
     If loginCheckData IsNot Nothing AndAlso loginCheckData.Tables.Count > 0 Then
       Dim licenseIndex As Int32 = loginCheckData.Tables(0).Columns.IndexOf("LicenseKey")
       Dim orgSys As Int32 = loginCheckData.Tables(0).Columns.IndexOf("OrganizationSys")
@@ -706,14 +781,14 @@ Partial Module Main
     Return Nothing
   End Function
 
-  Private Function ValidateKeyEx(licenseKey As String, orgSys As Int64, primaryOrgSys As Int64) As EBLP.EBApplicationSecurity
-    Dim eBEncryption = New EBLP.EBEncryption
-    Dim appSec As EBLP.EBApplicationSecurity = New EBLP.EBApplicationSecurity
+  Private Function ValidateKeyEx(licenseKey As String, orgSys As Int64, primaryOrgSys As Int64) As EBApplicationSecurity
+    Dim eBEncryption = New EBEncryption
+    Dim appSec As EBApplicationSecurity = New EBApplicationSecurity
     Dim acctExp As DateTime
     Dim formatInfo = New System.Globalization.DateTimeFormatInfo
     formatInfo.LongDatePattern = "MM/dd/yyyy HH:mm"
     formatInfo.ShortDatePattern = "MM/dd/yyyy"
-    appSec = eBEncryption.ValidateKeyEx(licenseKey, orgSys, primaryOrgSys)
+    appSec = eBEncryption.ValidateKeyEx(licenseKey, orgSys)
     If appSec.ExpirationDate <> "NULL" Then
       Try
         acctExp = HelperFunctions.DateOffset(Convert.ToDateTime(appSec.ExpirationDate, formatInfo), False).Date

@@ -80,11 +80,11 @@ Partial Module Main
 
             ' if rollback is true then the current version is newer than the server's, throw an exception
             If rollback Then
-                WriteLine($"Current Version: {currVer}. Prompted to rollback.")
+                Log.WriteLine($"Current Version: {currVer}. Prompted to rollback.")
                 Throw New Exception($"Your current version ({currVer}) is not supported by the server ({major}.{minor}.{revision})!")
             End If
         Catch ex As Exception
-            WriteLine(ex)
+            Log.WriteLine(ex)
         End Try
     End Sub
 
@@ -103,7 +103,7 @@ Partial Module Main
             abyteTemporary(lngCounter) = mscData.ReadByte
         Next
         For lngCounter = LBound(abyteTemporary) To UBound(abyteTemporary)
-            strTemp = strTemp & " " & Hex(abyteTemporary(lngCounter))
+            strTemp = strTemp & " " & Conversion.Hex(abyteTemporary(lngCounter))
         Next
 
         If UBound(abyteTemporary) >= 36 Then
@@ -152,7 +152,7 @@ Partial Module Main
             Return False
         Catch ex As Exception
             ' After logging, the function returns the default, False.
-            WriteLine(ex)
+            Log.WriteLine(ex)
         End Try
     End Function
 
@@ -166,7 +166,7 @@ Partial Module Main
         If g_IsApplicationInit Then Exit Sub
 
         g_IsApplicationInit = True
-        WriteLine("Loading Main Form")
+        Log.WriteLine("Loading Main Form")
 
         ' Runs outside the Try blocks, so its exceptions reach the caller.
         SetScreenBounds()
@@ -178,13 +178,13 @@ Partial Module Main
             AddHandler bwDocScanner.DoWork, AddressOf BwDocScanner_DoWork
             AddHandler bwDocScanner.RunWorkerCompleted, AddressOf BwDocScanner_RunworkerCompleted
         Catch ex As Exception
-            WriteLine(ex)
+            Log.WriteLine(ex)
         End Try
 
         Try
             AddHandler FormActivation.OnFormActivation_Init, AddressOf FormActivation_OnFormActivation_Init
         Catch ex As Exception
-            WriteLine(ex)
+            Log.WriteLine(ex)
         End Try
 
     End Sub
@@ -227,9 +227,9 @@ Partial Module Main
             ' string form.
             ex_current = TryCast(e.ExceptionObject, Exception)
             If ex_current IsNot Nothing Then
-                WriteLine(New Exception(ErrUnhandledMessage, ex_current))
+                Log.WriteLine(New Exception(ErrUnhandledMessage, ex_current))
             Else
-                WriteLine(New Exception(ErrUnhandledMessage, New Exception(Convert.ToString(e.ExceptionObject))))
+                Log.WriteLine(New Exception(ErrUnhandledMessage, New Exception(Convert.ToString(e.ExceptionObject))))
             End If
 
         Catch ex As Exception
@@ -249,7 +249,7 @@ Partial Module Main
         Try
             ' With this handler attached, Windows Forms keeps the UI thread running after the
             ' exception.
-            WriteLine(New Exception(ErrUnhandledException, e.Exception))
+            Log.WriteLine(New Exception(ErrUnhandledException, e.Exception))
         Catch ex As Exception
             Try
                 Trace.WriteLine(AdvMessageBox.PrintExceptionRec(New Exception(ErrUnhandledException, e.Exception)))
@@ -268,7 +268,7 @@ Partial Module Main
             globalClass.ResizeFormControls(CType(sender, FormActivation), 16)
             globalClass.SetFormStyle(CType(sender, FormActivation))
         Catch ex As Exception
-            WriteLine(ex)
+            Log.WriteLine(ex)
         End Try
     End Sub
 
@@ -280,11 +280,11 @@ Partial Module Main
             Try
                 MainScreenForm.IdleUpdater.StopTimer()
             Catch ex As Exception
-                WriteLine(ex)
+                Log.WriteLine(ex)
             End Try
         End If
-        If CaptureHelper.Capturer IsNot Nothing Then
-            CaptureHelper.Capturer.StopCapture()
+        If Capturer IsNot Nothing Then
+            Capturer.StopCapture()
         End If
 
         If GemaltoScannerCR5400 IsNot Nothing AndAlso GemaltoScannerCR5400.IsRunning Then
@@ -307,7 +307,7 @@ Partial Module Main
                 End If
             End If
         Catch ex As Exception
-            WriteLine(ex)
+            Log.WriteLine(ex)
         End Try
 
         Try
@@ -321,7 +321,7 @@ Partial Module Main
                 frmMainScreen.KillTrayIconProcess()
             End If
         Catch ex As Exception
-            WriteLine(ex)
+            Log.WriteLine(ex)
         End Try
 
         ' if the service host exists then close it
@@ -338,7 +338,7 @@ Partial Module Main
                 g_TempServiceClient.Dispose()
             End If
         Catch ex As Exception
-            WriteLine(ex)
+            Log.WriteLine(ex)
         End Try
 
         Log.Dispose()
@@ -383,7 +383,7 @@ Partial Module Main
                 Try
                     _ds = daBoard.GetDataTypeFormats_Async(Nothing, g_LoadAsyncTimeout)
                 Catch ex As Exception
-                    WriteLine(ex)
+                    Log.WriteLine(ex)
                 Finally
                     If _ds IsNot Nothing AndAlso _ds.Tables.Count > 0 Then
                         g_DataTypeFormatsList = DAEIOBoard.DABoard.StaticListFromDataSet(Of BDDataTypeFormats)(_ds)
@@ -453,7 +453,7 @@ Partial Module Main
         ' form.
         If FPAuthenticationHandlers.ActiveForm?.Name = AdminForm?.Name Then
             If AdminForm?.Name <> "" Then
-                LoadForm.Admin()
+                o.LoadForm.Admin()
                 Exit Sub
             End If
         End If
@@ -471,19 +471,19 @@ Partial Module Main
                 ' An Infinite period makes the timer fire once.
                 MainScreenForm.tmrOfflineCacheCheck.Change(g_CheckConnectionInterval, Threading.Timeout.Infinite)
                 g_ConnectionInteruption = True
-                WriteLine("[" & Date.Now.ToString & "]" & "Connection error: Failed NetCheck in Main ShowDefaultMainScreen.")
-                WriteLine(_x)
+                Log.WriteLine("[" & Date.Now.ToString & "]" & "Connection error: Failed NetCheck in Main ShowDefaultMainScreen.")
+                Log.WriteLine(_x)
             End If
         End If
 
         If g_StartUpForm <> Nothing AndAlso g_StartUpForm <> "" Then
             If g_StartUpForm.ToLower = "main" Then
-                LoadForm.MainScreen(False, Nothing)
+                o.LoadForm.MainScreen(False, Nothing)
             ElseIf g_StartUpForm.ToLower = "employee login" AndAlso hasConnection Then
-                LoadForm.EmployeeLogin(Nothing)
+                o.LoadForm.EmployeeLogin(Nothing)
                 GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.PleaseEnterYourUserID, EmployeeLoginForm.lblErrorMessage, True)
             ElseIf (g_StartUpForm.ToLower = "guest login" OrElse g_StartUpForm.ToLower = "visitor login") AndAlso hasConnection AndAlso g_GuestLoginEnabled Then
-                LoadForm.GuestLogin(Nothing)
+                o.LoadForm.GuestLogin(Nothing)
             ElseIf g_StartUpForm.ToLower = "status board" AndAlso g_EnableStatusView AndAlso Not isStatusBoardForm Then
                 Dim _ds As DataSet = Nothing
                 Try
@@ -493,20 +493,20 @@ Partial Module Main
                         If g_EnableOfflineCaching Then
                             _ds = LoadFromCache(DSName.DefaultStatusBoard)
                         Else
-                            LoadForm.MainScreen(False, Nothing)
+                            o.LoadForm.MainScreen(False, Nothing)
                         End If
                     Else 'has connection
                         _ds = daBoard.Views_GetByViewSys_Async(g_DefaultView, 15000)
                     End If
                 Catch ex As Exception
-                    WriteLine(ex)
+                    Log.WriteLine(ex)
                     ' Losing the connection during the fetch switches to offline mode, the same
                     ' way as the network check above.
                     If DAEIOBoard.DABoard.IsConnectionLostException(ex) Then
                         MainScreenForm.tmrOfflineCacheCheck.Change(g_CheckConnectionInterval, Threading.Timeout.Infinite)
                         g_ConnectionInteruption = True
                         hasConnection = False
-                        WriteLine("[" & Date.Now.ToString & "]" & "Connection error: Failed NetCheck in Main ShowDefaultMainScreen.")
+                        Log.WriteLine("[" & Date.Now.ToString & "]" & "Connection error: Failed NetCheck in Main ShowDefaultMainScreen.")
                     End If
                 End Try
                 If _ds IsNot Nothing Then
@@ -515,27 +515,27 @@ Partial Module Main
                     If CType(_ds.Tables(0).Rows(0).Item("BoardType"), Integer) = DAEIOBoard.BoardType.HTML Then
                         ' open the HTML Status Board
                         If hasConnection Then
-                            LoadForm.HTMLStatusBoard()
+                            o.LoadForm.HTMLStatusBoard()
                             If (refreshBoard) Then
                                 HTMLStatusBoardForm.RefreshBoard(False)
                             End If
                         Else
-                            LoadForm.MainScreen(False, Nothing)
+                            o.LoadForm.MainScreen(False, Nothing)
                         End If
                     Else
-                        LoadForm.StatusBoard()
+                        o.LoadForm.StatusBoard()
                     End If
                 ElseIf hasConnection Then
                     MainScreenForm.SetErrorMessage("The views haven't been configured yet, please check the application settings first")
-                    LoadForm.MainScreen(False, Nothing)
+                    o.LoadForm.MainScreen(False, Nothing)
                 End If
             ElseIf g_StartUpForm.ToLower = "resource availability" AndAlso g_MeetingRoomDisplayEnabled AndAlso Not isMeetingRoom Then
-                LoadForm.MeetingRoomDisplay(Nothing)
+                o.LoadForm.MeetingRoomDisplay(Nothing)
             Else
-                LoadForm.MainScreen(False, Nothing)
+                o.LoadForm.MainScreen(False, Nothing)
             End If
         Else
-            LoadForm.MainScreen(False, Nothing)
+            o.LoadForm.MainScreen(False, Nothing)
         End If
 
         ' The previous form closes only after the new screen is loaded.
@@ -612,7 +612,7 @@ Partial Module Main
                 Try
                     SetGuestHereToSeeProfile(guestHereToSeeEnabled, guestHereToSeeProfileSys)
                 Catch ex As Exception
-                    WriteLine(ex)
+                    Log.WriteLine(ex)
                 End Try
 
                 Return
@@ -654,7 +654,7 @@ Partial Module Main
             SetGuestHereToSeeProfileDetails()
 
         Catch ex As Exception
-            WriteLine(ex)
+            Log.WriteLine(ex)
         End Try
 
     End Sub

@@ -659,6 +659,10 @@ Partial Module Main
 #Region "Fingerprint Variables"
 
     Public Capturer As DPFP.Capture.Capture
+    Public FTRSensorConnected As Boolean
+    Public g_RegisterFingerPrintAutomatically As Boolean
+    Public g_AcceptanceThreshold As String = ""
+    Public g_AcceptanceThresholdValue As Integer = -1
 
 #End Region
 

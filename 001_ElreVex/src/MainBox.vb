@@ -369,4 +369,24 @@ Partial Module Main
 
 #End Region
 
+    Private Sub g_AppUtilityServiceClientManager_ActivateAppReceived(sender As Object, e As EioboardAppUtilityService.ActivateAppEventArgs) Handles g_AppUtilityServiceClientManager.ActivateAppReceived
+        Try
+            Main.Log.WriteLine($"[AppUtilityServiceClientManager]: ActivateAppReceived AppId: {e.AppId}")
+            ' Only the "kiosk" id is handled, in any letter case; other ids are ignored.
+            If String.Equals(e.AppId, "kiosk", StringComparison.InvariantCultureIgnoreCase) Then
+                ' An open fingerprint form takes priority over the main screen.
+                If FPAuthenticationHandlers.ActiveForm IsNot Nothing AndAlso Not FPAuthenticationHandlers.ActiveForm.IsDisposed Then
+                    ActivateForm(FPAuthenticationHandlers.ActiveForm)
+                ElseIf MainScreenForm IsNot Nothing AndAlso Not MainScreenForm.IsDisposed Then
+                    MainScreenForm.ActivateApplication()
+                Else
+                    ShowDefaultMainScreen(False, False, Nothing, False)
+                End If
+            End If
+        Catch ex As Exception
+            ' Logged and not rethrown, so the event source never sees the exception.
+            Main.Log.WriteLine(ex)
+        End Try
+    End Sub
+
 End Module

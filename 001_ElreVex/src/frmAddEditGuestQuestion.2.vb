@@ -7,14 +7,7 @@ Imports System.Drawing
 Partial Public Class frmAddEditGuestQuestion
     Inherits System.Windows.Forms.Form
 
-    Public Property CurrentQuestionProfileSys As Integer?
-    Public Property CurrentQuestionSys As Integer?
 
-    Private Property Questions As List(Of BDQuestion)
-    Private Property CurrentQuestion As BDQuestion
-    Private Property CustomColumns As List(Of BDCustomColumns)
-    Private Property HereToSeeProfiles As List(Of BDGuestHereToSeeProfile)
-    Private Property BDExtendedProperties As List(Of BDExtendedProperty)
     Private Property FormLoaded As Boolean
 
     Private ReadOnly Property CurrentCustomColumn As BDCustomColumns

@@ -73,12 +73,12 @@ Partial Public Class frmAdmin
     Private m_PrintingLabel As New PrintingLabel
     Private m_emptyCustomColumn As New BDCustomColumns
     'Seach and Filter Variable
-    Private searchFilterBackgrounds As String = Nothing, tableBackgrounds As String = Nothing
-    Private searchFilterLabels As String = Nothing, tableLabels As String = Nothing
-    Private searchFilterButtons As String = Nothing, tableButtons As String = Nothing
-    Private searchFilterTextBoxes As String = Nothing, tableTextBoxes As String = Nothing
-    Private searchFilterCustomControls As String = Nothing, tableCustomControls As String = Nothing
-    Private searchFilterPopups As String = Nothing, tablePopups As String = Nothing
+    Private searchFilterBackgrounds As String = Nothing
+    Private searchFilterLabels As String = Nothing
+    Private searchFilterButtons As String = Nothing
+    Private searchFilterTextBoxes As String = Nothing
+    Private searchFilterCustomControls As String = Nothing
+    Private searchFilterPopups As String = Nothing
     Private loadTabSettingsAgain As Boolean = False
     Private documentScannerTapLoadedBefore As Boolean
     Private guestHereToSeeProfilesWereLoaded As Boolean = False

@@ -38,14 +38,12 @@ Partial Public Class frmAdmin
 
 #Region "Popup/questions view fields"
 
-    Private Property Questions As List(Of DAEIOBoard.BasicData.BDQuestion)
 
 #End Region
 
 #Region "TemplateDesigner variables"
 
 
-    Private Property PrintTemplates As List(Of BasicData.BDTemplate)
 #End Region
 
 #Region "Face Detect Code"

@@ -189,7 +189,7 @@ Public Class frmGuestBase
             Me.DoubleBuffered = True
             ' In design mode the network check is skipped and the screen is set up directly.
             If Me.DesignMode Then
-                LoadCustomLogos()
+                Globals.LoadCustomLogos()
                 Me.BackColor = Color.White
                 Me.ForeColor = Color.Black
                 InitControlsRecursive(Me.Controls)
@@ -212,7 +212,7 @@ Public Class frmGuestBase
                     End If
                 End If
                 If checkConResult Then
-                    LoadCustomLogos()
+                    Globals.LoadCustomLogos()
                     Me.BackColor = Color.White
                     Me.ForeColor = Color.Black
                     InitControlsRecursive(Me.Controls)
@@ -533,7 +533,7 @@ Public Class frmGuestBase
                 tlpOptions.ColumnCount = Convert.ToInt32(Math.Ceiling(CType(columnCount, Decimal)))
                 tlpOptions.RowCount = rowCount
                 For column As Integer = 0 To tlpOptions.ColumnCount - 1
-                    tlpOptions.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, CSng(100 / columnCount)))
+                    tlpOptions.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(SizeType.Percent, CSng(100 / columnCount)))
                 Next
                 For row As Integer = 0 To tlpOptions.RowCount - 1
                     tlpOptions.RowStyles.Add(New RowStyle(SizeType.Absolute, CSng(buttonHeight + 6)))

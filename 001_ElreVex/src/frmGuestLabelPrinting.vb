@@ -312,7 +312,7 @@ Public Class frmGuestLabelPrinting
                                                         If imgData IsNot Nothing Then
                                                             Log.WriteLine($"Printing with image, columnValue: {imgCode}")
 
-                                                            templatedImage = Tools.ResizeImage(Image.FromStream(imgData), New System.Drawing.Size(204, 204))
+                                                            templatedImage = ImageProcessor.ResizeImage(New Bitmap(Image.FromStream(imgData)), 204, 204)
 
                                                             printingLabel.SetObjectValue(objectName, templatedImage)
                                                         Else

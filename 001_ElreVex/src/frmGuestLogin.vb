@@ -361,7 +361,7 @@ Public Class frmGuestLogin
 
         o.LoadForm.LoadGuestLoginQuestions()
 
-        Dim lclDataTypeFormats As Generic.List(Of BasicData.BDDataTypeFormat) = DataTypeFormatsList
+        Dim lclDataTypeFormats As Generic.List(Of BasicData.BDDataTypeFormats) = DataTypeFormatsList
         ' We don't check for null here because the lists returned could be empty.  An empty list means 
         ' there where no questions found.
 

@@ -54,7 +54,7 @@ Public Class frmGuestSummary
                 MainScreenForm.bwPrintLabel.RunWorkerAsync("Print,False") 'False= dont add time under the image
             End If
 
-            Main.Forms.LoadForm.MainBackground(Me)
+            Main.o.LoadForm.MainBackground(Me)
 
         Catch ex As Exception
 

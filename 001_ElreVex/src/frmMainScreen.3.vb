@@ -91,7 +91,7 @@ Partial Public Class frmMainScreen
 
         Log.WriteLine($"{Com.PortName}: DataReceived")
 
-        If COMMode = COMReceivedMode.Normal Then
+        If COMMode = COMReceivedMode.Identification Then
             Try
                 MainScreenForm.Invoke(New myDelegate(AddressOf setCursorToWait))
             Catch ex As Exception
@@ -512,8 +512,8 @@ Partial Public Class frmMainScreen
 
     Public Sub RefreshBackground()
         SetBackgroundImage(BackgroundImageType)
-        picEIOBoard.Image = LeftLogo
-        picSytaria.Image = RightLogo
+        picEIOBoard.Image = Globals.LeftLogo
+        picSytaria.Image = Globals.RightLogo
 
     End Sub
 
@@ -550,8 +550,8 @@ Partial Public Class frmMainScreen
 
         If g_DoorControl AndAlso g_EthernetRelayDoorCtlEnabled Then
             ' The relay device list is fetched only while it is empty and is reused after that.
-            If RelayDevices Is Nothing OrElse RelayDevices.Count < 1 Then
-                RelayDevices = daBoard.GetIOTDevices(CInt(g_OrganizationSys))
+            If Globals.RelayDevices Is Nothing OrElse Globals.RelayDevices.Count < 1 Then
+                Globals.RelayDevices = daBoard.GetIOTDevices(CInt(g_OrganizationSys))
             End If
         End If
 

@@ -52,7 +52,7 @@ Partial Public Class frmMainScreen
         End If
         ' A device is used only if its IP address, port and terminal all match the settings.
         ' FirstOrDefault yields Nothing when none match, and the Else branch below handles that.
-        selectedDevice = RelayDevices.Where(Function(d) d.IpAddress = g_EthernetRelayIpAddr And
+        selectedDevice = Globals.RelayDevices.Where(Function(d) d.IpAddress = g_EthernetRelayIpAddr And
                                                  d.Port = Str(g_EthernetRelayPortNumber) And
                                                  d.Terminal = g_EthernetRelayEndpoint).FirstOrDefault()
 
@@ -118,7 +118,7 @@ Partial Public Class frmMainScreen
         ' Declared as Object, so the member access on the device below is late bound.
         Dim selectedDevice As Object
 
-        selectedDevice = RelayDevices.Find(Function(d) d.IpAddress = g_EthernetRelayIpAddr And
+        selectedDevice = Globals.RelayDevices.Find(Function(d) d.IpAddress = g_EthernetRelayIpAddr And
                                                 d.Port = Str(g_EthernetRelayPortNumber) And
                                                 d.Terminal = g_EthernetRelayEndpoint)
         Try
@@ -179,7 +179,7 @@ Partial Public Class frmMainScreen
 
         Dim selectedDevice As Object
 
-        selectedDevice = RelayDevices.Find(Function(d) d.IpAddress = g_EthernetRelayIpAddr2 And
+        selectedDevice = Globals.RelayDevices.Find(Function(d) d.IpAddress = g_EthernetRelayIpAddr2 And
                                                 d.Port = Str(g_EthernetRelayPortNumber2) And
                                                 d.Terminal = g_EthernetRelayEndpoint2)
         Try
@@ -235,7 +235,7 @@ Partial Public Class frmMainScreen
 
         Dim selectedDevice As Object
 
-        selectedDevice = RelayDevices.Find(Function(d) d.IpAddress = g_EthernetRelayIpAddr3 And
+        selectedDevice = Globals.RelayDevices.Find(Function(d) d.IpAddress = g_EthernetRelayIpAddr3 And
                                                  d.Port = Str(g_EthernetRelayPortNumber3) And
                                                  d.Terminal = g_EthernetRelayEndpoint3)
 

@@ -25,6 +25,5 @@ Partial Public Class frmMainScreen
     ''' </summary>
     Public Delegate Sub cmdEmployeeLoginDelegate(ByVal sender As Object, ByVal e As System.EventArgs)
 
-    Private Delegate Function OnMasterEventDelegate(ByVal k_Action As Remote.kAction) As Remote.kResponse
 
 End Class

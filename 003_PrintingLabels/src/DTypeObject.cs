@@ -14,6 +14,14 @@ namespace PrintingLabels
         CounterObject,
         DateTimeObject,
         ShapeObject,
-        QRCodeObject
+        QRCodeObject,
+        Attendee,
+        Contact,
+        Visitor,
+        Host,
+        Employee,
+        BadgeRequest,
+        Guest,
+        Image = ImageObject
     }
 }

@@ -13,7 +13,10 @@ namespace PrintingLabels
         CircularText,
         Counter,
         DateTime,
-        Shape
+        Shape,
+        SqlDataObject,
+        Line,
+        Picture = Image
     }
     public class PrintParams
     {        

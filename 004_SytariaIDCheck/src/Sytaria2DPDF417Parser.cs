@@ -1985,13 +1985,13 @@ namespace Sytaria.IDCheck
 
                 switch (CardType)
                 {
-                    case CardTypes.PDF417_ITS:
-                    case CardTypes.PDF417_STI:
+                    case CardTypes.DriverLicense:
+                    case CardTypes.DriverLicense_Format2:
                         switch (fieldName)
                         {
                             case FieldName.LicenseNumber:
 
-                                // On ITS and STI, a licence number is also copied into EmployeeID.
+                                // On driver licences, the licence number is also copied into EmployeeID.
                                 // The LicenseNumber property is set as well by the assignment at
                                 // the end.
                                 string strEmpId = (fieldValue ?? "").ToString();

@@ -610,11 +610,11 @@ namespace Sytaria.IDCheck
 				DateTime? tmpDate;
 				// A 12-character field is YYMM expiry, then YYYYMMDD birth, then the expiry day,
 				// for example "2512" + "19800115" + "15".
-				if (strings.Length > 2 && strings[1].Length == 12 && this.TryParseDate(strings[1].Substring(4), out tmpDate))
+				if (strings.Length > 1 && strings[1].Length == 12 && this.TryParseDate(strings[1].Substring(4), out tmpDate))
 					this.DateOfBirth = tmpDate;
 
 				//and the Expiration date
-				if (strings.Length > 2 && strings[1].Length == 12 && this.TryParseDate(strings[1].Substring(0, 4) + strings[1].Substring(10, 2), out tmpDate))
+				if (strings.Length > 1 && strings[1].Length == 12 && this.TryParseDate(strings[1].Substring(0, 4) + strings[1].Substring(10, 2), out tmpDate))
 					this.ExpirationDate = tmpDate;
 
 				this.CardType = CardTypes.DriverLicense;

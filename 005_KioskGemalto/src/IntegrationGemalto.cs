@@ -30,8 +30,7 @@ namespace KioskGemalto
         private bool aamvaData;
         private bool logging;
         /// <summary>
-        /// Never assigned here, so it stays false and the MRZ branches in DataCallback and
-        /// RequestVisitorData do not run.
+        /// Set in the constructor: codelines (MRZ) are always read.
         /// </summary>
         private bool mrzData;
         /// <summary>
@@ -69,6 +68,7 @@ namespace KioskGemalto
             logging = settings.EnableLogging;
             aamvaData = settings.ReceiveDriversLicenseData;
             photoData = settings.SendImages;
+            mrzData = true;
         }
 
         #endregion MELDAVIAMethods

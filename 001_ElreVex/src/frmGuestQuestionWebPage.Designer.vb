@@ -1,0 +1,138 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmGuestQuestionWebPage
+    Inherits frmGuestBase
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.lblQuestionText = New System.Windows.Forms.Label()
+        Me.cmdBack = New System.Windows.Forms.Button()
+        Me.cmdNext = New System.Windows.Forms.Button()
+        Me.lblError = New System.Windows.Forms.Label()
+        Me.tblPanelQuestionText = New ElreVex.CustomTableLayoutPanel()
+        Me.webBrowserPage = New System.Windows.Forms.WebBrowser()
+        Me.tblPanelQuestionText.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'Timer1
+        '
+        Me.timer.Enabled = True
+        '
+        'lblQuestionText
+        '
+        Me.lblQuestionText.AutoSize = True
+        Me.lblQuestionText.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lblQuestionText.Font = New System.Drawing.Font("Muli", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblQuestionText.Location = New System.Drawing.Point(0, 0)
+        Me.lblQuestionText.Margin = New System.Windows.Forms.Padding(0)
+        Me.lblQuestionText.Name = "lblQuestionText"
+        Me.lblQuestionText.Size = New System.Drawing.Size(312, 24)
+        Me.lblQuestionText.TabIndex = 0
+        Me.lblQuestionText.Text = "Web Page"
+        Me.lblQuestionText.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'cmdBack
+        '
+        Me.cmdBack.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.cmdBack.Font = New System.Drawing.Font("Muli", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdBack.Location = New System.Drawing.Point(10, 232)
+        Me.cmdBack.Name = "cmdBack"
+        Me.cmdBack.Size = New System.Drawing.Size(70, 22)
+        Me.cmdBack.TabIndex = 5
+        Me.cmdBack.Text = "&Back"
+        '
+        'cmdNext
+        '
+        Me.cmdNext.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.cmdNext.Font = New System.Drawing.Font("Muli", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdNext.Location = New System.Drawing.Point(240, 232)
+        Me.cmdNext.Name = "cmdNext"
+        Me.cmdNext.Size = New System.Drawing.Size(70, 22)
+        Me.cmdNext.TabIndex = 6
+        Me.cmdNext.Text = "&Next"
+        '
+        'lblError
+        '
+        Me.lblError.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.lblError.ForeColor = System.Drawing.Color.Red
+        Me.lblError.Location = New System.Drawing.Point(10, -25)
+        Me.lblError.Name = "lblError"
+        Me.lblError.Size = New System.Drawing.Size(300, 25)
+        Me.lblError.TabIndex = 18
+        Me.lblError.Text = "Error message"
+        Me.lblError.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'tblPanelQuestionText
+        '
+        Me.tblPanelQuestionText.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.tblPanelQuestionText.AutoScroll = True
+        Me.tblPanelQuestionText.BackColor = System.Drawing.Color.Transparent
+        Me.tblPanelQuestionText.ColumnCount = 1
+        Me.tblPanelQuestionText.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
+        Me.tblPanelQuestionText.Controls.Add(Me.lblQuestionText, 0, 0)
+        Me.tblPanelQuestionText.Location = New System.Drawing.Point(4, -2)
+        Me.tblPanelQuestionText.Margin = New System.Windows.Forms.Padding(0)
+        Me.tblPanelQuestionText.Name = "tblPanelQuestionText"
+        Me.tblPanelQuestionText.RowCount = 1
+        Me.tblPanelQuestionText.RowStyles.Add(New System.Windows.Forms.RowStyle())
+        Me.tblPanelQuestionText.Size = New System.Drawing.Size(312, 24)
+        Me.tblPanelQuestionText.TabIndex = 19
+        '
+        'webBrowserPage
+        '
+        Me.webBrowserPage.AllowWebBrowserDrop = False
+        Me.webBrowserPage.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.webBrowserPage.Location = New System.Drawing.Point(13, 25)
+        Me.webBrowserPage.MinimumSize = New System.Drawing.Size(20, 20)
+        Me.webBrowserPage.Name = "webBrowserPage"
+        Me.webBrowserPage.ScriptErrorsSuppressed = True
+        Me.webBrowserPage.Size = New System.Drawing.Size(294, 201)
+        Me.webBrowserPage.TabIndex = 20
+        '
+        'frmGuestQuestionWebPage
+        '
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+        Me.BackColor = System.Drawing.Color.White
+        Me.BackgroundImageType = ElreVex.GlobalMessages.Backgrounds.GuestQuestion
+        Me.ClientSize = New System.Drawing.Size(320, 240)
+        Me.Controls.Add(Me.tblPanelQuestionText)
+        Me.Controls.Add(Me.lblError)
+        Me.Controls.Add(Me.cmdBack)
+        Me.Controls.Add(Me.cmdNext)
+        Me.Controls.Add(Me.webBrowserPage)
+        Me.ForeColor = System.Drawing.Color.Black
+        Me.Name = "frmGuestQuestionWebPage"
+        Me.Text = "Web Page"
+        Me.Controls.SetChildIndex(Me.webBrowserPage, 0)
+        Me.Controls.SetChildIndex(Me.cmdBack, 0)
+        Me.Controls.SetChildIndex(Me.cmdNext, 0)
+        Me.Controls.SetChildIndex(Me.lblError, 0)
+        Me.Controls.SetChildIndex(Me.tblPanelQuestionText, 0)
+        Me.tblPanelQuestionText.ResumeLayout(False)
+        Me.tblPanelQuestionText.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents lblQuestionText As Label
+    Friend WithEvents cmdBack As Button
+    Friend WithEvents cmdNext As Button
+    Friend WithEvents lblError As Label
+    Friend WithEvents tblPanelQuestionText As CustomTableLayoutPanel
+    Friend WithEvents webBrowserPage As WebBrowser
+End Class

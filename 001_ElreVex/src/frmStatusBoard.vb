@@ -1,0 +1,171 @@
+Imports DAEIOBoard
+Imports DAEIOBoard.BasicData
+
+''' <summary>
+''' The standard status board: the default view (g_DefaultView) drawn by StatusBoardUC. The data
+''' is reloaded when Counter, counted down once a second by tmrRefreshData, reaches zero; the main
+''' screen sets Counter to 1 for an immediate refresh. A click on a person logs that person in as
+''' the HTML status board does; a click elsewhere or a key goes back to the default screen.
+''' </summary>
+Public Class frmStatusBoard
+
+    Private Const RefreshSeconds As Integer = 30
+
+    Private view As BDViews
+    Private dsUserStatuses As DataSet
+    Private dsViewColumns As DataSet
+    Private customColumns As List(Of BDCustomColumns)
+    Private m_counter As Integer = RefreshSeconds
+    Private closeStatusBoardTimer As System.Threading.Timer
+
+    ''' <summary>
+    ''' Seconds until the next reload of the board data.
+    ''' </summary>
+    Public Property Counter() As Integer
+        Get
+            Return m_counter
+        End Get
+        Set(ByVal value As Integer)
+            m_counter = value
+        End Set
+    End Property
+
+    Private Sub frmStatusBoard_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Me.Width = Screen.PrimaryScreen.Bounds.Width
+        Me.Height = Screen.PrimaryScreen.Bounds.Height
+        Me.Location = New Point(0, 0)
+        Me.WindowState = FormWindowState.Maximized
+        objApp.LoadForm.MainBackground(Me)
+        If g_EnableMarquee AndAlso objApp.CurrentUser IsNot Nothing AndAlso Not String.IsNullOrEmpty(objApp.CurrentUser.MarqueeText) Then
+            lblMarquee.Text = objApp.CurrentUser.MarqueeText
+            lblMarquee.Top = Me.ClientSize.Height - lblMarquee.Height
+            lblMarquee.Left = Me.ClientSize.Width
+            lblMarquee.Visible = True
+            lblMarquee.BringToFront()
+            tmrMarqueeScrolling.Enabled = True
+        End If
+        If Not bwLoadData.IsBusy Then bwLoadData.RunWorkerAsync()
+    End Sub
+
+    Private Sub bwLoadData_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwLoadData.DoWork
+        If g_DefaultView = -1 Then Return
+        If view Is Nothing Then
+            view = DABoard.StaticListFromDataSet(Of BDViews)(daBoard.Views_GetByViewSys(g_DefaultView)).FirstOrDefault
+            dsViewColumns = daBoard.GetViewCustomColumns(, g_DefaultView)
+            customColumns = DABoard.StaticListFromDataSet(Of BDCustomColumns)(daBoard.SearchCustomColumns(Nothing, , , True, , , , , g_OrganizationSys, , , , True))
+        End If
+        If view Is Nothing Then Return
+        Dim boardDS() As DataSet
+        If view.DisplayGuests AndAlso Not view.DisplayUsers Then
+            boardDS = daBoard.GetAllAtOnceUserStatuses_FlattenContactColumnValues_Async(g_OrganizationSys, Nothing, Nothing, Nothing, Nothing, Nothing, 2, 2, True, g_LoadAsyncTimeout)
+        Else
+            boardDS = daBoard.GetAllAtOnceUserStatusesForGrouping_FlattenContactColumnValues_Async(g_OrganizationSys, view.FilterLocationSys, view.FilterStatusSys, view.FilterGroupSys, view.FilterStatusLocationSys, Nothing, If(view.DisplayGuests, 2, Nothing), g_DefaultView, Nothing, True, g_LoadAsyncTimeout)
+        End If
+        If boardDS IsNot Nothing AndAlso boardDS.Count > 0 Then dsUserStatuses = boardDS(0)
+    End Sub
+
+    Private Sub bwLoadData_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoadData.RunWorkerCompleted
+        Try
+            If e.Error IsNot Nothing Then
+                Log.WriteLine(e.Error)
+                If daBoard.IsConnectionLostException(e.Error) Then
+                    g_ConnectionInteruption = True
+                    MainScreenForm.tmrOfflineCacheCheck.Change(g_CheckConnectionInterval, -1)
+                    MainScreenForm.SetErrorMessage("This function is unavailable while offline.")
+                End If
+            ElseIf g_DefaultView = -1 OrElse view Is Nothing Then
+                AdvMessageBox.Show("You need to have an active view set in the settings.", "Need Active View", 1)
+                Me.CloseStatusBoard()
+                Return
+            ElseIf dsUserStatuses IsNot Nothing AndAlso dsUserStatuses.Tables.Count > 0 Then
+                If dsViewColumns IsNot Nothing AndAlso dsViewColumns.Tables.Count > 0 Then ucStatusBoard.ViewColumnDataSource = dsViewColumns.Tables(0)
+                ucStatusBoard.CustomColumns = customColumns.ToDictionary(Function(p) p.CustomColumnSys, Function(p) p)
+                ucStatusBoard.DataTypeFormats = DataTypeFormatsList.ToDictionary(Function(p) p.DataTypeFormatSys, Function(p) p)
+                ucStatusBoard.UserStatusDataSource = dsUserStatuses.Tables(0)
+                ucStatusBoard.LoadGrid(dsUserStatuses.Tables(0))
+            End If
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+        m_counter = RefreshSeconds
+        tmrRefreshData.Enabled = True
+    End Sub
+
+    Private Sub tmrRefreshData_Tick(sender As Object, e As EventArgs) Handles tmrRefreshData.Tick
+        m_counter -= 1
+        If m_counter <= 0 AndAlso Not bwLoadData.IsBusy Then
+            tmrRefreshData.Enabled = False
+            bwLoadData.RunWorkerAsync()
+        End If
+    End Sub
+
+    Private Sub tmrMarqueeScrolling_Tick(sender As Object, e As EventArgs) Handles tmrMarqueeScrolling.Tick
+        lblMarquee.Left -= 2
+        If lblMarquee.Right < 0 Then lblMarquee.Left = Me.ClientSize.Width
+    End Sub
+
+    Private Sub ucStatusBoard_StatusBoardClick(sender As Object, e As EventArgs) Handles ucStatusBoard.StatusBoardClick
+        Dim grid As DataGridView = TryCast(sender, DataGridView)
+        If grid Is Nothing OrElse grid.CurrentCell Is Nothing Then
+            If LoggedInForm Is Nothing AndAlso EmployeeLoginForm Is Nothing Then Me.CloseStatusBoard()
+            Return
+        End If
+        If Not g_AllowStatusChangesFromTheStatusView Then Return
+        Dim userSys As Integer? = ucStatusBoard.GetUserSys(grid.CurrentCell)
+        Dim userId As String = ucStatusBoard.GetUserID(grid.CurrentCell)
+        Dim userTypeSys As Integer? = ucStatusBoard.GetUserTypeSys(grid.CurrentCell)
+        If userSys.GetValueOrDefault > 0 AndAlso Not String.IsNullOrWhiteSpace(userId) Then
+            If g_blnPINRequiredWithStatusViewUpdate AndAlso userTypeSys.GetValueOrDefault <> 2 Then
+                objApp.LoadForm.EmployeeLogin()
+                objApp.LoadForm.GetActiveEmployeeLoginForm().blnEnterPINMode = False
+                objApp.LoadForm.GetActiveEmployeeLoginForm().blnRequestPINForExternalLogin = True
+                objApp.LoadForm.GetActiveEmployeeLoginForm().txtUserID.Text = userId
+                objApp.LoadForm.GetActiveEmployeeLoginForm().cmdLogin_Click(Me, EventArgs.Empty)
+            ElseIf CheckLogin(Nothing, userSys.Value, Nothing, False, False, False, False) Then
+                If objApp.CurrentUser.Guest AndAlso Not g_GuestUseUserLogin Then
+                    objApp.LoadForm.GuestConfirmation(ShouldDoSignIn())
+                Else
+                    If frmLocked.lngSessionSys <= 0 Then objApp.DataAccess.SetLogginSession()
+                    objApp.LoadForm.LoggedIn()
+                End If
+                CloseStatusBoard(False)
+            End If
+            Log.WriteLine("END frmStatusBoard_Click")
+        End If
+    End Sub
+
+    Private Sub ucStatusBoard_StatusBoardKeyUp(sender As Object, e As KeyEventArgs) Handles ucStatusBoard.StatusBoardKeyUp
+        If e.KeyCode = Keys.Escape Then CloseStatusBoard()
+    End Sub
+
+    Public Delegate Sub CloseStatusBoardDelegate(blnGoBack As Boolean)
+    Public Sub CloseStatusBoard(Optional blnGoBack As Boolean = True)
+        If Me.InvokeRequired Then
+            BeginInvoke(New CloseStatusBoardDelegate(AddressOf CloseStatusBoard), blnGoBack)
+        Else
+            Log.WriteLine("BEGIN CloseStatusBoard")
+            tmrRefreshData.Enabled = False
+            tmrMarqueeScrolling.Enabled = False
+            If blnGoBack Then
+                ShowDefaultMainScreen(True)
+            End If
+            Me.closeStatusBoardTimer = New System.Threading.Timer(New System.Threading.TimerCallback(AddressOf CloseStatusBoardTask))
+            Me.closeStatusBoardTimer.Change(50, System.Threading.Timeout.Infinite)
+            Log.WriteLine("END CloseStatusBoard")
+        End If
+    End Sub
+
+    Public Delegate Sub CloseStatusBoardTaskDelegate(StateObj As Object)
+    Private Sub CloseStatusBoardTask(StateObj As Object)
+        If Me.InvokeRequired Then
+            BeginInvoke(New CloseStatusBoardTaskDelegate(AddressOf CloseStatusBoardTask), StateObj)
+        Else
+            Me.Close()
+            If StatusBoardForm Is Me Then
+                StatusBoardForm.Dispose()
+                StatusBoardForm = Nothing
+            End If
+        End If
+    End Sub
+
+End Class

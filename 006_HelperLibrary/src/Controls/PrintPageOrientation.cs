@@ -1,0 +1,11 @@
+namespace HelperLibrary
+{
+    /// <summary>
+    /// Page orientation of a printed list.
+    /// </summary>
+    public enum PrintPageOrientation
+    {
+        Portrait = 0,
+        Landscape = 1,
+    }
+}

@@ -1,0 +1,107 @@
+// Stands in for the maker's data-access library DAEIOBoard (not in the repository): the small types its callers
+// use beside DABoard (cache results, the image upload bundle) and the one mapper from result columns to properties.
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Globalization;
+using System.Linq;
+using System.Reflection;
+using DAEIOBoard.BasicData;
+
+namespace DAEIOBoard
+{
+    public class CacheOperationResult
+    {
+        public bool Success { get; set; }
+        public Exception Error { get; set; }
+        public List<string> Lines { get; set; } = new List<string>();
+        public DataSet Data { get; set; }
+    }
+
+    /// <summary>Maps result rows onto objects: each column fills the public settable property of the same name.</summary>
+    public static class DataMapper
+    {
+        public static List<T> ToList<T>(DataSet ds) where T : new()
+        {
+            if (ds == null || ds.Tables.Count == 0) return new List<T>();
+            return ToList<T>(ds.Tables[0]);
+        }
+
+        public static List<T> ToList<T>(DataTable table) where T : new()
+        {
+            var list = new List<T>();
+            if (table == null) return list;
+            var props = typeof(T).GetProperties(BindingFlags.Public | BindingFlags.Instance)
+                .Where(p => p.CanWrite && p.GetIndexParameters().Length == 0)
+                .ToDictionary(p => p.Name, StringComparer.OrdinalIgnoreCase);
+            foreach (DataRow row in table.Rows)
+            {
+                var item = new T();
+                foreach (DataColumn col in table.Columns)
+                {
+                    if (!props.TryGetValue(col.ColumnName, out var p)) continue;
+                    object v = row[col];
+                    p.SetValue(item, ConvertTo(v, p.PropertyType));
+                }
+                list.Add(item);
+            }
+            return list;
+        }
+
+        public static T ConvertTo<T>(object value, T defaultValue)
+        {
+            if (value == null || value is DBNull) return defaultValue;
+            try { return (T)ConvertTo(value, typeof(T)); }
+            catch (FormatException) { return defaultValue; }
+            catch (InvalidCastException) { return defaultValue; }
+        }
+
+        public static object ConvertTo(object value, Type type)
+        {
+            var target = Nullable.GetUnderlyingType(type) ?? type;
+            if (value == null || value is DBNull)
+                return type.IsValueType && Nullable.GetUnderlyingType(type) == null ? Activator.CreateInstance(type) : null;
+            if (target.IsInstanceOfType(value)) return value;
+            if (target.IsEnum)
+                return Enum.ToObject(target, value is string es ? (int.TryParse(es, out var ei) ? ei : (int)Enum.Parse(target, es, true)) : Convert.ToInt32(value));
+            if (target == typeof(bool) && value is string bs)
+                return bs == "1" || bs.Equals("true", StringComparison.OrdinalIgnoreCase);
+            if (target == typeof(DateTime) && value is string ds)
+                return DateTime.Parse(ds, CultureInfo.InvariantCulture, DateTimeStyles.RoundtripKind);
+            if (target == typeof(TimeSpan)) return TimeSpan.Parse(Convert.ToString(value, CultureInfo.InvariantCulture));
+            if (target == typeof(string)) return Convert.ToString(value, CultureInfo.InvariantCulture);
+            if (target == typeof(byte[]) && value is string b64) return Convert.FromBase64String(b64);
+            if (!(value is IConvertible)) return type.IsValueType ? Activator.CreateInstance(type) : null;
+            return Convert.ChangeType(value, target, CultureInfo.InvariantCulture);
+        }
+    }
+}
+
+namespace DAEIOBoard.BasicData
+{
+    public class UploadImageData
+    {
+        public UploadImageData(Dictionary<int, BDImage> previousImageList, Dictionary<int, BDImage> preparedImageList, EventArgs eventArgs, int contactSys, int userSys, int? guestLogSys)
+        {
+            PreviousImageList = previousImageList;
+            PreparedImageList = preparedImageList;
+            EventArgs = eventArgs;
+            ContactSys = contactSys;
+            UserSys = userSys;
+            GuestLogSys = guestLogSys;
+        }
+
+        public Dictionary<int, BDImage> PreviousImageList { get; set; }
+        public Dictionary<int, BDImage> PreparedImageList { get; set; }
+        public EventArgs EventArgs { get; set; }
+        public int ContactSys { get; set; }
+        public int UserSys { get; set; }
+        public int? GuestLogSys { get; set; }
+
+        public override string ToString()
+        {
+            return string.Format("ContactSys={0}, UserSys={1}, GuestLogSys={2}, Previous={3}, Prepared={4}", ContactSys, UserSys, GuestLogSys,
+                PreviousImageList?.Count ?? 0, PreparedImageList?.Count ?? 0);
+        }
+    }
+}
