@@ -16,21 +16,22 @@ if ! dotnet build ElreVex.sln -c Release -nologo -v q; then
 fi
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 results=$(mktemp -d)
-for proj in $(dotnet sln ElreVex.sln list | grep -E '/tests/.*\.(cs|vb)proj$' | tr '\\' '/'); do
+tests=$(dotnet sln ElreVex.sln list | grep -E '/tests/.*\.(cs|vb)proj$' | tr '\\' '/')
+# One X server for all test assemblies.
+xvfb-run -a -s "-screen 0 1280x1024x24" bash -c '
+runner=$1; results=$2; shift 2
+for proj in "$@"; do
   name=$(basename "${proj%.*}")
-  asm="$(dirname "$proj")/bin/Release/net48/$name.dll"
-  xvfb-run -a mono "$runner" "$asm" -noshadow -nologo -xml "$results/$name.xml"
-done
-python3 - "$results" <<'PY'
+  mono "$runner" "$(dirname "$proj")/bin/Release/net48/$name.dll" -noshadow -nologo -xml "$results/$name.xml"
+done' run "$runner" "$results" $tests
+# A test assembly that wrote no results counts as one failure.
+missing=$(( $(echo $tests | wc -w) - $(ls "$results"/*.xml 2>/dev/null | wc -l) ))
+python3 - "$results" "$missing" <<'PY'
 import glob, sys, xml.etree.ElementTree as ET
-p = f = 0
+p, f = 0, int(sys.argv[2])
 for x in glob.glob(sys.argv[1] + "/*.xml"):
     for a in ET.parse(x).getroot().iter("assembly"):
         p += int(a.get("passed", 0)); f += int(a.get("failed", 0)) + int(a.get("errors", 0))
 print(f"{p} passed, {f} failed")
 sys.exit(1 if f else 0)
 PY
-status=$?
-n=$(dotnet sln ElreVex.sln list | grep -cE '/tests/.*\.(cs|vb)proj$')
-[ "$(ls "$results"/*.xml 2>/dev/null | wc -l)" -eq "$n" ] || { echo "a test assembly did not run"; exit 1; }
-exit $status

@@ -97,6 +97,11 @@ Public Class EBApplicationSecurity
     End Try
   End Sub
 
+  ' The key string carries no add-ons, so no add-on is licensed by it.
+  Public Function IsAddonLicensed(ByVal addon As EBLP.EBApplicationAddons, ByVal serverTime As DateTime) As Boolean
+    Return False
+  End Function
+
   Public Function SepChr() As String
     Return Separator.ToString
   End Function

@@ -199,11 +199,11 @@ Partial Public Class GlobalMessages
         Dim retImage As Image = Nothing
         If msg = Backgrounds.LeftBottomLogo Then
             If searchUserLogos = True Then
-                retImage = Globals.SearchImages(msg:="LeftLogo")
+                retImage = Globals.SearchImages(logoName:="LeftLogo")
             End If
         ElseIf msg = Backgrounds.RightBottomLogo Then
             If searchUserLogos = True Then
-                retImage = Globals.SearchImages(msg:="RightLogo")
+                retImage = Globals.SearchImages(logoName:="RightLogo")
             End If
         ElseIf msg = Backgrounds.GuestWelcome Then
             ' Each My.Resources image access builds a new bitmap, so disposing the result doesn't
@@ -346,7 +346,7 @@ Partial Public Class GlobalMessages
         If baseImage Is Nothing Then
             Return Nothing
         Else
-            Dim size As Size = Globals.CalculateSize(sSize:=baseImage.Size, resizeMode:=resizeMode, newWidth:=newWidth, newHeight:=newHeight)
+            Dim size As Size = Globals.CalculateSize(currentSize:=baseImage.Size, resizeMode:=resizeMode, newWidth:=newWidth, newHeight:=newHeight)
             Return GenerateImageWithOpacity(baseImage:=baseImage, opacity:=opacity, width:=size.Width, height:=size.Height)
         End If
     End Function

@@ -791,7 +791,7 @@ Friend NotInheritable Class Globals
             Dim selectedIndex As Long = 0
 
             If addEmptyItem Then
-                Dim userIntegration As New UserIntegration With {
+                Dim userIntegration As New RelayFormApp.UserIntegration With {
                         .IntegrationID = "",
                         .IntegrationName = "[No Access Integration Selected]"
                     }
@@ -804,7 +804,7 @@ Friend NotInheritable Class Globals
 
                     For Each dr As DataRow In dsIntegrations.Tables(0).Rows
                         ' Row values are assigned through implicit conversion from Object.
-                        Dim userIntegration As New UserIntegration With {
+                        Dim userIntegration As New RelayFormApp.UserIntegration With {
                                 .IntegrationID = dr("IntegrationID"),
                                 .IntegrationName = dr("IntegrationName")
                             }

@@ -577,7 +577,7 @@ Public Class LoadForm
         End If
 
         'Reset List to Guest Login Questions mapped col named sys ( CustomColumn.MappedColumnName )
-        Me.ResetAnsweringQuestionsList()
+        ResetAnsweringQuestionsList()
 
         ' -1 makes the first setNextQuestionIndex move to 0 without reading any decision.
         g_GuestCurrentQuestionIndex = -1
@@ -622,7 +622,7 @@ Public Class LoadForm
         g_BDGuestLoginQuestions = g_BDStaffLoginQuestionsCache
 
         'Reset List to Guest Login Questions mapped col named sys ( CustomColumn.MappedColumnName )
-        Me.ResetAnsweringQuestionsList()
+        ResetAnsweringQuestionsList()
 
         g_GuestCurrentQuestionIndex = -1
 
@@ -775,7 +775,7 @@ Public Class LoadForm
                 ' A row with no confirmation time (no earlier answer) leaves blnSkip False, so a
                 ' question that does not auto-populate is cleared below.
                 If q.SkipAnswered AndAlso Not IsDBNull(answerRow("DateTimeVisitorConfirmed")) Then
-                    blnSkip = SkipQuestionUntil(CDate(answerRow("DateTimeVisitorConfirmed")), q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration())
+                    blnSkip = SkipQuestionUntil(CDate(answerRow("DateTimeVisitorConfirmed")), q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration)
                 End If
 
                 'Answers that are not auto populated and have expired are cleared so the question is asked again
@@ -1345,7 +1345,7 @@ Public Class LoadForm
                             ' inside the question's skip window. Each branch below also checks
                             ' that an answer exists before skipping.
                             If GuestAnswerRow IsNot Nothing AndAlso Not IsDBNull(GuestAnswerRow("DateTimeVisitorConfirmed")) Then
-                                skipBack = SkipQuestionUntil(CDate(GuestAnswerRow("DateTimeVisitorConfirmed")), q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration())
+                                skipBack = SkipQuestionUntil(CDate(GuestAnswerRow("DateTimeVisitorConfirmed")), q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration)
                             ElseIf GuestAnswerRow IsNot Nothing Then
                                 'needs to be created/shown at least once, make sure it is
                                 Dim timeTemp As DateTime = DateTime.MinValue
@@ -1353,7 +1353,7 @@ Public Class LoadForm
                                 ' Date.MinValue. Any positive window has then expired, so the
                                 ' question is shown. With no window set, SkipQuestionUntil still
                                 ' returns True.
-                                skipBack = SkipQuestionUntil(timeTemp, q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration())
+                                skipBack = SkipQuestionUntil(timeTemp, q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration)
                             End If
 
                             Select Case q.CustomColumn.SettingValueType
@@ -1798,7 +1798,7 @@ Public Class LoadForm
                                                 (q.SkipAnswered AndAlso
                                                    Not String.IsNullOrWhiteSpace(o.CurrentUser.GuestCompany) AndAlso
                                                    o.CurrentUser.DateUpdated IsNot Nothing AndAlso
-                                                   SkipQuestionUntil(o.CurrentUser.DateUpdated.Value, q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration())) Then
+                                                   SkipQuestionUntil(o.CurrentUser.DateUpdated.Value, q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration)) Then
                                                 GuestNextButton()
                                             Else
                                                 o.LoadForm.GuestCompany(q)
@@ -1835,7 +1835,7 @@ Public Class LoadForm
                                                         ((o.CurrentUser.GuestToSeeContactSys <> 0) OrElse (o.CurrentUser.GuestToSeeGroupSys <> 0)) _
                                                             AndAlso (o.CurrentUser.DateUpdated IsNot Nothing) Then
 
-                                                        If SkipQuestionUntil(o.CurrentUser.DateUpdated.Value, q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration()) Then
+                                                        If SkipQuestionUntil(o.CurrentUser.DateUpdated.Value, q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration) Then
                                                             GuestNextButton()
                                                         Else
                                                             SetGuestHereToSeeProfile(q.DisplayQuestion, iGuestHereToSeeProfile)
@@ -1889,7 +1889,7 @@ Public Class LoadForm
                                                 (q.SkipAnswered AndAlso _
                                                     Not String.IsNullOrWhiteSpace(o.CurrentUser.StatusLocation) AndAlso
                                                     o.CurrentUser.DateUpdated IsNot Nothing AndAlso
-                                                    SkipQuestionUntil(o.CurrentUser.DateUpdated.Value, q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration())) Then
+                                                    SkipQuestionUntil(o.CurrentUser.DateUpdated.Value, q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration)) Then
                                                 GuestNextButton()
                                             Else
                                                 If q.CustomColumn.ShowOptionAsButton Then
@@ -1911,7 +1911,7 @@ Public Class LoadForm
                                                   (q.SkipAnswered AndAlso
                                                    o.CurrentUser.DateUpdated IsNot Nothing AndAlso
                                                    o.CurrentUser.GuestDOB <> CDate(q.DefaultValue)) AndAlso
-                                                   SkipQuestionUntil(o.CurrentUser.DateUpdated.Value, q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration())) Then
+                                                   SkipQuestionUntil(o.CurrentUser.DateUpdated.Value, q.HoursToSkip, q.DaysToSkip, q.ShowToFirstPreReg, o.CurrentUser.IsPreRegistration)) Then
                                                 GuestNextButton()
                                             Else
                                                 o.LoadForm.GuestQuestionDateTime(q, BasicData.SettingGroupTypes.DemographicsWithTab)

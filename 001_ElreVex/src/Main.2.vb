@@ -67,7 +67,7 @@ Partial Module Main
     ''' <summary>
     ''' This is the version of the assembly that declares Location.
     ''' </summary>
-    Dim currVer As Version = GetType(Location).Assembly.GetName.Version
+    Public currVer As Version = GetType(Location).Assembly.GetName.Version
     Public ErrUnhandledException As String = "Sorry for the inconvenience. Please contact your administrator about this problem."
     Public ErrUnhandledExceptionTerminating As String = "Sorry for the inconvenience. Save your work because the application is closing." & vbNewLine &
                                                         "Please contact your administrator about this problem."

@@ -770,7 +770,7 @@ Partial Module Main
         If primaryOrgSysIdx >= 0 Then primaryOrgSysVal = loginCheckData.Tables(0).Rows(0)(primaryOrgSysIdx)
 
         If licenseKey Is Nothing OrElse TypeOf licenseKey Is DBNull OrElse licenseKey = "" Then
-          Throw New HelperLibrary.ExpiredException(String.Format("Your current version is expired{0}." & vbCrLf & "Go to this link to upgrade your version https://vendor.example/Releases", ", Invalid LicenseKey"))
+          Throw New ExpiredException(String.Format("Your current version is expired{0}." & vbCrLf & "Go to this link to upgrade your version https://vendor.example/Releases", ", Invalid LicenseKey"))
         End If
 
         Return Main.ValidateKeyEx(Convert.ToString(licenseKey), orgSysVal, primaryOrgSysVal)
@@ -793,10 +793,10 @@ Partial Module Main
       Try
         acctExp = HelperFunctions.DateOffset(Convert.ToDateTime(appSec.ExpirationDate, formatInfo), False).Date
       Catch ex As Exception
-        Throw New HelperLibrary.ExpiredException(String.Format("Your current version is expired{0}." & vbCrLf & "Go to this link to upgrade your version https://vendor.example/Releases", ", Invalid ExpirationDate"), ex)
+        Throw New ExpiredException(String.Format("Your current version is expired{0}." & vbCrLf & "Go to this link to upgrade your version https://vendor.example/Releases", ", Invalid ExpirationDate"), ex)
       End Try
       If (acctExp.CompareTo(DateTime.Now.Date) < 0) Then
-        Throw New HelperLibrary.ExpiredException(String.Format("Your current version is expired{0}." & vbCrLf & "Go to this link to upgrade your version https://vendor.example/Releases", ", ExpirationDate= " & acctExp.ToString))
+        Throw New ExpiredException(String.Format("Your current version is expired{0}." & vbCrLf & "Go to this link to upgrade your version https://vendor.example/Releases", ", ExpirationDate= " & acctExp.ToString))
 
       End If
     End If

@@ -99,6 +99,11 @@ Partial Module Main
 
 
     Public g_ShowLocationSelection As Integer
+    Public Enum SelectionViewAction
+        LoadPreviousStatusLocation = -3
+        LoadOrganizationLocation = -2
+    End Enum
+    Public g_dtmReturningDate As Date?
 
     'Force User to input a location when performing a regular status update
     Public g_PromptLocationForStatusUpdate As Boolean

@@ -25,8 +25,8 @@ Partial Module Main
                 g_GuestHereToSeeList = Nothing
             End If
 
-            If da.exFromLoadSQL IsNot Nothing Then
-                AdvMessageBox.Show(da.exFromLoadSQL)
+            If o.DataAccess.exFromLoadSQL IsNot Nothing Then
+                AdvMessageBox.Show(o.DataAccess.exFromLoadSQL)
             End If
         End If
     End Sub
@@ -69,8 +69,8 @@ Partial Module Main
                 If g_DeviceInfoSys > 0 Then
                     ' The converted filter type is also passed as the device filter type, so only
                     ' filters of that type are copied into the profile.
-                    Dim strSQL = $"EXEC dbo.eb_GetDeviceFilters @DeviceInfoSys = {da.DBInNum(g_DeviceInfoSys, False)}, @DeviceFilterTypeSys = {da.DBInNum(intFilterType, False)} "
-                    Dim ds = da.LoadSQLFromWeb(strSQL)
+                    Dim strSQL = $"EXEC dbo.eb_GetDeviceFilters @DeviceInfoSys = {o.DataAccess.DBInNum(g_DeviceInfoSys, False)}, @DeviceFilterTypeSys = {o.DataAccess.DBInNum(intFilterType, False)} "
+                    Dim ds = o.DataAccess.LoadSQLFromWeb(strSQL)
 
                     If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 AndAlso ds.Tables(0).Columns.Contains("EntitySys") Then
                         ' A null EntitySys makes CInt throw. The catch below logs it, and no

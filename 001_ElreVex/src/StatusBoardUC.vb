@@ -669,7 +669,7 @@ Public Class StatusBoardUC
                         ' Only the newly added columns get a style, each sized from the new total,
                         ' e.g. growing to 4 groups adds styles of 25%. Styles that already existed
                         ' keep their older percentage.
-                        tableLayoutPanelMain.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, CSng(100 / (tableLayoutPanelMain.ColumnCount))))
+                        tableLayoutPanelMain.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(SizeType.Percent, CSng(100 / (tableLayoutPanelMain.ColumnCount))))
                     Next
                 Else
                     ' In GroupRow mode only the column at m_groupIndex is shown, at 100% width;
@@ -677,9 +677,9 @@ Public Class StatusBoardUC
                     For i As Integer = 0 To (distinctValues.Rows.Count - currentGridCount - 1)
                         ''Hide other grids
                         If m_groupIndex = i Then
-                            tableLayoutPanelMain.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
+                            tableLayoutPanelMain.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(SizeType.Percent, 100))
                         Else
-                            tableLayoutPanelMain.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 0))
+                            tableLayoutPanelMain.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(SizeType.Absolute, 0))
                         End If
 
                     Next

@@ -47,11 +47,11 @@ Partial Public Class frmAddEditView
             ' Hex is given the decimal text of each channel and returns it as hex. A single digit
             ' gets a leading "0" so each channel takes two characters. For example, R=10, G=128,
             ' B=255 gives "0A" & "80" & "FF" = "0A80FF".
-            red = Hex(panelColor.BackColor.R.ToString)
+            red = Conversion.Hex(panelColor.BackColor.R.ToString)
             If red.Length = 1 Then red = 0 & red
-            green = Hex(panelColor.BackColor.G.ToString)
+            green = Conversion.Hex(panelColor.BackColor.G.ToString)
             If green.Length = 1 Then green = 0 & green
-            blue = Hex(panelColor.BackColor.B.ToString)
+            blue = Conversion.Hex(panelColor.BackColor.B.ToString)
             If blue.Length = 1 Then blue = 0 & blue
             backColor &= red
             backColor &= green

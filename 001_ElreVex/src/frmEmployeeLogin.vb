@@ -73,12 +73,12 @@ Public Class frmEmployeeLogin
 
                 strUserID = Trim(txtUserID.Text)
 
-                If g_blnValidateUserLoginAgainstUserPINOnly Then
-                    ' The typed value is the PIN alone.
-                    bLogin = CheckLogin("", 0, strUserID, False, True, True)
-                ElseIf g_blnPINRequiredWithUserID OrElse blnRequestPINForExternalLogin Then
+                If g_blnPINRequiredWithUserID OrElse blnRequestPINForExternalLogin Then
                     SetPINMode()
                     Exit Sub
+                ElseIf g_blnValidateUserLoginAgainstUserPINOnly Then
+                    ' The typed value is the PIN alone.
+                    bLogin = CheckLogin("", 0, strUserID, False, True, True)
                 Else
                     bLogin = CheckLogin(strUserID, 0, "", False, False, False)
                 End If
@@ -88,7 +88,7 @@ Public Class frmEmployeeLogin
                     Exit Sub
                 End If
 
-                bLogin = CheckLogin(strUserID, 0, txtUserID.Text, False, True, False)
+                bLogin = CheckLogin(strUserID, 0, txtUserID.Text, blnRequestPINForExternalLogin, True, False)
             End If
         Catch ex As Exception
             Log.WriteLine(ex)

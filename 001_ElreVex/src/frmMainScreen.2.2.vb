@@ -93,7 +93,7 @@ Partial Public Class frmMainScreen
         Try
             ' Opening waits until a user is logged in or a guest has signed in, checking every 100
             ' ms.
-            While Not userData.CurrentUser.LoggedIn AndAlso Not userData.CurrentUser.GuestSignedIn
+            While Not o.CurrentUser.LoggedIn AndAlso Not o.CurrentUser.GuestSignedIn
                 'Pause the open door
                 Thread.Sleep(100)
             End While

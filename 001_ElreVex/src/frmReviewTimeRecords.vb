@@ -1,5 +1,4 @@
 Imports DAEIOBoard
-Imports HelperLibrary.AdvDateTimePicker
 
 Public Class frmReviewTimeRecords
 
@@ -270,7 +269,7 @@ Public Class frmReviewTimeRecords
         dt.Rows.Item(intDataGridRowCount).Item("Day") = datCurrentDate.DayOfWeek.ToString
         ' The click handler parses this text back with the same ShortDateFormat. Display and parse
         ' must use one pattern.
-        dt.Rows.Item(intDataGridRowCount).Item("Date") = Strings.Format(datCurrentDate, ShortDateFormat)
+        dt.Rows.Item(intDataGridRowCount).Item("Date") = Format(datCurrentDate, ShortDateFormat)
         If intDBIndex < dsTimeRecord.Tables(0).Rows.Count Then
           datDateTime = CDate(dsTimeRecord.Tables(0).Rows(intDBIndex).Item("TimeStamp"))
         End If

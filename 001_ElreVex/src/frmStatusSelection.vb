@@ -23,7 +23,7 @@ Public Class frmStatusSelection
             GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.Back, cmdBack, True)
             GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.Next_, cmdNext, True)
             GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.CounterLabel, lblCounter, False)
-            GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.StatusLabels, lblStatus, True)
+            GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.StatusLabels, lblStatus, False)
         Catch ex As Exception
             Log.WriteLine(ex)
         End Try

@@ -9,11 +9,12 @@ namespace HelperLibrary
     {
         /// <summary>
         /// One new T for each row of the first table; each column fills the public property or field
-        /// of T with the same name (letter case ignored). Columns without a member are skipped,
+        /// of T with the same name (letter case ignored unless ignoreCase is false). Columns without
+        /// a member are skipped,
         /// DBNull leaves the member at its default, and values are converted to the member's type.
         /// A null data set or one without tables gives an empty list.
         /// </summary>
-        public static List<T> ToList<T>(this DataSet ds) where T : new()
+        public static List<T> ToList<T>(this DataSet ds, bool ignoreCase = true) where T : new()
         {
             List<T> list = new List<T>();
             if (ds == null || ds.Tables.Count == 0)
@@ -21,7 +22,7 @@ namespace HelperLibrary
 
             DataTable table = ds.Tables[0];
             Type type = typeof(T);
-            BindingFlags flags = BindingFlags.Public | BindingFlags.Instance | BindingFlags.IgnoreCase;
+            BindingFlags flags = BindingFlags.Public | BindingFlags.Instance | (ignoreCase ? BindingFlags.IgnoreCase : BindingFlags.Default);
 
             foreach (DataRow row in table.Rows)
             {

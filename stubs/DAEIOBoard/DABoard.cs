@@ -83,8 +83,9 @@ namespace DAEIOBoard
         public DataSet LoginCheck(string userName, string password, int? organizationSys = null)
             => Srv.Call("LoginCheck", "@UserName", userName, "@Password", password, "@OrganizationSys", organizationSys);
 
-        public DataSet LoginIDCheck(string userID, string password, int? loginType, int organizationSys, int? userSys = null, bool? checkOnly = null)
-            => Srv.Call("eb_LoginIDCheck", "@UserID", userID, "@Password", password, "@LoginType", loginType, "@OrganizationSys", organizationSys, "@UserSys", userSys);
+        public DataSet LoginIDCheck(string userID, string userPIN, int? ignorePIN, int organizationSys, int? userSys = null, bool? isBiometricID = null)
+            => Srv.Call("eb_LoginIDCheck", "@UserID", userID, "@UserPIN", userPIN, "@IgnorePIN", ignorePIN, "@OrganizationSys", organizationSys, "@UserSys", userSys,
+                "@IsBiometricID", isBiometricID == true ? 1 : 0, "@LoadContactInfo", 1);
 
         public DataSet VersionCheck(int productSys, int? versionSys = null) => Srv.Call("VersionCheck", "@ProductSys", productSys);
 
@@ -136,7 +137,15 @@ namespace DAEIOBoard
         {
             var ds = Srv.Call("GetCustomColumnsEx", "@OrganizationSys", organizationSys, "@CustomColumnSys", customColumnSys, "@ColumnName", columnName, "@CurrentValue", currentValue,
                 "@ColumnCategorySys", categories == null || categories.Length == 0 ? null : string.Join(",", categories.Select(c => (int)c)));
-            return DataMapper.ToList<BDCustomColumns>(ds);
+            var columns = DataMapper.ToList<BDCustomColumns>(ds);
+            if (ds.Tables.Count > 1)
+            {
+                var properties = DataMapper.ToList<BDCustomColumnExtendedProperty>(ds.Tables[1]);
+                foreach (var c in columns) c.ExtendedProperties = properties.Where(p => p.CustomColumnSys == c.CustomColumnSys).ToList();
+            }
+            if (includeOptions == true)
+                foreach (var c in columns) c.CustomColumnOptions = DataMapper.ToList<BDCustomColumnOptions>(GetCustomColumnOptions(null, new[] { c.CustomColumnSys }, null, true));
+            return columns;
         }
 
         public DataSet GetCustomColumnOptions(int? customColumnOptionSys, int[] customColumnSys, int? localeSys, bool? currentValue)

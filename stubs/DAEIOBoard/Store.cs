@@ -6,6 +6,7 @@ using System.Collections.Generic;
 using System.Configuration;
 using System.Data;
 using System.IO;
+using System.Linq;
 using Mono.Data.Sqlite;
 
 namespace DAEIOBoard
@@ -154,6 +155,29 @@ namespace DAEIOBoard
                     values[i] = v ?? DBNull.Value;
                 }
                 t.Rows.Add(values);
+            }
+            return DatesOfExpressions(t);
+        }
+
+        private static readonly System.Text.RegularExpressions.Regex IsoDate =
+            new System.Text.RegularExpressions.Regex(@"^\d{4}-\d{2}-\d{2}[ T]\d{2}:\d{2}(:\d{2}(\.\d+)?)?$");
+
+        /// <summary>A computed column (no declared type) that holds only stored dates is read back as dates, as the server's would be.</summary>
+        private static DataTable DatesOfExpressions(DataTable t)
+        {
+            foreach (DataColumn col in t.Columns.Cast<DataColumn>().ToList())
+            {
+                if (col.DataType != typeof(string) || t.Rows.Count == 0) continue;
+                var values = t.Rows.Cast<DataRow>().Select(r => r[col]).ToList();
+                if (values.All(v => v is DBNull) || !values.All(v => v is DBNull || IsoDate.IsMatch((string)v))) continue;
+                var dates = new DataColumn(col.ColumnName + "~", typeof(DateTime));
+                t.Columns.Add(dates);
+                foreach (DataRow r in t.Rows)
+                    r[dates] = r[col] is DBNull ? (object)DBNull.Value : DateTime.Parse((string)r[col], System.Globalization.CultureInfo.InvariantCulture);
+                int ordinal = col.Ordinal;
+                t.Columns.Remove(col);
+                dates.ColumnName = col.ColumnName;
+                dates.SetOrdinal(ordinal);
             }
             return t;
         }

@@ -1,4 +1,79 @@
--- Schema of the store behind stubs/DAEIOBoard (SQLite). Applied once to a new data file.
-CREATE TABLE Organizations (OrganizationSys INTEGER PRIMARY KEY, OrganizationName TEXT NOT NULL, LicenseKey TEXT NULL, Healthcare BIT NOT NULL DEFAULT 0);
-CREATE TABLE Anomalies (AnomalySys INTEGER PRIMARY KEY, SQLString TEXT, ErrorMessage TEXT, DateCreated DATETIME);
-INSERT INTO Organizations (OrganizationSys, OrganizationName) VALUES (1, 'Organization');
+-- Schema of the store behind stubs/DAEIOBoard (SQLite), applied once to a new data file.
+-- Column names are those the kiosk reads from the server's results.
+CREATE TABLE Organizations (OrganizationSys INTEGER PRIMARY KEY, OrganizationName TEXT NOT NULL, LicenseKey TEXT NULL, Healthcare BIT NOT NULL DEFAULT 0,
+  Intranet INTEGER NOT NULL DEFAULT 0, InStatusSys INTEGER NULL, OutStatusSys INTEGER NULL);
+CREATE TABLE Statuses (StatusSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, Status TEXT NOT NULL, StatusTypeName TEXT NOT NULL, ColorCode TEXT NULL,
+  DisplayOrder INTEGER NULL, RequireComment BIT NOT NULL DEFAULT 0, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE Locations (OrganizationLocationSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, LocationName TEXT NOT NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE Locales (LocaleSys INTEGER PRIMARY KEY, localeIdentifier TEXT NOT NULL, LocaleName TEXT NULL, RightToLeft BIT NOT NULL DEFAULT 0, Enabled BIT NOT NULL DEFAULT 1);
+CREATE TABLE Users (UserSys INTEGER PRIMARY KEY, ContactSys INTEGER NULL UNIQUE, OrganizationSys INTEGER NOT NULL, UserName TEXT NULL, Password TEXT NULL,
+  UserID TEXT NULL, UserPIN TEXT NULL, FirstName TEXT NULL, LastName TEXT NULL, Email TEXT NULL, CompanyName TEXT NULL, AccountSys INTEGER NULL,
+  UserTypeSys INTEGER NOT NULL DEFAULT 1, Guest BIT NOT NULL DEFAULT 0, NotificationsDisabled BIT NOT NULL DEFAULT 0, BiometricID TEXT NULL,
+  ContactPictureLocation TEXT NULL, ImageSys INTEGER NULL, SignatureSys INTEGER NULL, StatusHistorySys INTEGER NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE StatusHistory (StatusHistorySys INTEGER PRIMARY KEY, ContactSys INTEGER NOT NULL, StatusSys INTEGER NOT NULL, Comment TEXT NULL, ReturningDate DATETIME NULL,
+  ReturningTime TEXT NULL, LocationSys INTEGER NULL, AccountSys INTEGER NULL, UserSys INTEGER NULL, SessionSys INTEGER NULL, NotificationsWatch INTEGER NULL,
+  DateUpdated DATETIME NOT NULL, Modified BIT NOT NULL DEFAULT 0, Paid BIT NOT NULL DEFAULT 0, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE Notes (NoteSys INTEGER PRIMARY KEY, ContactSys INTEGER NOT NULL, EnteredBySys INTEGER NULL, NoteText TEXT NULL, DateEntered DATETIME NOT NULL,
+  DateRead DATETIME NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE Sessions (SessionSys INTEGER PRIMARY KEY, UserSys INTEGER NULL, SessionDetails TEXT NULL, ComputerName TEXT NULL, IPAddress TEXT NULL, DateCreated DATETIME NOT NULL);
+CREATE TABLE DeviceInfo (DeviceInfoSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NULL, BiosID TEXT NULL, LocaleSys INTEGER NULL, DateCreated DATETIME NOT NULL);
+CREATE TABLE StatusButtons (StatusButtonSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, ButtonCaption TEXT NULL, MappingStatusSys INTEGER NULL,
+  UseStatusColor BIT NOT NULL DEFAULT 0, UseUnknownReturningTime BIT NOT NULL DEFAULT 0, DisplayOrder INTEGER NULL);
+CREATE TABLE ReturningButtons (ReturningButtonSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, ButtonCaption TEXT NULL, AmountOfTime INTEGER NULL,
+  UnitOfTime TEXT NULL, AtHour TEXT NULL, IsUnknown BIT NOT NULL DEFAULT 0, IsCustom BIT NOT NULL DEFAULT 0, DisplayOrder INTEGER NULL);
+CREATE TABLE Groups (GroupSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, GroupName TEXT NOT NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE GroupUsers (GroupSys INTEGER NOT NULL, ContactSys INTEGER NOT NULL, PRIMARY KEY (GroupSys, ContactSys));
+CREATE TABLE Accounts (AccountSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, AccountName TEXT NOT NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE ScreeningSettings (ScreeningSettingSys INTEGER PRIMARY KEY, TemperatureMin DECIMAL NULL, TemperatureMax DECIMAL NULL, AlertEmail TEXT NULL,
+  TemperatureServicePort INTEGER NULL, AllowManualTemperatureEntry BIT NULL, FailStatusSysGuest INTEGER NULL, FailStatusSysStaff INTEGER NULL,
+  PassStatusSysGuest INTEGER NULL, PassStatusSysStaff INTEGER NULL, ForwardingAddress TEXT NULL, HideTemperature BIT NULL, ShowCelcius BIT NULL,
+  FailMessageToGuest TEXT NULL, FailMessageToStaff TEXT NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE QuestionProfiles (QuestionProfileSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, ProfileName TEXT NULL, DefaultProfile BIT NOT NULL DEFAULT 0,
+  ScreeningSettingSys INTEGER NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE Versions (VersionSys INTEGER PRIMARY KEY, ProductSys INTEGER NULL, VersionNumber TEXT NULL, HttpURL TEXT NULL);
+CREATE TABLE UserIntegrations (UserIntegrationSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, IntegrationName TEXT NULL, IntegrationID TEXT NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE Anomalies (AnomalySys INTEGER PRIMARY KEY, SQLString TEXT NULL, ErrorMessage TEXT NULL, DateCreated DATETIME NOT NULL);
+
+-- The least the kiosk needs to start: one organisation (no licence key), its statuses In and Out, one location.
+INSERT INTO Organizations (OrganizationSys, OrganizationName, InStatusSys, OutStatusSys) VALUES (1, 'Organization', 1, 2);
+INSERT INTO Statuses (StatusSys, OrganizationSys, Status, StatusTypeName, DisplayOrder) VALUES (1, 1, 'In', 'In', 1);
+INSERT INTO Statuses (StatusSys, OrganizationSys, Status, StatusTypeName, DisplayOrder) VALUES (2, 1, 'Out', 'Out', 2);
+INSERT INTO Locations (OrganizationLocationSys, OrganizationSys, LocationName) VALUES (1, 1, 'Main');
+
+-- Custom columns (the fields of a contact or visit), their options, values and the guest questions built on them.
+CREATE TABLE DataTypeFormats (DataTypeFormatSys INTEGER PRIMARY KEY, DataTypeFormatName TEXT NULL, StringDataFormat TEXT NULL, SettingValueTypeSys INTEGER NULL);
+CREATE TABLE ExtendedProperties (ExtendedPropertySys INTEGER PRIMARY KEY, ExtendedPropertyName TEXT NULL, DefaultValue TEXT NULL);
+CREATE TABLE CustomColumns (CustomColumnSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, ColumnName TEXT NOT NULL, SettingValueTypeSys INTEGER NOT NULL DEFAULT 1,
+  MappedColumn INTEGER NULL, MappedColumnName TEXT NULL, DataTypeFormatSys INTEGER NULL, ColumnCategorySys INTEGER NULL, ProfileSys INTEGER NULL, FileSys INTEGER NULL,
+  DefaultText TEXT NULL, AutoAccountForTimezone BIT NOT NULL DEFAULT 0, IsVisibleInKioskView BIT NOT NULL DEFAULT 1, ForGuests BIT NOT NULL DEFAULT 1,
+  IsSystem BIT NOT NULL DEFAULT 0, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE CustomColumnOptions (CustomColumnOptionSys INTEGER PRIMARY KEY, CustomColumnSys INTEGER NOT NULL, OrganizationSys INTEGER NULL, OptionName TEXT NULL,
+  Description TEXT NULL, DisplayOrder INTEGER NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE CustomColumnOptionLocalization (CustomColumnOptionSys INTEGER NOT NULL, LocaleSys INTEGER NOT NULL, OptionName TEXT NULL, PRIMARY KEY (CustomColumnOptionSys, LocaleSys));
+CREATE TABLE CustomColumnValues (CustomColumnValueSys INTEGER PRIMARY KEY, ContactSys INTEGER NOT NULL, CustomColumnSys INTEGER NOT NULL, GuestLogSys INTEGER NULL,
+  ColumnValue TEXT NULL, DateUpdated DATETIME NOT NULL);
+CREATE TABLE ExtendedPropertyValues (ExtendedPropertyValueSys INTEGER PRIMARY KEY, QuestionSys INTEGER NULL, CustomColumnSys INTEGER NULL, ExtendedPropertySys INTEGER NOT NULL, Value TEXT NULL);
+CREATE TABLE Questions (QuestionSys INTEGER PRIMARY KEY, CustomColumnSys INTEGER NOT NULL, QuestionProfileSys INTEGER NULL, QuestionText TEXT NULL, OptionsCaption TEXT NULL,
+  DefaultValue TEXT NULL, DisplayQuestion BIT NOT NULL DEFAULT 1, Required BIT NOT NULL DEFAULT 0, DisplayOrder INTEGER NULL, CurrentValue BIT NOT NULL DEFAULT 1,
+  DateCreated DATETIME NULL);
+CREATE TABLE QuestionLocalization (QuestionSys INTEGER NOT NULL, LocaleSys INTEGER NOT NULL, QuestionText TEXT NULL, OptionsCaption TEXT NULL, PRIMARY KEY (QuestionSys, LocaleSys));
+CREATE TABLE QuestionDecisions (QuestionDecisionSys INTEGER PRIMARY KEY, QuestionSys INTEGER NOT NULL, OptionSys INTEGER NULL, NextQuestionSys INTEGER NULL);
+CREATE TABLE QuestionAnswers (QuestionAnswerSys INTEGER PRIMARY KEY, QuestionSys INTEGER NOT NULL, GuestLogSys INTEGER NULL, CustomColumnOptionSys INTEGER NULL,
+  Answer TEXT NULL, AnswerDate DATETIME NULL, DateCreated DATETIME NOT NULL);
+
+-- Label templates, files and pictures.
+CREATE TABLE PrintTemplates (PrintTemplateSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, Name TEXT NOT NULL, TemplateData BLOB NULL);
+CREATE TABLE Files (FileSys INTEGER PRIMARY KEY, OriginalFileName TEXT NULL, FileData BLOB NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE Images (ImageSys INTEGER PRIMARY KEY, ContactSys INTEGER NULL, UserSys INTEGER NULL, FileName TEXT NULL, UploadedFileName TEXT NULL,
+  IsSignature BIT NOT NULL DEFAULT 0, IsDefault BIT NOT NULL DEFAULT 0, CurrentValue BIT NOT NULL DEFAULT 1, DateCreated DATETIME NOT NULL);
+CREATE TABLE Pictures (FileName TEXT NOT NULL, OrganizationSys INTEGER NULL, Data BLOB NULL, PRIMARY KEY (FileName));
+
+-- "Here to see" profiles, devices, biometrics.
+CREATE TABLE GuestHereToSeeProfiles (GuestHereToSeeProfileSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, ProfileName TEXT NULL, DefaultProfile BIT NOT NULL DEFAULT 0,
+  FilterTypeOption INTEGER NULL, DisplayTypeOption INTEGER NULL, DefaultSearch TEXT NULL, CanBringGuests TEXT NULL, ShowAll BIT NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE GuestHereToSeeProfileDetails (GuestHereToSeeProfileSys INTEGER NOT NULL, FilterSys INTEGER NOT NULL);
+CREATE TABLE IOTDevices (IOTDeviceSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NULL, IOTDeviceName TEXT NULL, IpAddress TEXT NULL, Port TEXT NULL, Terminal TEXT NULL,
+  OptCredential TEXT NULL, DeviceTypeId TEXT NULL, IOTRuleSys INTEGER NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE Biometrics (BiometricSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NULL, BiometricID TEXT NULL, ContactSys INTEGER NULL, ContactName TEXT NULL,
+  GuestLogSys INTEGER NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE FingerprintEnrollments (FingerprintEnrollmentSys INTEGER PRIMARY KEY, UserSys INTEGER NOT NULL, OrganizationSys INTEGER NULL, Image BLOB NOT NULL);

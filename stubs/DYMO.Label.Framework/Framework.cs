@@ -1,7 +1,7 @@
 // Stand-in for the DYMO label printer SDK (DYMO.Label.Framework): opens label files and lists the label printers.
 // No printer can be had here: the printers are the names in the appSetting "DYMO.Printers" (separated by ';'),
-// and what they print is kept as PNG files in the folder the appSetting "DYMO.PrintFolder" names
-// (default: DYMO.Printed in the temp folder) and in PrintedLabels.
+// and what they print is kept as PNG files in the folder the appSetting "DYMO.PrintFolder" names (relative to
+// the program's folder; default: DYMO.Printed in the temp folder) and in PrintedLabels.
 using System;
 using System.Collections.Generic;
 using System.Configuration;
@@ -53,7 +53,7 @@ namespace DYMO.Label.Framework
             get
             {
                 string folder = ConfigurationManager.AppSettings["DYMO.PrintFolder"];
-                return string.IsNullOrEmpty(folder) ? Path.Combine(Path.GetTempPath(), "DYMO.Printed") : folder;
+                return string.IsNullOrEmpty(folder) ? Path.Combine(Path.GetTempPath(), "DYMO.Printed") : Path.Combine(AppDomain.CurrentDomain.BaseDirectory, folder);
             }
         }
 

@@ -1,8 +1,8 @@
 // Stand-in for DevExpress.XtraReports.UI (DevExpress XtraReports): a report read from its XML layout (.repx:
 // bands holding XRLabel controls, each with Text or an ExpressionBindings "[Field]" expression, located in
 // hundredths of an inch), filled from its DataSource's first row, rendered as a PNG page. No printer can be had:
-// Print keeps the page as a PNG in the folder the appSetting "DevExpress.PrintFolder" names (default:
-// DevExpress.Printed in the temp folder) and in PrintedPages.
+// Print keeps the page as a PNG in the folder the appSetting "DevExpress.PrintFolder" names (relative to the
+// program's folder; default: DevExpress.Printed in the temp folder) and in PrintedPages.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -72,7 +72,7 @@ namespace DevExpress.XtraReports.UI
         public void Print(string printerName)
         {
             string folder = ConfigurationManager.AppSettings["DevExpress.PrintFolder"];
-            if (string.IsNullOrEmpty(folder)) folder = Path.Combine(Path.GetTempPath(), "DevExpress.Printed");
+            folder = string.IsNullOrEmpty(folder) ? Path.Combine(Path.GetTempPath(), "DevExpress.Printed") : Path.Combine(AppDomain.CurrentDomain.BaseDirectory, folder);
             Directory.CreateDirectory(folder);
             lock (printedPages)
             {

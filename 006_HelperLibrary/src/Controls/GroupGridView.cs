@@ -21,6 +21,17 @@ namespace HelperLibrary.GroupGridView
     }
 
     /// <summary>
+    /// How a status board lays out its groups: one grid with group header rows, one grid per
+    /// group side by side, or one group at a time.
+    /// </summary>
+    public enum GroupingType
+    {
+        Header = 0,
+        GroupColumnRepeat = 1,
+        GroupRow = 2,
+    }
+
+    /// <summary>
     /// A read-only grid of one group of a status board. BindData fills it from a table whose
     /// columns are named like the grid's columns; when GroupIndex names the (hidden) group
     /// column, row 0 is a header row showing the group's value and the data rows follow.

@@ -22,7 +22,8 @@ namespace HelperLibrary.TreeList
     }
 
     /// <summary>
-    /// One cell of a node: the value shown and its colours.
+    /// One cell of a node: the text shown (Caption; a null or DBNull value gives none) and its
+    /// colours.
     /// </summary>
     public class Cell
     {
@@ -31,19 +32,19 @@ namespace HelperLibrary.TreeList
         {
         }
 
-        public Cell(object value)
+        public Cell(object caption)
         {
-            Value = value;
+            Caption = caption == null || caption == DBNull.Value ? null : Convert.ToString(caption);
             CellFormat = new TextFormatting();
         }
 
-        public object Value { get; set; }
+        public string Caption { get; set; }
 
         public TextFormatting CellFormat { get; set; }
 
         public override string ToString()
         {
-            return Value == null || Value == DBNull.Value ? string.Empty : Convert.ToString(Value);
+            return Caption ?? string.Empty;
         }
     }
 
@@ -83,7 +84,8 @@ namespace HelperLibrary.TreeList
 
     /// <summary>
     /// A column header of a <see cref="TreeListView"/>. With AutoSize the columns share the
-    /// view's width in proportion to their AutoSizeRatio, each at least MinWidth wide.
+    /// view's width in proportion to their AutoSizeRatio, each at least MinWidth wide. Columns are
+    /// shown in VisibleIndex order (equal indexes keep their order in Columns); -1 hides one.
     /// </summary>
     public class TreeListColumn
     {
@@ -103,6 +105,8 @@ namespace HelperLibrary.TreeList
         public bool AutoSize { get; set; }
 
         public float AutoSizeRatio { get; set; }
+
+        public int VisibleIndex { get; set; }
 
         internal int ActualWidth { get; set; }
     }

@@ -208,11 +208,25 @@ namespace HelperLibrary.TreeList
             get { return ClientSize.Width - (_scroll.Visible ? _scroll.Width : 0); }
         }
 
+        /// <summary>
+        /// Indexes (into Columns and the nodes' cells) of the shown columns, in display order.
+        /// </summary>
+        private List<int> ShownColumns()
+        {
+            List<int> shown = new List<int>();
+            for (int i = 0; i < Columns.Count; i++)
+                if (Columns[i].VisibleIndex >= 0)
+                    shown.Add(i);
+            shown.Sort((a, b) => Columns[a].VisibleIndex != Columns[b].VisibleIndex
+                ? Columns[a].VisibleIndex.CompareTo(Columns[b].VisibleIndex) : a.CompareTo(b));
+            return shown;
+        }
+
         private void LayoutColumns()
         {
             float ratios = 0f;
             int fixedWidth = 0;
-            foreach (TreeListColumn column in Columns)
+            foreach (TreeListColumn column in ShownColumns().ConvertAll(i => Columns[i]))
             {
                 if (column.AutoSize)
                     ratios += column.AutoSizeRatio;
@@ -220,7 +234,7 @@ namespace HelperLibrary.TreeList
                     fixedWidth += column.Width;
             }
             int free = Math.Max(0, ContentWidth - fixedWidth);
-            foreach (TreeListColumn column in Columns)
+            foreach (TreeListColumn column in ShownColumns().ConvertAll(i => Columns[i]))
             {
                 if (column.AutoSize && ratios > 0f)
                     column.ActualWidth = Math.Max(column.MinWidth, (int)(free * column.AutoSizeRatio / ratios));
@@ -261,9 +275,11 @@ namespace HelperLibrary.TreeList
             // Header
             Rectangle header = new Rectangle(0, 0, width, HeaderHeight);
             g.FillRectangle(SystemBrushes.Control, header);
+            List<int> shown = ShownColumns();
             int x = 0;
-            foreach (TreeListColumn column in Columns)
+            foreach (int columnIndex in shown)
             {
+                TreeListColumn column = Columns[columnIndex];
                 Rectangle r = new Rectangle(x, 0, column.ActualWidth, HeaderHeight);
                 TextRenderer.DrawText(g, column.Caption, Font, r, SystemColors.ControlText,
                     TextFormatFlags.Left | TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis);
@@ -311,10 +327,11 @@ namespace HelperLibrary.TreeList
                 }
 
                 x = 0;
-                for (int c = 0; c < Columns.Count; c++)
+                for (int s = 0; s < shown.Count; s++)
                 {
+                    int c = shown[s];
                     TreeListColumn column = Columns[c];
-                    int left = c == 0 ? Math.Min(contentLeft, x + column.ActualWidth) : x;
+                    int left = s == 0 ? Math.Min(contentLeft, x + column.ActualWidth) : x;
                     Rectangle r = new Rectangle(left, y, x + column.ActualWidth - left, RowHeight);
                     Cell cell = c < node.Cells.Length ? node.Cells[c] : null;
                     if (cell != null && r.Width > 0)

@@ -1,0 +1,204 @@
+Imports HelperLibrary
+Imports DAEIOBoard.BasicData
+
+''' <summary>
+''' The tab pages other forms open the admin screen on, the loaders of the status button,
+''' returning button and visitor question lists, and the handlers of the list tabs, the text boxes'
+''' on-screen keyboard and the Cancel, Exit and Admin PIN buttons.
+''' </summary>
+Partial Public Class frmAdmin
+    Inherits frmBase
+
+    Public Enum AdminTabPages
+        General = 0
+        Options
+        Status
+        VisitorManagement
+        CustomTexts
+        Comms
+        FaceScanner
+        Camera
+        Views
+        StatusButtons
+        ReturningButtons
+        DoorControl
+        ScreenLocking
+        AutoUpdate
+        Logs
+        GuestQuestions
+    End Enum
+
+    Public Enum QuestionProfileMode
+        NORMAL
+        NEW_
+        EDIT
+        CLONE
+    End Enum
+
+    ''' <summary>
+    ''' Shows the page; the visitor questions page lies inside the Visitor Management tab.
+    ''' </summary>
+    Public Sub SelectTabPage(ByVal page As AdminTabPages)
+        Dim pages() As TabPage = {tabGeneral, tabOptions, tabStatus, TabVisitorManagement, TabCustomTexts, tabComms, TabFaceScanner,
+                                  tabCamera, tabViews, tabStatusButtons, tabReturningButtons, tabDoorControl, TabScreenLocking, tabAutoUpdate, tabLogs}
+        If page = AdminTabPages.GuestQuestions Then
+            tabAdmin.SelectedTab = TabVisitorManagement
+            TabControlVisitor.SelectedTab = tabGuestQuestions
+        ElseIf tabAdmin.TabPages.Contains(pages(page)) Then
+            tabAdmin.SelectedTab = pages(page)
+        End If
+        currentTab = page
+    End Sub
+
+    Public Sub LoadGuestQuestionsTab(Optional ByVal questionSys As Integer? = Nothing, Optional ByVal reloadData As Boolean = True)
+        LoadQuestionProfile(questionSys, reloadData)
+    End Sub
+
+    ''' <summary>
+    ''' Fills lstStatusButtons in display order; the row of each button is kept in its Tag, and the
+    ''' button whose StatusButtonSys is given is selected.
+    ''' </summary>
+    Public Sub LoadStatusButtonsTab(ByVal statusButtonSys As Integer?)
+        FillButtonList(lstStatusButtons, "EXEC eb_StatusButtons_GetByOrganizationSys @OrganizationSys = " & o.DataAccess.DBInNum(g_OrganizationSys, False), "StatusButtonSys", "Status", statusButtonSys)
+    End Sub
+
+    Public Sub LoadReturningButtonsTab(ByVal returningButtonSys As Integer?)
+        FillButtonList(lstReturningButtons, "EXEC eb_ReturningButtons_GetByOrganizationSys @OrganizationSys = " & o.DataAccess.DBInNum(g_OrganizationSys, False), "ReturningButtonSys", Nothing, returningButtonSys)
+    End Sub
+
+    Private Sub FillButtonList(ByVal lst As ListView, ByVal sql As String, ByVal keyColumn As String, ByVal secondColumn As String, ByVal selectSys As Integer?)
+        Try
+            If lst.Columns.Count = 0 Then
+                AddColumn(lst, "Caption", If(secondColumn Is Nothing, 100, 60))
+                If secondColumn IsNot Nothing Then AddColumn(lst, "Mapping Status", 40)
+            End If
+            lst.Items.Clear()
+            Dim ds As DataSet = o.DataAccess.LoadSQLFromWeb(sql)
+            If ds Is Nothing OrElse ds.Tables.Count = 0 Then Return
+            For Each row As DataRow In ds.Tables(0).Rows
+                Dim lsti As New ListViewItem(row("ButtonCaption").ToString)
+                If secondColumn IsNot Nothing Then lsti.SubItems.Add(If(ds.Tables(0).Columns.Contains(secondColumn), row(secondColumn).ToString, ""))
+                lsti.Tag = row
+                lst.Items.Add(lsti)
+                If selectSys.HasValue AndAlso row(keyColumn).ToString = selectSys.Value.ToString Then lsti.Selected = True
+            Next
+            If lst.Items.Count > 0 AndAlso lst.SelectedItems.Count = 0 Then lst.Items(0).Selected = True
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    Private Function SelectedSys(ByVal lst As ListView, ByVal keyColumn As String) As Integer
+        If lst.SelectedItems.Count = 0 Then Return -1
+        Return Convert.ToInt32(CType(lst.SelectedItems(0).Tag, DataRow)(keyColumn))
+    End Function
+
+    Private Sub tabAdmin_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tabAdmin.SelectedIndexChanged
+        Try
+            If tabAdmin.SelectedTab Is tabStatusButtons Then
+                LoadStatusButtonsTab(Nothing)
+            ElseIf tabAdmin.SelectedTab Is tabReturningButtons Then
+                LoadReturningButtonsTab(Nothing)
+            ElseIf tabAdmin.SelectedTab Is tabViews Then
+                LoadViewsTabForServerChange()
+            End If
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    Private Sub cmdNewStatusButton_Click(sender As Object, e As EventArgs) Handles cmdNewStatusButton.Click, cmdEditStatusButton.Click
+        Dim buttonSys As Integer = If(sender Is cmdEditStatusButton, SelectedSys(lstStatusButtons, "StatusButtonSys"), -1)
+        If sender Is cmdEditStatusButton AndAlso buttonSys = -1 Then Return
+        DefineStatusButtonForm = New frmDefineStatusesButtons
+        DefineStatusButtonForm.StatutsButtonSys = buttonSys
+        DefineStatusButtonForm.Show()
+        Me.Hide()
+    End Sub
+
+    Private Sub cmdNewReturningButton_Click(sender As Object, e As EventArgs) Handles cmdNewReturningButton.Click, cmdEditReturningButton.Click
+        Dim buttonSys As Integer = If(sender Is cmdEditReturningButton, SelectedSys(lstReturningButtons, "ReturningButtonSys"), -1)
+        If sender Is cmdEditReturningButton AndAlso buttonSys = -1 Then Return
+        DefineReturningButtonForm = New frmDefineReturningButtons
+        DefineReturningButtonForm.ReturningButtonSys = buttonSys
+        DefineReturningButtonForm.Show()
+        Me.Hide()
+    End Sub
+
+    Private Sub cmdNewView_Click(sender As Object, e As EventArgs) Handles cmdNewView.Click, cmdEditView.Click, lstViews.MouseDoubleClick
+        Dim viewSys As Integer = -1
+        If sender IsNot cmdNewView Then
+            If lstViews.SelectedItems.Count = 0 Then Return
+            viewSys = Convert.ToInt32(lstViews.SelectedItems(0).Tag)
+        End If
+        AddEditView = New frmAddEditView
+        AddEditView.ViewId = viewSys
+        AddEditView.Show()
+        Me.Hide()
+    End Sub
+
+    Private Sub btnNewQuestion_Click(sender As Object, e As EventArgs) Handles btnNewQuestion.Click, btnEditQuestion.Click, lstGuestQuestions.MouseDoubleClick
+        If sender IsNot btnNewQuestion AndAlso lstGuestQuestions.SelectedItems.Count = 0 Then Return
+        AddEditGuestQuestion = New frmAddEditGuestQuestion
+        AddEditGuestQuestion.CurrentQuestionProfileSys = g_ActiveQuestionProfile
+        If sender IsNot btnNewQuestion Then AddEditGuestQuestion.CurrentQuestionSys = CType(lstGuestQuestions.SelectedItems(0).Tag, BDQuestion).QuestionSys
+        AddEditGuestQuestion.Show()
+        Me.Hide()
+    End Sub
+
+    Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
+        Try
+            Me.Close()
+            AdminForm = Nothing
+            ShowDefaultMainScreen()
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    Private Sub cmdExitApplication_Click(sender As Object, e As EventArgs) Handles cmdExitApplication.Click
+        ApplicationExit()
+    End Sub
+
+    Private Sub btnAdminPassword_Click(sender As Object, e As EventArgs) Handles btnAdminPassword.Click
+        Using adminPassword As New frmAdminPassword
+            adminPassword.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opens the on-screen keyboard for the clicked text box; only one keyboard is open at a time.
+    ''' </summary>
+    Private Sub txt_MouseClick(sender As Object, e As MouseEventArgs) Handles txtAnonymousVisitorName.MouseClick, txtAutoLogOff.MouseClick,
+            txtComment.MouseClick, txtDoorOpenTime.MouseClick, txtGuestQuestionTimeout.MouseClick, txtGuestSummaryPageLocation.MouseClick,
+            txtPassword.MouseClick, txtProfileName.MouseClick, txtResourceScheduleDays.MouseClick, txtRoomViewRefreshInterval.MouseClick,
+            txtScreenLockingTimeout.MouseClick, txtSearchBackgrounds.MouseClick, txtSearchButtons.MouseClick, txtSearchCustomControls.MouseClick,
+            txtSearchLabels.MouseClick, txtSearchPopups.MouseClick, txtSearchTextBoxes.MouseClick, txtServer.MouseClick, txtUserName.MouseClick,
+            txtValue.MouseClick, txtWatchlistEmail.MouseClick
+        Try
+            If KeyboardForm Is Nothing Then
+                KeyboardForm = New frmKeyBoard()
+                KeyboardForm.ShowKeyboard(CType(sender, TextBox), CType(sender, TextBox).MaxLength, False, False, HelperLibrary.Keyboard.KeyboardControl.KeyboardTypes.Standard, GlobalMessages.Backgrounds.None)
+            End If
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    Private Sub lst_DrawColumnHeader(sender As Object, e As DrawListViewColumnHeaderEventArgs) Handles lstGuestQuestions.DrawColumnHeader,
+            lstReturningButtons.DrawColumnHeader, lstStatusButtons.DrawColumnHeader, lstViews.DrawColumnHeader
+        e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(8, 65, 120)), e.Bounds)
+        e.Graphics.DrawString(e.Header.Text, e.Font, Brushes.White, e.Bounds)
+    End Sub
+
+    Private Sub lst_DrawItem(sender As Object, e As DrawListViewItemEventArgs) Handles lstGuestQuestions.DrawItem,
+            lstReturningButtons.DrawItem, lstStatusButtons.DrawItem, lstViews.DrawItem
+        e.DrawDefault = True
+        If e.ItemIndex Mod 2 = 1 Then
+            e.Item.BackColor = Color.FromArgb(247, 249, 252)
+            e.Item.ForeColor = Color.Black
+            e.Item.UseItemStyleForSubItems = True
+        End If
+    End Sub
+
+End Class
