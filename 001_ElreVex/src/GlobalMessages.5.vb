@@ -613,7 +613,8 @@ Partial Public Class GlobalMessages
         Question4 = 19
         Question5 = 20
         LanguageSelect = 21
-        COUNT = 22
+        FingerPrint = 22
+        COUNT = 23
     End Enum
 
 End Class

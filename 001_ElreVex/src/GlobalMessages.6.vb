@@ -403,8 +403,10 @@ Partial Public Class GlobalMessages
         FaceScannerErrorMessage
         FaceAutoSyncMessage
         FaceLoginError
+        SelectTheUserToEnrollFingerprintFeatureFor
+        SorryYouAreNotRegisteredOnTheSystemWouldYouLikeToEnrollYourFingerprintNow
         ''' <summary>
-        ''' COUNT is 190, the number of label members above it. It holds only while the list stays
+        ''' COUNT is 192, the number of label members above it. It holds only while the list stays
         ''' contiguous from 0.
         ''' </summary>
         COUNT
@@ -499,5 +501,21 @@ Partial Public Class GlobalMessages
         Active
         Error_
         COUNT
+    End Enum
+    ''' <summary>
+    ''' An event's AddFutureStatus: whether the event gives its people a future status.
+    ''' </summary>
+    Public Enum eFutureTrue
+        [False] = 0
+        [True] = 1
+    End Enum
+
+    ''' <summary>
+    ''' An event's AutoReturnStatus: False sets no status when the event ends, True returns its
+    ''' people to their previous status, and a positive value is the StatusSys to return to.
+    ''' </summary>
+    Public Enum eAutoReturnStatus
+        [True] = -1
+        [False] = 0
     End Enum
 End Class

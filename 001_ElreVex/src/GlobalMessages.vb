@@ -419,6 +419,10 @@ Partial Public Class GlobalMessages
                 Return "Beginning Face Enrollment Sync. Do not shut down the kiosk or the scanner."
             Case LabelMessages.FaceLoginError
                 Return "Sorry, Please Scan Your Face Again."
+            Case LabelMessages.SelectTheUserToEnrollFingerprintFeatureFor
+                Return "Select the user to enroll the fingerprint feature for"
+            Case LabelMessages.SorryYouAreNotRegisteredOnTheSystemWouldYouLikeToEnrollYourFingerprintNow
+                Return "Sorry, you are not registered on the system. Would you like to enroll your fingerprint now?"
             ' Fallback for any member not listed above: the enum identifier itself, for example
             ' "FaceLoginError" would read exactly like that.
             Case Else

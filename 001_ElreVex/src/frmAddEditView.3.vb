@@ -371,7 +371,7 @@ Partial Public Class frmAddEditView
                         Dim selectedRows() As DataRow
                         ' DataTable.Select returns an empty array when nothing matches, so Length
                         ' decides the check state.
-                        selectedRows = dsViewFilters.Tables(0).Select("ViewFilterTypeSys='" & Integer.Parse(ViewFilterType.Status) & "' AND EntitySys='" & status.StatusSys & "'")
+                        selectedRows = dsViewFilters.Tables(0).Select("ViewFilterTypeSys='" & Integer.Parse(ViewFilterTypes.Status) & "' AND EntitySys='" & status.StatusSys & "'")
                         item.Checked = (selectedRows IsNot Nothing) AndAlso selectedRows.Length > 0
                     End If
 
@@ -426,7 +426,7 @@ Partial Public Class frmAddEditView
                 'Set checked if record exist on database
                 If Not dsViewFilters Is Nothing Then
                     Dim selectedRows() As DataRow
-                    selectedRows = dsViewFilters.Tables(0).Select("ViewFilterTypeSys='" & Integer.Parse(ViewFilterType.Group) & "' AND EntitySys='" & grp.GroupSys & "'")
+                    selectedRows = dsViewFilters.Tables(0).Select("ViewFilterTypeSys='" & Integer.Parse(ViewFilterTypes.Group) & "' AND EntitySys='" & grp.GroupSys & "'")
                     item.Checked = (selectedRows IsNot Nothing) And (selectedRows.Length > 0)
                 End If
 
@@ -444,7 +444,7 @@ Partial Public Class frmAddEditView
             If Not dsViewFilters Is Nothing Then
                 Dim selectedRows() As DataRow
                 ' A saved group filter with EntitySys 0 marks Ungrouped as selected.
-                selectedRows = dsViewFilters.Tables(0).Select("ViewFilterTypeSys='" & Integer.Parse(ViewFilterType.Group) & "' AND EntitySys=0")
+                selectedRows = dsViewFilters.Tables(0).Select("ViewFilterTypeSys='" & Integer.Parse(ViewFilterTypes.Group) & "' AND EntitySys=0")
                 item.Checked = (selectedRows IsNot Nothing) And (selectedRows.Length > 0)
             End If
 

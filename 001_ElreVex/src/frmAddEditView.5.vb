@@ -146,13 +146,13 @@ Partial Public Class frmAddEditView
                     If lstStatuses.Items.Item(i).Checked Then
                         ' Format argument {0} is Nothing and is never referenced, so the
                         ' placeholders start at {1}.
-                        sbQuery.AppendLine(String.Format("EXEC dbo.eb_InsertUpdateViewFilters @ViewSys= {1}, @ViewFilterTypeSys= {2}, @EntitySys= {3} ", Nothing, Main.o.DataAccess.DBInNum(ViewId, False), Main.o.DataAccess.DBInNum(Integer.Parse(ViewFilterTypeEnum.Status), False), Main.o.DataAccess.DBInNum(Convert.ToInt32(lstStatuses.Items.Item(i).Tag), False)))
+                        sbQuery.AppendLine(String.Format("EXEC dbo.eb_InsertUpdateViewFilters @ViewSys= {1}, @ViewFilterTypeSys= {2}, @EntitySys= {3} ", Nothing, Main.o.DataAccess.DBInNum(ViewId, False), Main.o.DataAccess.DBInNum(Integer.Parse(ViewFilterTypes.Status), False), Main.o.DataAccess.DBInNum(Convert.ToInt32(lstStatuses.Items.Item(i).Tag), False)))
                     End If
                 Next
 
                 For i As Integer = 0 To lstGroups.Items.Count - 1
                     If lstGroups.Items.Item(i).Checked Then
-                        sbQuery.AppendLine(String.Format("EXEC dbo.eb_InsertUpdateViewFilters @ViewSys= {1}, @ViewFilterTypeSys= {2}, @EntitySys= {3}", Nothing, Main.o.DataAccess.DBInNum(ViewId, False), Main.o.DataAccess.DBInNum(Integer.Parse(ViewFilterTypeEnum.Group), False), Main.o.DataAccess.DBInNum(Convert.ToInt32(lstGroups.Items.Item(i).Tag), False)))
+                        sbQuery.AppendLine(String.Format("EXEC dbo.eb_InsertUpdateViewFilters @ViewSys= {1}, @ViewFilterTypeSys= {2}, @EntitySys= {3}", Nothing, Main.o.DataAccess.DBInNum(ViewId, False), Main.o.DataAccess.DBInNum(Integer.Parse(ViewFilterTypes.Group), False), Main.o.DataAccess.DBInNum(Convert.ToInt32(lstGroups.Items.Item(i).Tag), False)))
                     End If
                 Next
 

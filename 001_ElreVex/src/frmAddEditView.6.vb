@@ -12,10 +12,6 @@ Partial Public Class frmAddEditView
         Try
             viewLoader.BringToFront()
             UseWaitCursor = True
-            AddHandler chkAllStatuses.CheckedChanged, AddressOf chkAllStatuses_CheckedChanged
-            AddHandler chkAllGroups.CheckedChanged, AddressOf chkAllGroups_CheckedChanged
-            AddHandler lstStatuses.ItemCheck, AddressOf lstStatuses_ItemCheck
-            AddHandler lstGroups.ItemCheck, AddressOf lstGroups_ItemCheck
             AddHandler lstHTMLBoards.ItemCheck, AddressOf lstHTMLBoards_ItemCheck
             AddHandler btnHTMLDesigner.Click, AddressOf btnHTMLDesigner_Click
             AddHandler btnHTMLResources.Click, AddressOf btnHTMLResources_Click
@@ -23,6 +19,9 @@ Partial Public Class frmAddEditView
             AddHandler txtRepeatColumnSet.MouseClick, AddressOf txtRepeatColumnSet_MouseClick
             AddHandler txtInterval.MouseClick, AddressOf txtInterval_MouseClick
             AddHandler dgvColumns.MouseUp, AddressOf dgvColumns_MouseUp
+            AddHandler dgvColumns.MouseMove, AddressOf dgvColumns_MouseMove
+            AddHandler dgvColumns.ColumnDisplayIndexChanged, Sub() RearrangeCheckBoxes("-1", False)
+            AddHandler dgvColumns.ColumnWidthChanged, Sub() RearrangeCheckBoxes("-1", False)
             AddHandler dgvColumnHeaders.CellClick, AddressOf dgv_CellClick
             AddHandler dgvGroupByHeaders.CellClick, AddressOf dgvGroupByHeaders_CellClick
             AddHandler dgvGroupByHeaders.CellFormatting, AddressOf dgvGroupByHeaders_CellFormatting
@@ -142,53 +141,108 @@ Partial Public Class frmAddEditView
     End Sub
 
     ''' <summary>
-    ''' One hidden grid column, one context menu item and one status-color check box per custom
-    ''' column that the chosen people (users or visitors) have; the header texts go to
-    ''' dgvColumnHeaders, where the Custom column can be edited.
+    ''' One hidden grid column and one context menu item per custom column of the chosen people
+    ''' (users or visitors); cmsItem_Click shows a column, its status-color check box and its
+    ''' header row.
     ''' </summary>
     Private Sub LoadColumnsGridForNewView()
         dgvColumns.Columns.Clear()
         cmsGridHeader.MenuItems.Clear()
         panelUseStatusColor.Controls.Clear()
+        listOfInVisibleCheckBoxes = New HelperLibrary.ArrayList(Of CheckBox)
+        listOfVisibleColumnSys.Clear()
+        Dim guestColumns As New ComboBox
+        globalClass.FillCustomColumnsCombo(guestColumns, "", False, rbDisplayGuests.Checked, customColumnsList, dataTypeFormatList)
+        For Each cc As BDCustomColumns In guestColumns.Items
+            If cc.CustomColumnSys <= 0 Then Continue For
+            Dim column As New DataGridViewTextBoxColumn With {.Name = cc.CustomColumnSys.ToString, .HeaderText = cc.ToString, .Visible = False, .SortMode = DataGridViewColumnSortMode.NotSortable}
+            dgvColumns.Columns.Add(column)
+            Dim item As New MenuItem(cc.ToString, AddressOf cmsItem_Click) With {.Name = column.Name}
+            cmsGridHeader.MenuItems.Add(item)
+        Next
+        guestColumns.Dispose()
+        ReloadColumnHeaders()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the stored columns of the view with their width, order, status color and header.
+    ''' </summary>
+    Private Sub LoadColumnsGridForEditView()
+        If dsViewColumns Is Nothing OrElse dsViewColumns.Tables.Count = 0 Then Return
+        Dim rows As DataRow() = dsViewColumns.Tables(0).Select("", If(dsViewColumns.Tables(0).Columns.Contains("ColumnDisplayOrder"), "ColumnDisplayOrder", ""))
+        For Each row As DataRow In rows
+            Dim name As String = Convert.ToString(row("CustomColumnSys"))
+            If Not dgvColumns.Columns.Contains(name) Then Continue For
+            If row.Table.Columns.Contains("CustomDisplayName") AndAlso Not IsDBNull(row("CustomDisplayName")) Then listOfCustomHeaders(Convert.ToInt32(name)) = Convert.ToString(row("CustomDisplayName"))
+            For Each item As MenuItem In cmsGridHeader.MenuItems
+                If item.Name = name AndAlso Not item.Checked Then cmsItem_Click(item, EventArgs.Empty)
+            Next
+            Dim column As DataGridViewColumn = dgvColumns.Columns(name)
+            If row.Table.Columns.Contains("ColumnWidth") AndAlso Not IsDBNull(row("ColumnWidth")) Then column.Width = Convert.ToInt32(row("ColumnWidth"))
+            If row.Table.Columns.Contains("ColumnDisplayOrder") AndAlso Not IsDBNull(row("ColumnDisplayOrder")) Then column.DisplayIndex = Math.Min(Convert.ToInt32(row("ColumnDisplayOrder")), dgvColumns.Columns.Count - 1)
+            Dim useStatusColor As Integer = panelUseStatusColor.Controls.IndexOfKey(name)
+            If useStatusColor >= 0 AndAlso row.Table.Columns.Contains("UseStatusColor") AndAlso Not IsDBNull(row("UseStatusColor")) Then
+                CType(panelUseStatusColor.Controls(useStatusColor), CheckBox).Checked = Convert.ToBoolean(row("UseStatusColor"))
+            End If
+        Next
+        ReloadColumnHeaders()
+        RearrangeCheckBoxes("-1", False)
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds dgvColumnHeaders with one row per visible column in display order; the Custom text
+    ''' typed before is kept, else the stored one (listOfCustomHeaders).
+    ''' </summary>
+    Private Sub ReloadColumnHeaders()
+        Dim previous As DataTable = TryCast(dgvColumnHeaders.DataSource, DataTable)
+        If previous IsNot Nothing Then
+            For Each row As DataRow In previous.Rows
+                listOfCustomHeaders(Convert.ToInt32(row("CustomColumnSys"))) = Convert.ToString(row("Custom"))
+            Next
+        End If
         Dim headers As New DataTable
         headers.Columns.Add("CustomColumnSys")
         headers.Columns.Add("Column")
         headers.Columns.Add("Custom")
-        For Each cc As BDCustomColumns In customColumnsList
-            If rbDisplayGuests.Checked AndAlso Not cc.GuestsOnly Then Continue For
-            Dim column As New DataGridViewTextBoxColumn With {.Name = cc.CustomColumnSys.ToString, .HeaderText = cc.ToString, .Visible = False}
-            dgvColumns.Columns.Add(column)
-            Dim item As New MenuItem(cc.ToString, AddressOf cmsItem_Click) With {.Name = cc.CustomColumnSys.ToString}
-            cmsGridHeader.MenuItems.Add(item)
-            panelUseStatusColor.Controls.Add(New CheckBox With {.Name = column.Name, .Text = cc.ToString, .Visible = False, .AutoSize = True})
-            headers.Rows.Add(column.Name, cc.ToString, "")
+        For Each column As DataGridViewColumn In dgvColumns.Columns.Cast(Of DataGridViewColumn).OrderBy(Function(c) c.DisplayIndex)
+            If Not column.Visible Then Continue For
+            Dim custom As String = Nothing
+            listOfCustomHeaders.TryGetValue(Convert.ToInt32(column.Name), custom)
+            headers.Rows.Add(column.Name, column.HeaderText, custom)
         Next
         dgvColumnHeaders.DataSource = headers
+        If dgvColumnHeaders.Columns.Contains("CustomColumnSys") Then dgvColumnHeaders.Columns("CustomColumnSys").Visible = False
+        If dgvColumnHeaders.Columns.Contains("Column") Then dgvColumnHeaders.Columns("Column").ReadOnly = True
     End Sub
 
-    Private Sub LoadColumnsGridForEditView()
-        If dsViewColumns Is Nothing OrElse dsViewColumns.Tables.Count = 0 Then Return
-        Dim headers As DataTable = CType(dgvColumnHeaders.DataSource, DataTable)
-        For Each row As DataRow In dsViewColumns.Tables(0).Rows
-            Dim name As String = Convert.ToString(row("CustomColumnSys"))
-            If Not dgvColumns.Columns.Contains(name) Then Continue For
-            Dim column As DataGridViewColumn = dgvColumns.Columns(name)
-            column.Visible = True
-            If row.Table.Columns.Contains("ColumnWidth") AndAlso Not IsDBNull(row("ColumnWidth")) Then column.Width = Convert.ToInt32(row("ColumnWidth"))
-            If row.Table.Columns.Contains("ColumnDisplayOrder") AndAlso Not IsDBNull(row("ColumnDisplayOrder")) Then column.DisplayIndex = Math.Min(Convert.ToInt32(row("ColumnDisplayOrder")), dgvColumns.Columns.Count - 1)
-            For Each item As MenuItem In cmsGridHeader.MenuItems
-                If item.Name = name Then item.Checked = True
-            Next
-            Dim useStatusColor As Integer = panelUseStatusColor.Controls.IndexOfKey(name)
-            If useStatusColor >= 0 Then
-                panelUseStatusColor.Controls(useStatusColor).Visible = True
-                If row.Table.Columns.Contains("UseStatusColor") AndAlso Not IsDBNull(row("UseStatusColor")) Then CType(panelUseStatusColor.Controls(useStatusColor), CheckBox).Checked = Convert.ToBoolean(row("UseStatusColor"))
+    ''' <summary>
+    ''' Shows (checked) or hides the status-color check box of a column, keeping hidden ones in
+    ''' listOfInVisibleCheckBoxes, and lines the shown ones up under their grid columns. The name
+    ''' "-1" only lines them up again.
+    ''' </summary>
+    Private Sub RearrangeCheckBoxes(ByVal columnName As String, ByVal checked As Boolean)
+        If listOfInVisibleCheckBoxes Is Nothing Then listOfInVisibleCheckBoxes = New HelperLibrary.ArrayList(Of CheckBox)
+        If columnName <> "-1" Then
+            Dim index As Integer = panelUseStatusColor.Controls.IndexOfKey(columnName)
+            If checked AndAlso index < 0 Then
+                Dim box As CheckBox = listOfInVisibleCheckBoxes.FirstOrDefault(Function(c) c.Name = columnName)
+                If box Is Nothing Then
+                    box = New CheckBox With {.Name = columnName, .Size = New Size(checkBoxWidth, checkBoxHeight)}
+                Else
+                    listOfInVisibleCheckBoxes.Remove(box)
+                End If
+                panelUseStatusColor.Controls.Add(box)
+            ElseIf Not checked AndAlso index >= 0 Then
+                Dim box As CheckBox = CType(panelUseStatusColor.Controls(index), CheckBox)
+                panelUseStatusColor.Controls.Remove(box)
+                listOfInVisibleCheckBoxes.Add(box)
             End If
-            If headers IsNot Nothing AndAlso row.Table.Columns.Contains("CustomDisplayName") Then
-                For Each header As DataRow In headers.Rows
-                    If Convert.ToString(header("CustomColumnSys")) = name Then header("Custom") = Convert.ToString(row("CustomDisplayName"))
-                Next
-            End If
+        End If
+        For Each box As CheckBox In panelUseStatusColor.Controls
+            If Not dgvColumns.Columns.Contains(box.Name) Then Continue For
+            Dim cell As Rectangle = dgvColumns.GetColumnDisplayRectangle(dgvColumns.Columns(box.Name).Index, False)
+            box.Location = New Point(cell.X + Math.Max(0, (cell.Width - box.Width) \ 2), 0)
+            box.Visible = cell.Width > 0
         Next
     End Sub
 

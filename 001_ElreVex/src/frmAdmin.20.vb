@@ -201,4 +201,165 @@ Partial Public Class frmAdmin
         End If
     End Sub
 
+    ''' <summary>
+    ''' Points the data access at the address in txtServer and checks that the server answers.
+    ''' </summary>
+    Private Function testServerConnection() As Boolean
+        Try
+            txtServer.Text = o.DataAccess.FormatServerAddress(txtServer.Text)
+            g_strEIOBoardServer = txtServer.Text
+            o.DataAccess.SetWebServiceURL()
+            Dim failure As Object = daBoard.CheckNetwork_Async(g_LoadAsyncTimeout)
+            If failure Is Nothing Then Return True
+            Log.WriteLine(failure)
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+        AdvMessageBox.Show(GlobalMessages.GetText(GlobalMessages.PromptMessages.TestConnectionFailed), "Error", AdvMessageBoxIcon.Error)
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Logs in with the user name and password of the General tab. On success the organization
+    ''' of that user becomes the kiosk's and testLoginBeforeSaveSuccess is set; Save calls this
+    ''' with no sender and then shows no success message.
+    ''' </summary>
+    Private Sub cmdTest_Click(sender As Object, e As EventArgs) Handles cmdTest.Click
+        testLoginBeforeSaveSuccess = False
+        Try
+            If txtUserName.Text.Trim = "" Then
+                AdvMessageBox.Show(GlobalMessages.GetText(GlobalMessages.PromptMessages.UsernameRequired), "Error", AdvMessageBoxIcon.Error)
+                Return
+            End If
+            If sender IsNot Nothing AndAlso Not testServerConnection() Then Return
+            Dim login As BDLoginCheck = DataSetEx.ToList(Of BDLoginCheck)(daBoard.LoginCheck(txtUserName.Text, txtPassword.Text, 0)).FirstOrDefault()
+            If login Is Nothing OrElse login.OrganizationSys <= 0 Then
+                AdvMessageBox.Show(GlobalMessages.GetText(GlobalMessages.PromptMessages.InvalidUsernamePassword), "Error", AdvMessageBoxIcon.Error)
+                Return
+            End If
+            g_OrganizationSys = login.OrganizationSys
+            testLoginBeforeSaveSuccess = True
+            If sender IsNot Nothing Then AdvMessageBox.Show(GlobalMessages.GetText(GlobalMessages.PromptMessages.TestConnectionSucceeded), "Test", AdvMessageBoxIcon.Information)
+        Catch ex As Exception
+            Log.WriteLine(ex)
+            AdvMessageBox.Show(GlobalMessages.GetText(GlobalMessages.PromptMessages.TestConnectionFailed), "Error", AdvMessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Questions of the profile chosen in cmbQuestionProfiles (else the active one), in display
+    ''' order.
+    ''' </summary>
+    Private Sub LoadQuestionsFromDBAndOrderThem()
+        Dim profileSys As Integer? = If(g_ActiveQuestionProfile > 0, g_ActiveQuestionProfile, CType(Nothing, Integer?))
+        If cmbQuestionProfiles.SelectedItem IsNot Nothing Then profileSys = CType(cmbQuestionProfiles.SelectedItem, BDQuestionProfile).QuestionProfileSys
+        Questions = daBoard.GetQuestionsEx(g_OrganizationSys, Nothing, True, Nothing, Nothing, Nothing, profileSys).OrderBy(Function(q) q.DisplayOrder).ToList()
+    End Sub
+
+    Private Sub btnUpQuestion_Click(sender As Object, e As EventArgs) Handles btnUpQuestion.Click, btnDownQuestion.Click
+        If lstGuestQuestions.SelectedItems.Count = 0 Then Return
+        Dim question As BDQuestion = CType(lstGuestQuestions.SelectedItems(0).Tag, BDQuestion)
+        Dim index As Integer = Questions.IndexOf(question)
+        Dim target As Integer = If(sender Is btnUpQuestion, index - 1, index + 1)
+        If index < 0 OrElse target < 0 OrElse target >= Questions.Count Then Return
+        Questions.RemoveAt(index)
+        Questions.Insert(target, question)
+        For i As Integer = 0 To Questions.Count - 1
+            Questions(i).DisplayOrder = i + 1
+        Next
+        saveGuestQuestionsOrder = True
+        LoadQuestionProfile(question.QuestionSys, False)
+    End Sub
+
+    ''' <summary>
+    ''' Restarts a running CR5400 reader with the settings of the ID scanner tab when they differ
+    ''' from the saved ones, and stops it when it is switched off.
+    ''' </summary>
+    Private Sub CheckCR5400SettingsForUpdates()
+        If GemaltoScannerCR5400 Is Nothing OrElse Not GemaltoScannerCR5400.IsRunning Then Return
+        If Not chkEnableCR5400.Checked Then
+            StopGemaltoCR5400()
+        ElseIf chkEnableCR5400Logging.Checked <> g_enableCR5400Logging OrElse chkCR5400SendImage.Checked <> g_enableCR5400SendImage Then
+            StopGemaltoCR5400()
+            g_enableCR5400Logging = chkEnableCR5400Logging.Checked
+            g_enableCR5400SendImage = chkCR5400SendImage.Checked
+            StartGemaltoCR5400()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Links each field of the label template to the user field chosen for it in
+    ''' dgvTemplateFields (Main.SetLabelTemplateUserField), as label printing reads them back.
+    ''' </summary>
+    Private Sub SaveLabelPrintingTemplate()
+        For Each row As DataGridViewRow In dgvTemplateFields.Rows
+            Dim fieldName As String = Convert.ToString(row.Cells(ColumnFieldName.Index).Value)
+            If String.IsNullOrEmpty(fieldName) Then Continue For
+            SetLabelTemplateUserField(g_LabelPrintingTemplatePath, fieldName, Convert.ToInt32(If(row.Cells(ColumnUserField.Index).Value, 0)))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Saves what the admin screen keeps on the server: the visitor question order changed with
+    ''' the up and down buttons. False when the server refuses it.
+    ''' </summary>
+    Private Function SaveDBSettings() As Boolean
+        Try
+            If saveGuestQuestionsOrder AndAlso Questions IsNot Nothing AndAlso Questions.Count > 0 Then
+                If daBoard.InsertUpdateQuestions(Questions.ToArray()) Is Nothing Then Return False
+                saveGuestQuestionsOrder = False
+            End If
+            Return True
+        Catch ex As Exception
+            Log.WriteLine(ex)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Writes the kiosk's registry key to disk at once.
+    ''' </summary>
+    Private Sub FlushRegistry()
+        Try
+            Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Sytaria\EIOBoardKiosk", True)
+                If key IsNot Nothing Then key.Flush()
+            End Using
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the customization grids' edits: each table's changed rows were already written to the
+    ''' registry by their cells, so only the tables' change state is committed here.
+    ''' </summary>
+    Private Sub SaveCustomizationsTabGrids()
+        For Each table As DataTable In {tableBackgrounds, tableLabels, tableButtons, tableTextBoxes, tableCustomControls, tablePopups}
+            If table IsNot Nothing Then table.AcceptChanges()
+        Next
+        saveCustomizationSettings = False
+    End Sub
+
+    ''' <summary>
+    ''' The unique-visitor filter needs its question answered: with Name and Company, Date of Birth
+    ''' or Government ID, that question of the active profile is shown and required, as the
+    ''' question profile migration does.
+    ''' </summary>
+    Private Sub ModifyQuestionsBasedOnCurrentSettings()
+        Dim mapped As DAEIOBoard.CustomColumnMappedColumn
+        Select Case g_GuestUniqueVisitorFilter
+            Case UniqueVisitorFilters.NameAndCompany : mapped = DAEIOBoard.CustomColumnMappedColumn.CompanyName
+            Case UniqueVisitorFilters.NameAndDOB : mapped = DAEIOBoard.CustomColumnMappedColumn.DOB
+            Case UniqueVisitorFilters.NameAndGovernmentID : mapped = DAEIOBoard.CustomColumnMappedColumn.VisitorID
+            Case Else : Return
+        End Select
+        If g_OrganizationSys <= 0 Then Return
+        Dim profileQuestions As List(Of BDQuestion) = daBoard.GetQuestionsEx(g_OrganizationSys, Nothing, True, Nothing, Nothing, Nothing, If(g_ActiveQuestionProfile > 0, g_ActiveQuestionProfile, CType(Nothing, Integer?)))
+        Dim question As BDQuestion = profileQuestions.FirstOrDefault(Function(x) x.CustomColumn IsNot Nothing AndAlso x.CustomColumn.MappedColumn = mapped)
+        If question Is Nothing OrElse (question.DisplayQuestion AndAlso question.Required) Then Return
+        question.DisplayQuestion = True
+        question.Required = True
+        daBoard.InsertUpdateQuestions({question})
+    End Sub
+
 End Class

@@ -164,7 +164,7 @@ Partial Public Class frmAdmin
                     ' skipped.
                     Me.cmbGroups.SelectedIndex = 0
                     For intIndex As Integer = 0 To cmbGroups.Items.Count - 1
-                        If DirectCast(cmbGroups.Items(intIndex), Sytaria.Core.Classes.Group).GroupSys = g_DoorLimitAccessToGroup Then
+                        If DirectCast(cmbGroups.Items(intIndex), Group).GroupSys = g_DoorLimitAccessToGroup Then
                             Me.cmbGroups.SelectedIndex = intIndex
                             Exit For
                         End If
@@ -174,7 +174,7 @@ Partial Public Class frmAdmin
                     cmbGroups2.Refresh()
                     Me.cmbGroups2.SelectedIndex = 0
                     For intIndex As Integer = 0 To cmbGroups2.Items.Count - 1
-                        If DirectCast(cmbGroups2.Items(intIndex), Sytaria.Core.Classes.Group).GroupSys = g_DoorLimitAccessToGroup2 Then
+                        If DirectCast(cmbGroups2.Items(intIndex), Group).GroupSys = g_DoorLimitAccessToGroup2 Then
                             Me.cmbGroups2.SelectedIndex = intIndex
                             Exit For
                         End If
@@ -185,7 +185,7 @@ Partial Public Class frmAdmin
                     cmbGroups3.Refresh()
                     Me.cmbGroups3.SelectedIndex = 0
                     For intIndex As Integer = 0 To cmbGroups3.Items.Count - 1
-                        If DirectCast(cmbGroups3.Items(intIndex), Sytaria.Core.Classes.Group).GroupSys = g_DoorLimitAccessToGroup3 Then
+                        If DirectCast(cmbGroups3.Items(intIndex), Group).GroupSys = g_DoorLimitAccessToGroup3 Then
                             Me.cmbGroups3.SelectedIndex = intIndex
                             Exit For
                         End If
@@ -195,7 +195,7 @@ Partial Public Class frmAdmin
                     cmbGroups4.Refresh()
                     Me.cmbGroups4.SelectedIndex = 0
                     For intIndex As Integer = 0 To cmbGroups4.Items.Count - 1
-                        If DirectCast(cmbGroups4.Items(intIndex), Sytaria.Core.Classes.Group).GroupSys = g_DoorLimitAccessToGroup4 Then
+                        If DirectCast(cmbGroups4.Items(intIndex), Group).GroupSys = g_DoorLimitAccessToGroup4 Then
                             Me.cmbGroups4.SelectedIndex = intIndex
                             Exit For
                         End If

@@ -137,7 +137,7 @@ Partial Public Class frmAdmin
             If cbAccessIntegration.SelectedItem IsNot Nothing Then
                 ' With no integration selected, the previous integration ID is kept in memory and
                 ' in the registry.
-                Main.g_UserIntegrationID = DirectCast(cbAccessIntegration.SelectedItem, UserIntegration).IntegrationID
+                Main.g_UserIntegrationID = DirectCast(cbAccessIntegration.SelectedItem, RelayFormApp.UserIntegration).IntegrationID
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "UserIntegrationID", Main.g_UserIntegrationID)
             End If
 
@@ -199,7 +199,7 @@ Partial Public Class frmAdmin
             Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "EthernetRelayIpAddr2", Main.g_EthernetRelayIpAddr2)
             Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "EthernetRelayDeviceType2", Main.g_EthernetRelayDeviceType2)
             If cbAccessIntegration2.SelectedItem IsNot Nothing Then
-                Main.g_UserIntegrationID2 = DirectCast(cbAccessIntegration2.SelectedItem, UserIntegration).IntegrationID
+                Main.g_UserIntegrationID2 = DirectCast(cbAccessIntegration2.SelectedItem, RelayFormApp.UserIntegration).IntegrationID
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "UserIntegrationID2", Main.g_UserIntegrationID2)
             End If
 
@@ -262,7 +262,7 @@ Partial Public Class frmAdmin
             Main.g_EthernetRelayEndpoint3 = CUShort(Convert.ToInt16(numRelayPort3.Value))
 
             If cbAccessIntegration3.SelectedItem IsNot Nothing Then
-                Main.g_UserIntegrationID3 = DirectCast(cbAccessIntegration3.SelectedItem, UserIntegration).IntegrationID
+                Main.g_UserIntegrationID3 = DirectCast(cbAccessIntegration3.SelectedItem, RelayFormApp.UserIntegration).IntegrationID
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "UserIntegrationID3", Main.g_UserIntegrationID3)
             End If
 
@@ -331,7 +331,7 @@ Partial Public Class frmAdmin
             SaveIoTDeviceSettings()
 
             If cbAccessIntegration4.SelectedItem IsNot Nothing Then
-                Main.g_UserIntegrationID4 = DirectCast(cbAccessIntegration4.SelectedItem, UserIntegration).IntegrationID
+                Main.g_UserIntegrationID4 = DirectCast(cbAccessIntegration4.SelectedItem, RelayFormApp.UserIntegration).IntegrationID
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "UserIntegrationID4", Main.g_UserIntegrationID4)
             End If
 

@@ -81,16 +81,16 @@ Partial Public Class frmAdmin : Inherits frmBase
 
         If chk_UsingPeripheralModule.Checked Then
             ' Only direct calls pass a Nothing sender. Such a call returns without refilling when
-            ' RelayDevices is Nothing or holds fewer entries than the first combo already shows.
+            ' Globals.RelayDevices is Nothing or holds fewer entries than the first combo already shows.
             ' Calls raised by the toggle itself always refill.
-            If sender Is Nothing AndAlso Not (RelayDevices?.Count >= cbRelayDevice.Items.Count).GetValueOrDefault() Then Return
+            If sender Is Nothing AndAlso Not (Globals.RelayDevices?.Count >= cbRelayDevice.Items.Count).GetValueOrDefault() Then Return
 
-            ' Each combo is refilled from RelayDevices and preselects the device sys currently
+            ' Each combo is refilled from Globals.RelayDevices and preselects the device sys currently
             ' held for its slot.
-            globalClass.FilliotDevicesCombo(cbRelayDevice, numRelayPort, g_EthernetRelayDeviceSys, True, RelayDevices)
-            globalClass.FilliotDevicesCombo(cbRelayDevice2, numRelayPort2, g_EthernetRelayDeviceSys2, True, RelayDevices)
-            globalClass.FilliotDevicesCombo(cbRelayDevice3, numRelayPort3, g_EthernetRelayDeviceSys3, True, RelayDevices)
-            globalClass.FilliotDevicesCombo(cbRelayDevice4, numRelayPort4, g_EthernetRelayDeviceSys4, True, RelayDevices)
+            globalClass.FilliotDevicesCombo(cbRelayDevice, numRelayPort, g_EthernetRelayDeviceSys, True, Globals.RelayDevices)
+            globalClass.FilliotDevicesCombo(cbRelayDevice2, numRelayPort2, g_EthernetRelayDeviceSys2, True, Globals.RelayDevices)
+            globalClass.FilliotDevicesCombo(cbRelayDevice3, numRelayPort3, g_EthernetRelayDeviceSys3, True, Globals.RelayDevices)
+            globalClass.FilliotDevicesCombo(cbRelayDevice4, numRelayPort4, g_EthernetRelayDeviceSys4, True, Globals.RelayDevices)
         End If
     End Sub
 
@@ -105,10 +105,10 @@ Partial Public Class frmAdmin : Inherits frmBase
 
             If g_adminUser Is Nothing Then Throw New Exception("Invalid username and password, please validate your kiosk's credentials.")
 
-            ' The dialog edits the same list object that is kept in RelayDevices.
+            ' The dialog edits the same list object that is kept in Globals.RelayDevices.
             Dim relyDialog As RelayFormApp.frmRelay = New RelayFormApp.frmRelay
-            RelayDevices = daBoard.GetIOTDevices(CInt(g_OrganizationSys))
-            relyDialog.RelaySettings = RelayDevices
+            Globals.RelayDevices = daBoard.GetIOTDevices(CInt(g_OrganizationSys))
+            relyDialog.RelaySettings = Globals.RelayDevices
 
             If relyDialog.ShowDialog = DialogResult.OK Then
                 If relyDialog.RelaySettings IsNot Nothing Then
@@ -116,7 +116,7 @@ Partial Public Class frmAdmin : Inherits frmBase
                     ' kept. An empty list throws here, and only PException is caught below, so
                     ' that exception leaves this handler.
                     relyDialog.RelaySettings.RemoveAt(0)
-                    RelayDevices = relyDialog.RelaySettings.Distinct.ToList
+                    Globals.RelayDevices = relyDialog.RelaySettings.Distinct.ToList
                     For Each item In relyDialog.RelaySettings.Distinct
                         ' Only entries with a device sys of zero or more are written. Deletions
                         ' below need a sys above zero.
@@ -128,7 +128,7 @@ Partial Public Class frmAdmin : Inherits frmBase
 
                     ' Reload from the database after the writes so the combos are filled from
                     ' stored rows, not from the dialog's copies.
-                    RelayDevices = daBoard.GetIOTDevices(CInt(g_OrganizationSys))
+                    Globals.RelayDevices = daBoard.GetIOTDevices(CInt(g_OrganizationSys))
 
                     For Each item In relyDialog.DeleteRelays?.Distinct
                         If item.IOTDeviceSys > 0 Then
@@ -155,10 +155,10 @@ Partial Public Class frmAdmin : Inherits frmBase
                         End If
                     Next
 
-                    globalClass.FilliotDevicesCombo(cbRelayDevice, numRelayPort, g_EthernetRelayDeviceSys, True, RelayDevices)
-                    globalClass.FilliotDevicesCombo(cbRelayDevice2, numRelayPort2, g_EthernetRelayDeviceSys2, True, RelayDevices)
-                    globalClass.FilliotDevicesCombo(cbRelayDevice3, numRelayPort3, g_EthernetRelayDeviceSys3, True, RelayDevices)
-                    globalClass.FilliotDevicesCombo(cbRelayDevice4, numRelayPort4, g_EthernetRelayDeviceSys4, True, RelayDevices)
+                    globalClass.FilliotDevicesCombo(cbRelayDevice, numRelayPort, g_EthernetRelayDeviceSys, True, Globals.RelayDevices)
+                    globalClass.FilliotDevicesCombo(cbRelayDevice2, numRelayPort2, g_EthernetRelayDeviceSys2, True, Globals.RelayDevices)
+                    globalClass.FilliotDevicesCombo(cbRelayDevice3, numRelayPort3, g_EthernetRelayDeviceSys3, True, Globals.RelayDevices)
+                    globalClass.FilliotDevicesCombo(cbRelayDevice4, numRelayPort4, g_EthernetRelayDeviceSys4, True, Globals.RelayDevices)
                 End If
             End If
             Cursor.Current = Cursors.Default
@@ -185,7 +185,7 @@ Partial Public Class frmAdmin : Inherits frmBase
         Try
             Dim bIsDirty As Boolean
             Dim isUSBRelayDirty As Boolean
-            For Each item In RelayDevices
+            For Each item In Globals.RelayDevices
                 ' Rule sys 0 to 3 is the slot a device is bound to: 0 for relay 1 up to 3 for
                 ' relay 4. A negative value means the device has no slot yet. Devices with higher
                 ' rule values are skipped, but they still reach the save check at the end of the

@@ -804,7 +804,7 @@ Partial Public Class frmAdmin
             continueFlushToRegistry = SaveDBSettings()
             ' The sensor WebSocket is started on a separate long-running task, so this method does
             ' not wait for it. Exceptions inside that task are not caught by the Catch below.
-            Task.Factory.StartNew(Sub() InitializeTempSensorServiceWebSocket(), TaskCreationOptions.LongRunning)
+            System.Threading.Tasks.Task.Factory.StartNew(Sub() InitializeTempSensorServiceWebSocket(), TaskCreationOptions.LongRunning)
         Catch ex As Exception
             Log.WriteLine(ex)
             ' The type is matched by its full name. A denied registry write raises

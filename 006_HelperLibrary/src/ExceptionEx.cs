@@ -9,7 +9,7 @@ namespace HelperLibrary
         /// The exception and each inner exception in turn, outermost first: type, message and
         /// stack trace of every level.
         /// </summary>
-        public static string ToStringRecursive(Exception ex)
+        public static string ToStringRecursive(this Exception ex)
         {
             if (ex == null)
                 return string.Empty;

@@ -104,6 +104,12 @@ namespace HelperLibrary
                 WriteLine(message);
         }
 
+        public void WriteLineIf(bool condition, Exception ex)
+        {
+            if (condition)
+                WriteLine(ex);
+        }
+
         private void RollOver()
         {
             CloseWriter();

@@ -15,6 +15,12 @@ namespace DAEIOBoard.BasicData
         string Name { get; }
     }
 
+    public enum GuestHereToSeeTypes
+    {
+        List = 1,
+        Buttons = 2,
+    }
+
     public enum SettingGroupTypes
     {
         Demographics = 1,
@@ -53,12 +59,24 @@ namespace DAEIOBoard.BasicData
 
     public class BDLocale : IBasicData
     {
+        public BDLocale()
+        {
+        }
+
+        public BDLocale(int localeSys)
+        {
+            LocaleSys = localeSys;
+        }
+
         public int LocaleSys { get; set; }
         public string localeIdentifier { get; set; }
         public string LocaleName { get; set; }
         public bool RightToLeft { get; set; }
         int IBasicData.Sys => LocaleSys;
         string IBasicData.Name => LocaleName;
+        public override bool Equals(object obj) => obj is BDLocale other && other.LocaleSys == LocaleSys;
+        public override int GetHashCode() => LocaleSys;
+        public override string ToString() => LocaleName ?? localeIdentifier;
     }
 
     public class BDLocation : IBasicData
@@ -72,12 +90,23 @@ namespace DAEIOBoard.BasicData
 
     public class BDStatus : IBasicData
     {
+        public BDStatus()
+        {
+        }
+
+        public BDStatus(int statusSys, string status)
+        {
+            StatusSys = statusSys;
+            Status = status;
+        }
+
         public int StatusSys { get; set; }
         public string Status { get; set; }
         public string StatusTypeName { get; set; }
         public string Color { get; set; }
         int IBasicData.Sys => StatusSys;
         string IBasicData.Name => Status;
+        public override string ToString() => Status;
 
         /// <summary>A stored comment may carry a "[…]" prefix the server adds; the text after it is the comment.</summary>
         public static string ParseFormatedComment(string comment)
@@ -93,7 +122,7 @@ namespace DAEIOBoard.BasicData
         public int GroupSys { get; set; }
         public string GroupName { get; set; }
         int IBasicData.Sys => GroupSys;
-        string IBasicData.Name => GroupName;
+        public string Name => GroupName;
     }
 
     public class BDVersions
@@ -115,6 +144,7 @@ namespace DAEIOBoard.BasicData
     {
         public int DataTypeFormatSys { get; set; }
         public string StringDataFormat { get; set; }
+        public string Format { get => StringDataFormat; set => StringDataFormat = value; }
         public string DataTypeFormatName { get; set; }
     }
 
@@ -168,15 +198,26 @@ namespace DAEIOBoard.BasicData
             return devices?.FirstOrDefault(d => d.IOTDeviceSys == deviceSys);
         }
 
-        public BDIOTDevice Clone() => (BDIOTDevice)MemberwiseClone();
+        public static BDIOTDevice Clone(BDIOTDevice device) => (BDIOTDevice)device?.MemberwiseClone();
 
         public override string ToString() => IOTDeviceName;
     }
 
     public class BDResource
     {
+        public BDResource()
+        {
+        }
+
+        public BDResource(int resourceSys, string resourceName)
+        {
+            ResourceSys = resourceSys;
+            ResourceName = resourceName;
+        }
+
         public int ResourceSys { get; set; }
         public string ResourceName { get; set; }
+        public override string ToString() => ResourceName;
     }
 
     public class BDResourceStatus
@@ -191,7 +232,7 @@ namespace DAEIOBoard.BasicData
         public string ResourceStatusName { get; set; }
         public int ResourceStatusSys { get; set; }
         public bool Unavailable { get; set; }
-        public string BackColor { get; set; }
+        public Color BackColor { get; set; }
     }
 
     public class BDViews
@@ -213,6 +254,7 @@ namespace DAEIOBoard.BasicData
         public int HTMLStatusBoardTypeSys { get; set; }
         public string BoardCode { get; set; }
         public string BoardLayout { get; set; }
+        public string AdapterLayout { get; set; }
         public string BoardStyle { get; set; }
         public int BoardVersion { get; set; }
     }
@@ -306,10 +348,10 @@ namespace DAEIOBoard.BasicData
             return found == null || found.DefaultValue == null ? defaultValue : DataMapper.ConvertTo<T>(found.DefaultValue, defaultValue);
         }
 
-        public static void AddUpdateValue(this List<BDQuestionExtendedProperty> values, int ownerSys, ExtendedProperties property, object value)
+        public static void AddUpdateValue<T>(this List<BDQuestionExtendedProperty> values, int ownerSys, ExtendedProperties property, T value)
             => AddUpdate(values, ownerSys, property, ToRaw(value));
 
-        public static void AddUpdateValue(this List<BDCustomColumnExtendedProperty> values, int ownerSys, ExtendedProperties property, object value)
+        public static void AddUpdateValue<T>(this List<BDCustomColumnExtendedProperty> values, int ownerSys, ExtendedProperties property, T value)
             => AddUpdate(values, ownerSys, property, ToRaw(value));
 
         public static void AddUpdateRawValue(this List<BDQuestionExtendedProperty> values, int ownerSys, ExtendedProperties property, string value)
@@ -371,14 +413,34 @@ namespace DAEIOBoard.BasicData
         public int? ProfileSys { get; set; }
         public int FileSys { get; set; }
         public BDFiles File { get; set; }
+        public BDDataTypeFormats DataTypeFormat { get; set; }
         public string DefaultText { get; set; }
+        public string DefaultValue { get; set; }
+        public bool ShowOptionAsButton { get; set; }
         public bool AutoAccountForTimezone { get; set; }
-        public bool IsVisibleInKioskView { get; set; }
         public bool ForGuests { get; set; }
         public List<BDCustomColumnOptions> CustomColumnOptions { get; set; } = new List<BDCustomColumnOptions>();
         public List<BDCustomColumnExtendedProperty> ExtendedProperties { get; set; } = new List<BDCustomColumnExtendedProperty>();
         public int Sys => CustomColumnSys;
         public string Name => ColumnName;
+
+        /// <summary>Whether a board can show the column: not a picture, signature, file or media column, and its format (if any) among the known ones.</summary>
+        public bool IsVisibleInKioskView(List<BDDataTypeFormats> dataTypeFormatList)
+        {
+            switch (SettingValueType)
+            {
+                case SettingValueTypes.Picture:
+                case SettingValueTypes.Signature:
+                case SettingValueTypes.Video:
+                case SettingValueTypes.File:
+                case SettingValueTypes.WebPageViewer:
+                case SettingValueTypes.DocumentViewer:
+                case SettingValueTypes.Agreement:
+                case SettingValueTypes.Label:
+                    return false;
+            }
+            return DataTypeFormatSys == null || dataTypeFormatList == null || dataTypeFormatList.Any(f => f.DataTypeFormatSys == DataTypeFormatSys);
+        }
 
         public Item GetItem() => new Item(ColumnName, CustomColumnSys);
         public Item CreateItem() => new Item(ColumnName, CustomColumnSys);
@@ -412,6 +474,7 @@ namespace DAEIOBoard.BasicData
         public int QuestionSys { get; set; }
         public int? OptionSys { get; set; }
         public int? NextQuestionSys { get; set; }
+        public string NextQuestionText { get; set; }
     }
 
     public class BDQuestion
@@ -427,7 +490,8 @@ namespace DAEIOBoard.BasicData
         public string DefaultValue { get; set; }
         public bool DisplayQuestion { get; set; }
         public bool Required { get; set; }
-        public int DisplayOrder { get; set; }
+        public int? DisplayOrder { get; set; }
+        public int? NextQuestionSys { get; set; }
         public bool QuestionShown { get; set; }
         public bool RequiresTemperature { get; set; }
         public bool AutoPopulate { get; set; }

@@ -22,7 +22,20 @@ namespace DAEIOBoard
         /// <summary>The back-end service object; here it hands the kiosk's SQL to the in-process server.</summary>
         public WebService WS { get; }
 
-        public TimeSpan ServerTimeZoneOffset { get; set; }
+        private static TimeSpan serverTimeZoneOffset;
+
+        /// <summary>The server's clock minus UTC as the server reports it; one value for the process, as there is one server.</summary>
+        public TimeSpan ServerTimeZoneOffset
+        {
+            get => serverTimeZoneOffset;
+            set => serverTimeZoneOffset = value;
+        }
+
+        internal static TimeSpan SharedServerTimeZoneOffset
+        {
+            get => serverTimeZoneOffset;
+            set => serverTimeZoneOffset = value;
+        }
 
         public TimeSpan ClientTimeZoneOffset => TimeZone.CurrentTimeZone.GetUtcOffset(DateTime.Now);
 
@@ -138,6 +151,8 @@ namespace DAEIOBoard
             var ds = Srv.Call("GetCustomColumnsEx", "@OrganizationSys", organizationSys, "@CustomColumnSys", customColumnSys, "@ColumnName", columnName, "@CurrentValue", currentValue,
                 "@ColumnCategorySys", categories == null || categories.Length == 0 ? null : string.Join(",", categories.Select(c => (int)c)));
             var columns = DataMapper.ToList<BDCustomColumns>(ds);
+            var formats = DataMapper.ToList<BDDataTypeFormats>(GetDataTypeFormats());
+            foreach (var c in columns) c.DataTypeFormat = formats.FirstOrDefault(f => f.DataTypeFormatSys == c.DataTypeFormatSys);
             if (ds.Tables.Count > 1)
             {
                 var properties = DataMapper.ToList<BDCustomColumnExtendedProperty>(ds.Tables[1]);
@@ -158,7 +173,7 @@ namespace DAEIOBoard
         public DataSet DeleteCustomColumnOptions(int customColumnOptionSys, bool? hardDelete = null)
             => Srv.Call("DeleteCustomColumnOptions", "@CustomColumnOptionSys", customColumnOptionSys, "@HardDelete", hardDelete);
 
-        public DataSet UpdateCustomColumnOptionSortOrder(int organizationSys, int[] customColumnOptionSys, int[] displayOrder)
+        public DataSet UpdateCustomColumnOptionSortOrder(int organizationSys, IEnumerable<int> customColumnOptionSys, IEnumerable<int> displayOrder)
             => Srv.Call("UpdateCustomColumnOptionSortOrder", "@OrganizationSys", organizationSys, "@CustomColumnOptionSys", Csv(customColumnOptionSys), "@DisplayOrder", Csv(displayOrder));
 
         public DataSet GetCustomColumnOptionLocalization(int customColumnOptionSys, int organizationSys, int? localeSys)
@@ -190,12 +205,12 @@ namespace DAEIOBoard
             var ds = Srv.Call("GetQuestionsEx", "@OrganizationSys", organizationSys, "@QuestionSys", questionSys, "@CurrentValue", currentValue, "@DisplayQuestion", displayQuestion,
                 "@CustomColumnSys", customColumnSys, "@QuestionProfileSys", questionProfileSys, "@LocaleSys", localeSys);
             var questions = DataMapper.ToList<BDQuestion>(ds);
-            var columns = GetCustomColumnsEx(organizationSys);
+            var columns = GetCustomColumnsEx(organizationSys, null, null, null, null, includeOptions);
             foreach (var q in questions)
             {
                 q.CustomColumn = columns.FirstOrDefault(c => c.CustomColumnSys == q.CustomColumnSys) ?? new BDCustomColumns { CustomColumnSys = q.CustomColumnSys };
                 if (ds.Tables.Count > 1) q.ExtendedProperties = DataMapper.ToList<BDQuestionExtendedProperty>(ds.Tables[1]).Where(p => p.QuestionSys == q.QuestionSys).ToList();
-                if (includeOptions == true)
+                if (includeOptions == true && localeSys != null)
                     q.CustomColumn.CustomColumnOptions = DataMapper.ToList<BDCustomColumnOptions>(GetCustomColumnOptions(null, new[] { q.CustomColumnSys }, localeSys, true));
                 if (includeDecisions == true)
                     q.Decisions = DataMapper.ToList<BDQuestionDecision>(GetQuestionDecisions(null, organizationSys, q.QuestionSys));

@@ -376,4 +376,25 @@ namespace DAEIOBoard
         HTML = 1,
     }
 
+    public enum VisitorContactToSeeDisplayOptions
+    {
+        List = 1,
+        Buttons = 2,
+        AllBadgeDetail = 3,
+    }
+
+    public enum DataTypeFormats
+    {
+        Choice = 1,
+    }
+
+    /// <summary>The setting value types of the columns the kiosk migrates; PreviewVideo has a number of its own.</summary>
+    public enum CustomColumnSettingValueTypes
+    {
+        Signature = SettingValueTypes.Signature,
+        Video = SettingValueTypes.Video,
+        Webpage = SettingValueTypes.WebPageViewer,
+        HereToSee = SettingValueTypes.HereToSeeProfile,
+        PreviewVideo = 150,
+    }
 }

@@ -203,8 +203,9 @@ namespace DAEIOBoard
                 return One(c.Query("SELECT * FROM QuestionProfiles WHERE QuestionProfileSys = @Sys", "@Sys", sys));
             });
             Register("GetQuestionDecisions", "@QuestionDecisionSys @OrganizationSys @QuestionSys", c => One(c.Query(
-                @"SELECT QuestionDecisionSys, QuestionSys, OptionSys, NextQuestionSys FROM QuestionDecisions
-                  WHERE (@Sys IS NULL OR QuestionDecisionSys = @Sys) AND (@Questions IS NULL OR ',' || @Questions || ',' LIKE '%,' || QuestionSys || ',%')",
+                @"SELECT d.QuestionDecisionSys, d.QuestionSys, d.OptionSys, d.NextQuestionSys, n.QuestionText AS NextQuestionText
+                  FROM QuestionDecisions d LEFT JOIN Questions n ON n.QuestionSys = d.NextQuestionSys
+                  WHERE (@Sys IS NULL OR d.QuestionDecisionSys = @Sys) AND (@Questions IS NULL OR ',' || @Questions || ',' LIKE '%,' || d.QuestionSys || ',%')",
                 "@Sys", c.Int("@QuestionDecisionSys"), "@Questions", c.Str("@QuestionSys"))));
             Register("InsertUpdateQuestionDecisions", "@QuestionSys @OptionSys @NextQuestionSys @DeleteAll", c =>
             {
@@ -277,7 +278,7 @@ namespace DAEIOBoard
             // ---- "here to see" profiles ----
             const string profileSelect =
                 @"SELECT GuestHereToSeeProfileSys, OrganizationSys, ProfileName, DefaultProfile, FilterTypeOption, FilterTypeOption AS FilterType,
-                         DisplayTypeOption, DefaultSearch, CanBringGuests, coalesce(ShowAll, 0) AS ShowAll, CurrentValue FROM GuestHereToSeeProfiles ";
+                         DisplayTypeOption, DisplayTypeOption AS DisplayType, DefaultSearch, CanBringGuests, coalesce(ShowAll, 0) AS ShowAll, CurrentValue FROM GuestHereToSeeProfiles ";
             Register("GetGuestHereToSeeProfiles", "@OrganizationSys", c => One(c.Query(profileSelect +
                 "WHERE CurrentValue = 1 AND OrganizationSys = @O ORDER BY ProfileName", "@O", c.Int("@OrganizationSys"))));
             Register("GetGuestHereToSeeProfile", "@GuestHereToSeeProfileSys", c => One(c.Query(profileSelect +

@@ -54,7 +54,7 @@ namespace DAEIOBoard
             });
 
             Register("eb_GetAvailableStatuses", "@OrganizationSys", c => One(c.Query(
-                @"SELECT StatusSys, Status, StatusTypeName, ColorCode, ColorCode AS Color, DisplayOrder, RequireComment, OrganizationSys
+                @"SELECT StatusSys, Status, StatusTypeName, ColorCode, ColorCode AS Color, DisplayOrder, RequireComment, ClearFieldsAfterFirstSelect, OrganizationSys
                   FROM Statuses WHERE OrganizationSys = @OrganizationSys AND CurrentValue = 1 ORDER BY DisplayOrder, StatusSys",
                 "@OrganizationSys", c.Int("@OrganizationSys"))));
 
@@ -91,7 +91,7 @@ namespace DAEIOBoard
 
             // Tells the kiosk whether statuses changed since its cache was made: the latest change and the server's time.
             Register("eb_CheckCachedData", "@LastCachedTime @OrganizationSys @TimeZoneOffset", c => One(c.Query(
-                @"SELECT @Now AS ServerTime, MAX(h.DateUpdated) AS LastStatusChange,
+                @"SELECT @OrganizationSys AS OrganizationSys, @Now AS ServerTime, MAX(h.DateUpdated) AS LastStatusChange,
                          CASE WHEN @LastCachedTime IS NULL OR MAX(h.DateUpdated) > @LastCachedTime THEN 1 ELSE 0 END AS DataChanged
                   FROM StatusHistory h JOIN Users u ON u.ContactSys = h.ContactSys WHERE u.OrganizationSys = @OrganizationSys",
                 "@Now", DateTime.Now, "@LastCachedTime", c.Date("@LastCachedTime"), "@OrganizationSys", c.Int("@OrganizationSys"))));

@@ -24,6 +24,8 @@ namespace DAEIOBoard
             Store = store;
             RegisterStartupAndEmployeeProcedures();
             RegisterOtherProcedures();
+            RegisterGuestProcedures();
+            RegisterBoardProcedures();
         }
 
         public static Server Instance
@@ -33,7 +35,7 @@ namespace DAEIOBoard
                 lock (InstanceLock)
                 {
                     var file = Store.ConfiguredDataFile();
-                    if (instance == null || !string.Equals(instance.Store.DataFile, file, StringComparison.Ordinal))
+                    if (instance == null || !string.Equals(instance.Store.DataFile, file, StringComparison.Ordinal) || !System.IO.File.Exists(file))
                         instance = new Server(new Store(file));
                     return instance;
                 }

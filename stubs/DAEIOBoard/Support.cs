@@ -68,6 +68,7 @@ namespace DAEIOBoard
                 return bs == "1" || bs.Equals("true", StringComparison.OrdinalIgnoreCase);
             if (target == typeof(DateTime) && value is string ds)
                 return DateTime.Parse(ds, CultureInfo.InvariantCulture, DateTimeStyles.RoundtripKind);
+            if (target == typeof(System.Drawing.Color) && value is string cs) return System.Drawing.ColorTranslator.FromHtml(cs);
             if (target == typeof(TimeSpan)) return TimeSpan.Parse(Convert.ToString(value, CultureInfo.InvariantCulture));
             if (target == typeof(string)) return Convert.ToString(value, CultureInfo.InvariantCulture);
             if (target == typeof(byte[]) && value is string b64) return Convert.FromBase64String(b64);

@@ -3,7 +3,7 @@
 CREATE TABLE Organizations (OrganizationSys INTEGER PRIMARY KEY, OrganizationName TEXT NOT NULL, LicenseKey TEXT NULL, Healthcare BIT NOT NULL DEFAULT 0,
   Intranet INTEGER NOT NULL DEFAULT 0, InStatusSys INTEGER NULL, OutStatusSys INTEGER NULL);
 CREATE TABLE Statuses (StatusSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, Status TEXT NOT NULL, StatusTypeName TEXT NOT NULL, ColorCode TEXT NULL,
-  DisplayOrder INTEGER NULL, RequireComment BIT NOT NULL DEFAULT 0, CurrentValue BIT NOT NULL DEFAULT 1);
+  DisplayOrder INTEGER NULL, RequireComment BIT NOT NULL DEFAULT 0, ClearFieldsAfterFirstSelect BIT NOT NULL DEFAULT 0, CurrentValue BIT NOT NULL DEFAULT 1);
 CREATE TABLE Locations (OrganizationLocationSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, LocationName TEXT NOT NULL, CurrentValue BIT NOT NULL DEFAULT 1);
 CREATE TABLE Locales (LocaleSys INTEGER PRIMARY KEY, localeIdentifier TEXT NOT NULL, LocaleName TEXT NULL, RightToLeft BIT NOT NULL DEFAULT 0, Enabled BIT NOT NULL DEFAULT 1);
 CREATE TABLE Users (UserSys INTEGER PRIMARY KEY, ContactSys INTEGER NULL UNIQUE, OrganizationSys INTEGER NOT NULL, UserName TEXT NULL, Password TEXT NULL,
@@ -77,3 +77,42 @@ CREATE TABLE IOTDevices (IOTDeviceSys INTEGER PRIMARY KEY, OrganizationSys INTEG
 CREATE TABLE Biometrics (BiometricSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NULL, BiometricID TEXT NULL, ContactSys INTEGER NULL, ContactName TEXT NULL,
   GuestLogSys INTEGER NULL, CurrentValue BIT NOT NULL DEFAULT 1);
 CREATE TABLE FingerprintEnrollments (FingerprintEnrollmentSys INTEGER PRIMARY KEY, UserSys INTEGER NOT NULL, OrganizationSys INTEGER NULL, Image BLOB NOT NULL);
+
+-- Visits: one row a sign-in, closed at sign-out; messages the server would mail are kept.
+CREATE TABLE GuestLogs (GuestLogSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, ContactSys INTEGER NOT NULL, UserSys INTEGER NULL, UserTypeSys INTEGER NULL,
+  ToSeeContactSys INTEGER NULL, ToSeeGroupSys INTEGER NULL, LocationSys INTEGER NULL, DeviceInfoSys INTEGER NULL, StatusSys INTEGER NULL, StatusHistorySys INTEGER NULL,
+  GovernmentID TEXT NULL, IsFailed BIT NOT NULL DEFAULT 0, SignInTime DATETIME NOT NULL, SignOutTime DATETIME NULL);
+CREATE TABLE Emails (EmailSys INTEGER PRIMARY KEY, EmailAddress TEXT NULL, Subject TEXT NULL, EmailBody TEXT NULL, FromName TEXT NULL, FromAddress TEXT NULL,
+  UserSys INTEGER NULL, TemplateTypeSys INTEGER NULL, ToContactSys INTEGER NULL, DateCreated DATETIME NOT NULL);
+CREATE TABLE PendingNotifications (PendingNotificationSys INTEGER PRIMARY KEY, ContactSys INTEGER NULL, OrganizationSys INTEGER NULL, StatusSys INTEGER NULL,
+  StatusHistorySys INTEGER NULL, GuestLogSys INTEGER NULL, ToSeeContactSys INTEGER NULL, ToSeeGroupSys INTEGER NULL, DeviceInfoSys INTEGER NULL, DateCreated DATETIME NOT NULL);
+
+-- Status boards (views) and their columns, filters and group headers; HTML boards; device filters.
+CREATE TABLE Views (ViewSys INTEGER PRIMARY KEY, ViewName TEXT NULL, OrganizationSys INTEGER NULL, UserSys INTEGER NULL, FontSize REAL NULL, HeaderColor TEXT NULL,
+  RepeatColumns INTEGER NULL, ContactSys INTEGER NULL, RefreshInterval INTEGER NULL, FilterLocationSys INTEGER NULL, FilterStatusSys INTEGER NULL,
+  ShowColumnHeaders BIT NULL, ShowRefreshingIn BIT NULL, DisplayGuests BIT NULL, DisplayUsers BIT NULL, FilterStatusLocationSys INTEGER NULL, FilterGroupSys INTEGER NULL,
+  ColorReferenceSys INTEGER NULL, AutoScroll BIT NULL, AutoScrollInterval INTEGER NULL, Grouping BIT NULL, SubGroupByType INTEGER NULL, GroupByTypeSys INTEGER NULL,
+  GroupScrollInterval INTEGER NULL, ShowEmptyGroups BIT NULL, BoardType INTEGER NULL, HTMLStatusBoardSys INTEGER NULL, DisplayResources BIT NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE ViewCustomColumns (ViewCustomColumnSys INTEGER PRIMARY KEY, ViewSys INTEGER NOT NULL, CustomColumnSys INTEGER NOT NULL, ColumnWidth INTEGER NULL,
+  ColumnDisplayOrder INTEGER NULL, UseStatusColor BIT NULL, CustomDisplayName TEXT NULL);
+CREATE TABLE ViewFilters (ViewFilterSys INTEGER PRIMARY KEY, ViewSys INTEGER NOT NULL, ViewFilterTypeSys INTEGER NOT NULL, EntitySys INTEGER NULL);
+CREATE TABLE ViewGroupByHeaders (ViewGroupByHeaderSys INTEGER PRIMARY KEY, ViewSys INTEGER NOT NULL, ViewGroupByTypeSys INTEGER NULL, EntitySys INTEGER NULL,
+  CustomDisplayName TEXT NULL, BackColor TEXT NULL, ForeColor TEXT NULL);
+CREATE TABLE HTMLStatusBoards (HTMLStatusBoardSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NULL, HTMLStatusBoardName TEXT NULL, HTMLStatusBoardTypeSys INTEGER NULL,
+  BoardCode TEXT NULL, BoardLayout TEXT NULL, AdapterLayout TEXT NULL, BoardStyle TEXT NULL, BoardVersion INTEGER NOT NULL DEFAULT 1);
+CREATE TABLE DeviceFilters (DeviceFilterSys INTEGER PRIMARY KEY, DeviceInfoSys INTEGER NOT NULL, DeviceFilterTypeSys INTEGER NOT NULL, EntitySys INTEGER NULL);
+
+-- Rooms and other resources, their status and events.
+CREATE TABLE Resources (ResourceSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, ResourceName TEXT NOT NULL, ResourceDescription TEXT NULL, ModelNumber TEXT NULL,
+  SerialNumber TEXT NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+CREATE TABLE ResourceStatusHistory (ResourceStatusHistorySys INTEGER PRIMARY KEY, ResourceSys INTEGER NOT NULL, IsAvailable BIT NOT NULL, UserSys INTEGER NULL,
+  SessionSys INTEGER NULL, DateUpdated DATETIME NOT NULL);
+CREATE TABLE Events (EventSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NULL, EventName TEXT NULL, EventDescription TEXT NULL, StartDateTime DATETIME NOT NULL,
+  EndDateTime DATETIME NOT NULL, UserSys INTEGER NULL, ContactSys INTEGER NULL, AllDay BIT NULL, ResourceSysString TEXT NULL, ContactSysString TEXT NULL,
+  AccountSys INTEGER NULL, LocationSys INTEGER NULL, Recurrence BIT NULL, PrivateNote TEXT NULL, FutureStatus INTEGER NULL, AutoReturnStatus INTEGER NULL,
+  FutureStatusMessage TEXT NULL, ScheduleDescription TEXT NULL, CurrentValue BIT NOT NULL DEFAULT 1);
+
+-- The server's web endpoints: what they were sent, and the watch list the background check reads.
+CREATE TABLE WebRequests (WebRequestSys INTEGER PRIMARY KEY, Method TEXT NOT NULL, Path TEXT NOT NULL, Body TEXT NULL, HookSecret TEXT NULL, DateCreated DATETIME NOT NULL);
+CREATE TABLE WatchlistRecords (WatchlistRecordSys INTEGER PRIMARY KEY, FirstName TEXT NULL, MiddleName TEXT NULL, LastName TEXT NULL, DOB DATETIME NULL,
+  Category TEXT NULL, ImageUrl TEXT NULL, Height TEXT NULL, Weight TEXT NULL);

@@ -501,6 +501,7 @@ namespace PrintingLabels.Forms
 			btnCancel.Image = DataSetReportStorage.GetSvgImageFromStream(Resources.close_x_icon, .52);
 			lbReportList.DrawItem += new ListBoxDrawItemEventHandler(lbReportList_DrawItem);
 			lbReportList.MeasureItem += new MeasureItemEventHandler(lbReportList_MeasureItem);
+			lbReportList.SelectedIndexChanged += new EventHandler(lbReportList_SelectedIndexChanged);
 			FillListBox();
 		}
 

@@ -311,6 +311,19 @@ namespace HelperLibrary
                 FormatPart(part);
         }
 
+        /// <summary>
+        /// Lays the parts out again, e.g. after the font or size changed.
+        /// </summary>
+        public void ValidateLayout()
+        {
+            ApplyCaptions();
+            foreach (Part part in _parts)
+                part.Box.Font = Font;
+            pnlParts.PerformLayout();
+            PerformLayout();
+            Invalidate(true);
+        }
+
         public void BeginInit()
         {
             _initializing = true;
