@@ -6,6 +6,7 @@ Partial Public Class GlobalMessages
     ''' </summary>
     Public Enum Controls
         comboBox = 0
+        StatusList
     End Enum
 
     ''' <summary>

@@ -104,7 +104,7 @@ Partial Class frmGuestSignIn
         Me.keyboardControl.BackColor = System.Drawing.Color.Transparent
         Me.keyboardControl.Dock = System.Windows.Forms.DockStyle.Fill
         Me.keyboardControl.Font = New System.Drawing.Font("Muli", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.keyboardControl.KeyboardType = HelperLibrary.Keyboard.KeyboardControl.KeyboardTypes.Name
+        Me.keyboardControl.KeyboardType = HelperLibrary.Keyboard.KeyboardControl.KeyboardTypes.Full
         Me.keyboardControl.Margin = New System.Windows.Forms.Padding(3, 0, 0, 0)
         Me.keyboardControl.TabIndex = 30
         '

@@ -106,9 +106,9 @@ namespace DAEIOBoard
                          CASE WHEN coalesce(h.IsAvailable, 1) = 1 THEN 'LimeGreen' ELSE 'Red' END AS BackColor, h.UserSys, h.DateUpdated
                   FROM Resources r LEFT JOIN ResourceStatusHistory h ON h.ResourceStatusHistorySys = (SELECT MAX(x.ResourceStatusHistorySys) FROM ResourceStatusHistory x WHERE x.ResourceSys = r.ResourceSys)
                   WHERE r.CurrentValue = 1 AND (@O IS NULL OR r.OrganizationSys = @O) AND (coalesce(@R, 0) = 0 OR r.ResourceSys = @R) ORDER BY r.ResourceName";
-            Register("GetResourceList", "@OrganizationSys @ResourceSys", c => One(c.Query(resourceStatus, "@O", c.Int("@OrganizationSys"), "@R", c.Int("@ResourceSys"))));
-            Register("GetResourceStatuses", "@OrganizationSys @ResourceSys @ResourceStatusSys", c => One(c.Query(resourceStatus, "@O", c.Int("@OrganizationSys"), "@R", c.Int("@ResourceSys"))));
-            Register("GetResourcesCurrentStatus", "@OrganizationSys @ResourceSys", c => One(c.Query(resourceStatus, "@O", c.Int("@OrganizationSys"), "@R", c.Int("@ResourceSys"))));
+            Register("GetResourceList", "@OrganizationSys @ResourceSys", c => One(ColorColumn(c.Query(resourceStatus, "@O", c.Int("@OrganizationSys"), "@R", c.Int("@ResourceSys")), "BackColor")));
+            Register("GetResourceStatuses", "@OrganizationSys @ResourceSys @ResourceStatusSys", c => One(ColorColumn(c.Query(resourceStatus, "@O", c.Int("@OrganizationSys"), "@R", c.Int("@ResourceSys")), "BackColor")));
+            Register("GetResourcesCurrentStatus", "@OrganizationSys @ResourceSys", c => One(ColorColumn(c.Query(resourceStatus, "@O", c.Int("@OrganizationSys"), "@R", c.Int("@ResourceSys")), "BackColor")));
             Register("SetResourceStatus", "@ResourceSys @IsAvailable @UserSys @SessionSys", c =>
             {
                 c.Insert("INSERT INTO ResourceStatusHistory (ResourceSys, IsAvailable, UserSys, SessionSys, DateUpdated) VALUES (@R, @A, @U, @S, @Now)",
@@ -130,6 +130,20 @@ namespace DAEIOBoard
                     sys = c.Insert("INSERT INTO Events (" + string.Join(", ", names) + ") VALUES (" + string.Join(", ", names.Select(n => "@" + n)) + ")", args);
                 return One(c.Query("SELECT * FROM Events WHERE EventSys = @E", "@E", sys));
             });
+        }
+
+        /// <summary>Turns a column of colour names into System.Drawing.Color values, the type the kiosk's rows carry.</summary>
+        private static DataTable ColorColumn(DataTable t, string name)
+        {
+            var colors = new DataColumn(name + "~", typeof(System.Drawing.Color));
+            t.Columns.Add(colors);
+            foreach (DataRow r in t.Rows)
+                r[colors] = r[name] is DBNull ? (object)DBNull.Value : System.Drawing.ColorTranslator.FromHtml((string)r[name]);
+            int ordinal = t.Columns[name].Ordinal;
+            t.Columns.Remove(name);
+            colors.ColumnName = name;
+            colors.SetOrdinal(ordinal);
+            return t;
         }
 
         private static object[] ViewArgs(ProcedureContext c)

@@ -16,6 +16,19 @@ namespace DAEIOBoard
 
         private void RegisterOtherProcedures()
         {
+            // ---- versions: the latest of the product, its number also split into major, minor and revision ----
+            Register("VersionCheck", "@ProductSys", c =>
+            {
+                var t = c.Query("SELECT VersionSys, ProductSys, VersionNumber, HttpURL FROM Versions WHERE ProductSys = @P ORDER BY VersionSys DESC LIMIT 1", "@P", c.Int("@ProductSys"));
+                foreach (var n in new[] { "VersionMajor", "VersionMinor", "VersionRevision" }) t.Columns.Add(n, typeof(int));
+                foreach (DataRow r in t.Rows)
+                {
+                    var parts = Convert.ToString(r["VersionNumber"]).Split('.');
+                    for (int i = 0; i < 3; i++) r["Version" + new[] { "Major", "Minor", "Revision" }[i]] = i < parts.Length && int.TryParse(parts[i], out var v) ? v : 0;
+                }
+                return One(t);
+            });
+
             // ---- label templates ----
             Register("GetReportTemplateList", "@OrganizationSys @Name", c => One(c.Query(
                 "SELECT PrintTemplateSys, OrganizationSys, Name, TemplateData FROM PrintTemplates WHERE OrganizationSys = @OrganizationSys AND (@Name IS NULL OR Name = @Name) ORDER BY Name",

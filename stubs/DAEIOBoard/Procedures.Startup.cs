@@ -112,16 +112,16 @@ namespace DAEIOBoard
 
             Register("eb_GetContactNotesUnread", "@ContactSys", c => One(c.Query(UnreadNotesSelect, "@ContactSys", c.Int("@ContactSys"))));
 
-            Register("eb_GetContactNotes", "@ContactSys @StartRow @RowCount @NoteSys @UnreadOnly @MarkAsRead", c =>
+            // Notes to the contact, newest first, a page of @RowCount from row @StartRow (1 is the first); @MarkAsRead = 1 marks the page read.
+            Register("eb_GetContactNotes", "@ContactSys @StartRow @RowCount @UserSys @UnreadOnly @MarkAsRead", c =>
             {
                 var t = c.Query(
                     @"SELECT n.NoteSys, n.ContactSys, n.NoteText, n.DateEntered, n.DateRead, n.EnteredBySys,
                              trim(coalesce(e.FirstName, '') || ' ' || coalesce(e.LastName, '')) AS EnteredByName
                       FROM Notes n LEFT JOIN Users e ON e.ContactSys = n.EnteredBySys
-                      WHERE n.ContactSys = @ContactSys AND n.CurrentValue = 1 AND (@NoteSys IS NULL OR n.NoteSys = @NoteSys)
-                        AND (coalesce(@UnreadOnly, 0) = 0 OR n.DateRead IS NULL)
-                      ORDER BY n.DateEntered DESC, n.NoteSys DESC LIMIT coalesce(@RowCount, -1) OFFSET coalesce(@StartRow, 0)",
-                    "@ContactSys", c.Int("@ContactSys"), "@NoteSys", c.Int("@NoteSys"), "@UnreadOnly", c.Int("@UnreadOnly"), "@RowCount", c.Int("@RowCount"), "@StartRow", c.Int("@StartRow"));
+                      WHERE n.ContactSys = @ContactSys AND n.CurrentValue = 1 AND (coalesce(@UnreadOnly, 0) = 0 OR n.DateRead IS NULL)
+                      ORDER BY n.DateEntered DESC, n.NoteSys DESC LIMIT coalesce(@RowCount, -1) OFFSET @Skip",
+                    "@ContactSys", c.Int("@ContactSys"), "@UnreadOnly", c.Int("@UnreadOnly"), "@RowCount", c.Int("@RowCount"), "@Skip", Math.Max((c.Int("@StartRow") ?? 1) - 1, 0));
                 if (c.Int("@MarkAsRead") == 1)
                     foreach (DataRow r in t.Rows)
                         c.Execute("UPDATE Notes SET DateRead = @Now WHERE NoteSys = @NoteSys AND DateRead IS NULL", "@Now", DateTime.Now, "@NoteSys", r["NoteSys"]);

@@ -5,7 +5,6 @@ using System.Collections.Generic;
 using System.Data;
 using System.Globalization;
 using System.Linq;
-using System.Reflection;
 using DAEIOBoard.BasicData;
 
 namespace DAEIOBoard
@@ -18,34 +17,20 @@ namespace DAEIOBoard
         public DataSet Data { get; set; }
     }
 
-    /// <summary>Maps result rows onto objects: each column fills the public settable property of the same name.</summary>
+    /// <summary>
+    /// Result rows onto objects through the kiosk's one mapper (HelperLibrary.DataSetEx.ToList: each column fills the
+    /// property of the same name); and stored texts to the type a caller asks for.
+    /// </summary>
     public static class DataMapper
     {
-        public static List<T> ToList<T>(DataSet ds) where T : new()
-        {
-            if (ds == null || ds.Tables.Count == 0) return new List<T>();
-            return ToList<T>(ds.Tables[0]);
-        }
+        public static List<T> ToList<T>(DataSet ds) where T : new() => HelperLibrary.DataSetEx.ToList<T>(ds);
 
         public static List<T> ToList<T>(DataTable table) where T : new()
         {
-            var list = new List<T>();
-            if (table == null) return list;
-            var props = typeof(T).GetProperties(BindingFlags.Public | BindingFlags.Instance)
-                .Where(p => p.CanWrite && p.GetIndexParameters().Length == 0)
-                .ToDictionary(p => p.Name, StringComparer.OrdinalIgnoreCase);
-            foreach (DataRow row in table.Rows)
-            {
-                var item = new T();
-                foreach (DataColumn col in table.Columns)
-                {
-                    if (!props.TryGetValue(col.ColumnName, out var p)) continue;
-                    object v = row[col];
-                    p.SetValue(item, ConvertTo(v, p.PropertyType));
-                }
-                list.Add(item);
-            }
-            return list;
+            if (table == null) return new List<T>();
+            var ds = new DataSet();
+            ds.Tables.Add(table.Copy());
+            return HelperLibrary.DataSetEx.ToList<T>(ds);
         }
 
         public static T ConvertTo<T>(object value, T defaultValue)

@@ -1,0 +1,436 @@
+Imports HelperLibrary
+Imports DAEIOBoard.BasicData
+
+''' <summary>
+''' The load of the admin screen: the settings the kiosk holds (globals read from its registry key)
+''' are put into the controls, the way SaveSettings reads them back, and the server-backed lists
+''' are loaded by bwLoadTabSettings. Changing a setting marks the screen changed, so closing it
+''' asks whether to save.
+''' </summary>
+Partial Public Class frmAdmin
+    Inherits frmBase
+
+    Private Sub frmAdmin_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Try
+            lblMessage.Visible = False
+            lblVersion.Text = Application.ProductVersion
+            LoadSettings()
+            LoadCommsSettings()
+            LoadDoorSettings()
+            LoadFaceScannerSettings()
+            LoadDocScannerStoreImageSettings()
+            tabAdmin.Enabled = False
+            If Not bwLoadTabSettings.IsBusy Then bwLoadTabSettings.RunWorkerAsync()
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+        adminChanged = False
+    End Sub
+
+    ''' <summary>
+    ''' Puts the kiosk's settings into the controls; SaveSettings writes them back.
+    ''' </summary>
+    Private Sub LoadSettings()
+        Try
+            txtServer.Text = g_strEIOBoardServer
+            txtUserName.Text = g_UserName
+            txtPassword.Text = g_Password
+            chkShowOpenApp.Checked = g_ShowOpenAppButton
+            chkShowOpenMustering.Checked = g_ShowOpenMusteringButton
+            chkMainWindowed.Checked = g_ShowMainScreenWindowed
+            chkHTMLDeveloper.Checked = g_HTMLDeveloper
+            chkValidateUserLoginAgainstUserPINOnly.Checked = g_blnValidateUserLoginAgainstUserPINOnly
+            chkRequirePINwithUserID.Checked = g_blnPINRequiredWithUserID
+            chkRequirePINwithBadge.Checked = g_blnPINRequiredWithBadge
+            chkRequirePINwithStatusViewUpdate.Checked = g_blnPINRequiredWithStatusViewUpdate
+            chkShowFullKeyboardForID.Checked = g_ShowFullKeyboardForID
+            chkShowFullKeyboardForPIN.Checked = g_ShowFullKeyboardForPIN
+            chkShowCustomerSelection.Checked = g_ShowCustomerSelection
+            chkPromptLocationForStatusUpdate.Checked = g_PromptLocationForStatusUpdate
+            chkRequireLocationForStatusUpdate.Checked = g_RequireLocationForStatusUpdate
+            chkClearLocationIfStatusIsSetToClear.Checked = g_ClearLocationIfStatusIsSetToClear
+            chkShowUserPicture.Checked = g_ShowUserPicture
+            chkShowTimeRecords.Checked = g_ShowTimeRecords
+            chkEnableStatusView.Checked = g_EnableStatusView
+            chkEnableMarquee.Checked = g_EnableMarquee
+            chkMaskUserId.Checked = g_MaskUserId
+            chkShowHelpButton.Checked = g_ShowHelpButton
+            chkEnableLog.Checked = g_EnableLog
+            chkAllowPunchSoftwareToRefreshStatusView.Checked = g_AllowPunchSoftwareToRefreshStatusView
+            chkAllowStatusChangesFromTheStatusView.Checked = g_AllowStatusChangesFromTheStatusView
+            chkShowServerTime.Checked = g_ShowServerTime
+            chkMeetingRoomDisplayEnabled.Checked = g_MeetingRoomDisplayEnabled
+            chkEnableIdCardScanner.Checked = g_EnableIDCardScanner
+            chkScreenLockingEnabled.Checked = g_ScreenLockingEnabled
+            chkScreenLockingShowOnStartup.Checked = g_ScreenLockingShowOnStartup
+            chkScreenLockingUponUnlockScreenUseAuthUserForAuditTrail.Checked = g_ScreenLockingUponUnlockScreenUseAuthUserForAuditTrail
+            chkScreenLockingUnlockSeqCtrl.Checked = g_ScreenLockingUnlockSeqCtrl
+            chkScreenLockingUnlockSeqAlt.Checked = g_ScreenLockingUnlockSeqAlt
+            chkScreenLockingUnlockSeqShift.Checked = g_ScreenLockingUnlockSeqShift
+            chkStatusComment.Checked = g_StatusComment
+            chkShowCommentInLoggedIn.Checked = g_ShowCommentInLoggedInForm
+            chkShowLastUpdatedInLoggedIn.Checked = g_ShowLastUpdatedInLoggedInForm
+            chkShowPaidUnPaid.Checked = g_ShowPaidUnPaid
+            chkRequireComment.Checked = g_RequireComment
+            chkShowNotes.Checked = g_ShowNotesButton
+            chk2DOnly.Checked = g_2DBarcodesOnly
+            collectGovernmentID.Checked = g_collectGovernmentID
+            chkEnableCR5400.Checked = g_enableCR5400
+            chkCR5400SendImage.Checked = g_enableCR5400SendImage
+            chkEnableCR5400Logging.Checked = g_enableCR5400Logging
+            chkStartCR5400OnStartup.Checked = g_startCR5400OnStartup
+            chkPlaySoundOnFailedSignIn.Checked = g_playSoundOnFailedSignIn
+            chkGuestLoginEnabled.Checked = g_GuestLoginEnabled
+            chkSignOutEnabled.Checked = g_GuestSignOutEnabled
+            chkWatchlistEnabled.Checked = g_WatchlistEnabled
+            chkAnonymousVisitorName.Checked = g_AnonymousVisitorName
+            chkShowLanguageButton.Checked = g_GuestShowLanguageButton
+            chkShowLanguageForStaff.Checked = g_StaffShowLanguageSelect
+            chkGuestSummaryEnabled.Checked = g_GuestSummaryEnabled
+            txtGuestSummaryPageLocation.Text = g_GuestSummaryPageLocation
+            txtCustomSoundPath.Text = g_CustomSoundOnFailedSignInPath
+            chkHideBackButtonOnCancel.Checked = g_GuestHideBackOnCancel
+            chkGuestAssignBadgeEnabled.Checked = g_GuestAssignBadgeEnabled
+            chkGuestRequirePasswordToAssignBadge.Checked = g_GuestRequirePasswordToAssignBadge
+            chkGuestSignInHideBackButton.Checked = g_GuestSignInHideBackButton
+            chkGuestSignInHiddenBackClickable.Checked = g_GuestSignInHiddenBackClickable
+            chkGuestKeyStroketoOpenMainScreen.Checked = g_GuestKeyStroketoOpenMainScreen
+            chkGuestUseUserLogin.Checked = g_GuestUseUserLogin
+            radioGuestShowStatusButtons.Checked = g_GuestShowStatusButtons
+            chkGuestSignInAutoConfirmEnabled.Checked = g_GuestSignInAutoConfirmEnabled
+            chkGuestSignOutAutoConfirmEnabled.Checked = g_GuestSignOutAutoConfirmEnabled
+            chkFilterSignOutByLocation.Checked = g_FilterSignOutByLocation
+            chkShowHereListOnSearch.Checked = g_ShowHereToSeeAfterSearch
+            chkShowSignOutListOnSearch.Checked = g_ShowSignOutAfterSearch
+            chkSendWelcomeMessageVisitor.Checked = g_SendWelcomeMessageVisitor
+            chkSendWelcomeMessageStaff.Checked = g_SendWelcomeMessageStaff
+            chkUseStartsWithSearch.Checked = g_UseStartsWithSearch
+            chkAllowOnlyAlphabetsInVisitorNameSearch.Checked = g_AllowOnlyAlphabetsInVisitorNameSearch
+            chkAutoCredentialManagement.Checked = g_ScreeningAutoCredentialManagement
+            chkAutoCredentialManagementStaff.Checked = g_ScreeningAutoCredentialManagementStaff
+            chkDeactivateOnSignOut.Checked = g_DeactivateOnSignOut
+            chkAllowNonNumericIDs.Checked = g_AllowNonNumericIDs
+            chkTempScannerDebug.Checked = g_TempScannerDebug
+            chkTempScannerLogging.Checked = g_TempScannerLogging
+            chkEnableThirdPartyWatchlistCheck.Checked = g_EnableThirdPartyWatchlistCheck
+            chkEnablePrinting.Checked = g_LabelPrintingEnabled
+            chkPrintPreview.Checked = g_LabelPrintingShowPrintPreview
+            chkClosePrintPreview.Checked = g_LabelPrintingClosePrintPreview
+            chkDontPrintForStaff.Checked = g_LabelPrintingNotForStaff
+            chkSendLabelAlerts.Checked = g_LabelAlertsEnabled
+            txtLabelAlertEmail.Text = g_LabelAlertsEmailAddress
+            chkResourceReservationEnabled.Checked = g_ResourceReservationEnabled
+            chkResourceReservationReqAuth.Checked = g_ResourceReservationReqAuth
+            chkResourceEventEditEnabled.Checked = g_ResourceEventEditEnabled
+            chkResourceEventEditReqAuth.Checked = g_ResourceEventEditReqAuth
+            chkTakePictureAtLoginBeginning.Checked = g_WebcamTakePicAtLoginBeginning
+            chkTakePictureAtLoginEnd.Checked = g_WebcamTakePicAtLoginEnd
+            chkTakePicturesAfterLogin.Checked = g_WebcamTakePicAfterLogin
+            txtWebcamFolderLocation.Text = g_WebcamAutoPicSaveLocation
+            chkEnableOfflineCaching.Checked = g_EnableOfflineCaching
+            chkEnableAutoUpdates.Checked = g_EnableAutoUpdates
+            chkAllowFaceID.Checked = g_AllowFaceID
+            chkAskStaffQuestions.Checked = g_StaffAskQuestions
+            chkAutoConfirmStaff.Checked = g_StaffSignInAutoConfirmEnabled
+            chkSkipStatusUpdate.Checked = g_StaffSkipStatusUpdate
+            chkOnlyAskForInStatuses.Checked = g_StaffOnlyAskForInStatuses
+            txtComment.Text = g_Comment
+            txtAutoLogOff.Text = g_AutoLogOffAfter.ToString
+            txtWatchlistEmail.Text = g_WatchlistEmail
+            txtAnonymousVisitorName.Text = g_strAnonymousVisitorName
+            txtAsyncTimeout.Text = (g_LoadAsyncTimeout \ 1000).ToString
+            txtRoomViewRefreshInterval.Text = g_RoomViewRefreshInterval.ToString
+            txtResourceScheduleDays.Text = g_ResourceScheduleDays.ToString
+            numGuestQuestionTimeout.Value = Math.Max(numGuestQuestionTimeout.Minimum, Math.Min(numGuestQuestionTimeout.Maximum, g_GuestQuestionTimeout))
+            numGuestConfirmTimeout.Value = Math.Max(numGuestConfirmTimeout.Minimum, Math.Min(numGuestConfirmTimeout.Maximum, g_GuestConfirmTimeout))
+            numGuestCancelTimeout.Value = Math.Max(numGuestCancelTimeout.Minimum, Math.Min(numGuestCancelTimeout.Maximum, g_GuestCancelTimeout))
+            rbtnGuestUniqueVisitorNameAndDOB.Checked = g_GuestUniqueVisitorFilter = UniqueVisitorFilters.NameAndDOB
+            rbtnGuestUniqueVisitorNameAndCompany.Checked = g_GuestUniqueVisitorFilter = UniqueVisitorFilters.NameAndCompany
+            rbtnGuestUniqueVisitorNameAndPhone.Checked = g_GuestUniqueVisitorFilter = UniqueVisitorFilters.NameAndPhone
+            rbtnGuestUniqueVisitorNameAndGovernmentID.Checked = g_GuestUniqueVisitorFilter = UniqueVisitorFilters.NameAndGovernmentID
+            rbtnGuestUniqueVisitorNameOnly.Checked = Not (rbtnGuestUniqueVisitorNameAndDOB.Checked OrElse rbtnGuestUniqueVisitorNameAndCompany.Checked OrElse rbtnGuestUniqueVisitorNameAndPhone.Checked OrElse rbtnGuestUniqueVisitorNameAndGovernmentID.Checked)
+            cboStartupScreen.Items.Clear()
+            cboStartupScreen.Items.AddRange(New Object() {"Main", "Employee Login", "Visitor Login", "Status Board", "Resource Availability"})
+            cboStartupScreen.SelectedItem = If(cboStartupScreen.Items.Contains(g_StartUpForm), g_StartUpForm, "Main")
+            globalClass.FillLocationCombo(cmbShowLocationSelection, g_ShowLocationSelection.ToString, True)
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    Private Sub bwLoadTabSettings_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwLoadTabSettings.DoWork
+        If g_OrganizationSys > 0 Then g_GuestQuestionProfiles = daBoard.GetQuestionProfilesEx(g_OrganizationSys, Nothing, False, False)
+    End Sub
+
+    ''' <summary>
+    ''' Fills the lists that come from the server: question profiles, views, status and returning
+    ''' buttons, visitor questions and screening settings.
+    ''' </summary>
+    Private Sub bwLoadTabSettings_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoadTabSettings.RunWorkerCompleted
+        Try
+            If IsDisposed Then Return
+            If e.Error IsNot Nothing Then Log.WriteLine(e.Error)
+            cmbQuestionProfiles.Items.Clear()
+            cmbStaffQuestionProfile.Items.Clear()
+            If g_GuestQuestionProfiles IsNot Nothing Then
+                For Each profile As BDQuestionProfile In g_GuestQuestionProfiles
+                    Dim index As Integer = cmbQuestionProfiles.Items.Add(profile)
+                    cmbStaffQuestionProfile.Items.Add(profile)
+                    If profile.QuestionProfileSys = g_ActiveQuestionProfile Then cmbQuestionProfiles.SelectedIndex = index
+                    If profile.QuestionProfileSys = g_StaffQuestionProfile Then cmbStaffQuestionProfile.SelectedIndex = index
+                Next
+                If cmbQuestionProfiles.SelectedIndex < 0 AndAlso cmbQuestionProfiles.Items.Count > 0 Then cmbQuestionProfiles.SelectedIndex = 0
+            End If
+            If g_OrganizationSys > 0 Then
+                LoadViewsTabForServerChange()
+                LoadStatusButtonsTab(Nothing)
+                LoadReturningButtonsTab(Nothing)
+                LoadQuestionProfile()
+                LoadScreeningSettingsTab()
+            End If
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        Finally
+            tabAdmin.Enabled = True
+            adminChanged = False
+        End Try
+    End Sub
+
+    Private Sub cmbQuestionProfiles_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbQuestionProfiles.SelectedIndexChanged
+        If bwLoadTabSettings.IsBusy Then Return
+        LoadQuestionProfile()
+        Setting_Changed(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' A setting changed on the screen, so closing it asks whether to save.
+    ''' </summary>
+    Private Sub Setting_Changed(sender As Object, e As EventArgs) Handles cboGuestStatusIn.SelectedIndexChanged, cboGuestStatusOut.SelectedIndexChanged,
+            cboStartupScreen.SelectedIndexChanged, cboStartupScreen.TextChanged, chkAllowKeypadLogin.CheckStateChanged,
+            chkAllowLoginWithUserNameAndPassword.CheckedChanged, chkAllowStatusChangesFromTheStatusView.CheckStateChanged, chkEnableIdCardScanner.CheckedChanged,
+            chkEnableLog.CheckStateChanged, chkEnableMarquee.CheckStateChanged, chkEnableStatusView.CheckStateChanged, chkGuestAssignBadgeEnabled.CheckedChanged,
+            chkGuestLoginEnabled.CheckStateChanged, chkGuestLoginEnabled.CheckedChanged, chkGuestSignInHideBackButton.CheckedChanged, chkGuestUseUserLogin.CheckStateChanged,
+            chkMaskUserId.CheckStateChanged, chkPromptLocationForStatusUpdate.CheckedChanged, chkRequirePINwithBadge.CheckStateChanged,
+            chkRequirePINwithStatusViewUpdate.CheckStateChanged, chkRequirePINwithUserID.CheckStateChanged, chkScreenLockingShowOnStartup.CheckStateChanged,
+            chkScreenLockingUnlockSeqAlt.CheckStateChanged, chkScreenLockingUnlockSeqCtrl.CheckStateChanged, chkScreenLockingUnlockSeqShift.CheckStateChanged,
+            chkScreenLockingUponUnlockScreenUseAuthUserForAuditTrail.CheckStateChanged, chkShowFullKeyboardForID.CheckStateChanged, chkShowFullKeyboardForPIN.CheckStateChanged,
+            chkShowServerTime.CheckStateChanged, chkSignOutEnabled.CheckStateChanged, chkStatusComment.CheckedChanged, chkValidateUserLoginAgainstUserPINOnly.CheckStateChanged,
+            chkWatchlistEnabled.CheckStateChanged, cmbLocaleList.SelectedIndexChanged, cmbPreferredEmployeeLoginMode.SelectedIndexChanged, cmbPrinter.SelectedIndexChanged,
+            cmbScreenLockingUnlockSeqKey.SelectedIndexChanged, cmbShowLocationSelection.SelectedIndexChanged, cmbWebcam.SelectedIndexChanged, cmboFingerSamples.SelectedIndexChanged,
+            cobStartupScreen.SelectedIndexChanged, cobStartupScreen.TextChanged, lstViews.ItemCheck, optCom1BioScript.CheckedChanged, optCom1HIDModule.CheckedChanged,
+            optCom1MagneticStrip.CheckedChanged, optCom1PCProx.CheckedChanged, optCom2BioScript.CheckedChanged, optCom2HIDModule.CheckedChanged, optCom2MagneticStrip.CheckedChanged,
+            optCom2None.CheckedChanged, optCom2PCProx.CheckedChanged, optComm1None.CheckedChanged, radioGuestShowSignInOutButtons.CheckedChanged,
+            radioGuestShowStatusButtons.CheckedChanged, txtPassword.TextChanged, txtResourceScheduleDays.TextChanged, txtRoomViewRefreshInterval.TextChanged,
+            txtScreenLockingTimeout.TextChanged, txtServer.TextChanged, txtUserName.TextChanged, numTextBoxSize.ValueChanged
+        adminChanged = True
+    End Sub
+
+    ''' <summary>
+    ''' Only one view is the default: checking one unchecks the others.
+    ''' </summary>
+    Private Sub lstViews_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles lstViews.ItemCheck
+        If e.NewValue <> CheckState.Checked Then Return
+        For Each item As ListViewItem In lstViews.Items
+            If item.Index <> e.Index AndAlso item.Checked Then item.Checked = False
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The address, user name and password are trimmed when the box is left.
+    ''' </summary>
+    Private Sub txtServer_LostFocus(sender As Object, e As EventArgs) Handles txtServer.LostFocus, txtUserName.LostFocus, txtPassword.LostFocus
+        Dim box As TextBox = CType(sender, TextBox)
+        If box.Text <> box.Text.Trim Then box.Text = box.Text.Trim
+    End Sub
+
+    Private Sub chkScreenLockingEnabled_CheckedChanged(sender As Object, e As EventArgs) Handles chkScreenLockingEnabled.CheckedChanged, chkScreenLockingEnabled.CheckStateChanged
+        For Each c As Control In TabScreenLocking.Controls
+            If c IsNot chkScreenLockingEnabled Then c.Enabled = chkScreenLockingEnabled.Checked
+        Next
+        adminChanged = True
+    End Sub
+
+    Private Sub chkWatchlistEnabled_CheckedChanged(sender As Object, e As EventArgs) Handles chkWatchlistEnabled.CheckedChanged
+        txtWatchlistEmail.Enabled = chkWatchlistEnabled.Checked
+        lblWatchlistEmail.Enabled = chkWatchlistEnabled.Checked
+        adminChanged = True
+    End Sub
+
+    Private Sub chkAnonymousVisitorName_CheckedChanged(sender As Object, e As EventArgs) Handles chkAnonymousVisitorName.CheckedChanged
+        txtAnonymousVisitorName.Enabled = chkAnonymousVisitorName.Checked
+        lblAnonymousEmployee.Enabled = chkAnonymousVisitorName.Checked
+        adminChanged = True
+    End Sub
+
+    Private Sub chkGuestSummaryEnabled_CheckedChanged(sender As Object, e As EventArgs) Handles chkGuestSummaryEnabled.CheckedChanged
+        txtGuestSummaryPageLocation.Enabled = chkGuestSummaryEnabled.Checked
+        btnGuestBrowseForSummaryPage.Enabled = chkGuestSummaryEnabled.Checked
+        adminChanged = True
+    End Sub
+
+    Private Sub chkEnablePrinting_CheckedChanged(sender As Object, e As EventArgs) Handles chkEnablePrinting.CheckedChanged, chkPrintPreview.CheckedChanged
+        chkPrintPreview.Enabled = chkEnablePrinting.Checked
+        lblPrintPreview.Enabled = chkEnablePrinting.Checked
+        chkClosePrintPreview.Enabled = chkEnablePrinting.Checked AndAlso chkPrintPreview.Checked
+        lblClosePrintPreview.Enabled = chkClosePrintPreview.Enabled
+        adminChanged = True
+    End Sub
+
+    ''' <summary>
+    ''' The labels beside the printing toggles switch them too.
+    ''' </summary>
+    Private Sub lblEnablePrinting_Click(sender As Object, e As EventArgs) Handles lblEnablePrinting.Click, lblPrintPreview.Click
+        Dim toggle As YesNoToggle = If(sender Is lblEnablePrinting, chkEnablePrinting, chkPrintPreview)
+        If toggle.Enabled Then toggle.Checked = Not toggle.Checked
+    End Sub
+
+    Private Sub chkGuestAlertOverrideEnabled_CheckedChanged(sender As Object, e As EventArgs) Handles chkGuestAlertOverrideEnabled.CheckedChanged,
+            rbtnGuestCustomAlertOverrideOptions.CheckedChanged, rbtnGuestDefaultAlertOverrideOptions.CheckedChanged
+        rbtnGuestCustomAlertOverrideOptions.Enabled = chkGuestAlertOverrideEnabled.Checked
+        rbtnGuestDefaultAlertOverrideOptions.Enabled = chkGuestAlertOverrideEnabled.Checked
+        btnGuestSignInAlertCustomList.Enabled = chkGuestAlertOverrideEnabled.Checked AndAlso rbtnGuestCustomAlertOverrideOptions.Checked
+        saveGuestAlertOverrideSettings = True
+        adminChanged = True
+    End Sub
+
+    Private Sub chkTakePicturesAfterLogin_CheckedChanged(sender As Object, e As EventArgs) Handles chkTakePicturesAfterLogin.CheckedChanged
+        numNumberOfPics.Enabled = chkTakePicturesAfterLogin.Checked
+        numTimeBetweenPics.Enabled = chkTakePicturesAfterLogin.Checked
+        adminChanged = True
+    End Sub
+
+    Private Sub chkResourceReservationEnabled_CheckedChanged(sender As Object, e As EventArgs) Handles chkResourceReservationEnabled.CheckedChanged,
+            chkResourceEventEditEnabled.CheckedChanged, chkMeetingRoomDisplayEnabled.CheckedChanged
+        cmbMeetingRoomResource.Enabled = chkMeetingRoomDisplayEnabled.Checked
+        txtRoomViewRefreshInterval.Enabled = chkMeetingRoomDisplayEnabled.Checked
+        adminChanged = True
+    End Sub
+
+    ''' <summary>
+    ''' A custom acceptance threshold takes its value from txtValue.
+    ''' </summary>
+    Private Sub cmbAcceptanceThreshold_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbAcceptanceThreshold.SelectedIndexChanged
+        txtValue.Enabled = Convert.ToString(cmbAcceptanceThreshold.SelectedItem) = "Custom"
+        adminChanged = True
+    End Sub
+
+    Private Sub TabControlVisitor_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControlVisitor.SelectedIndexChanged, TabControlVisitor.Enter
+        Try
+            If TabControlVisitor.SelectedTab Is tabGuestQuestions AndAlso lstGuestQuestions.Items.Count = 0 Then
+                LoadQuestionProfile()
+            ElseIf TabControlVisitor.SelectedTab Is tabIDScanner Then
+                LoadDocScannerStoreImageSettings()
+            End If
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    Private Sub frmAdmin_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        Try
+            If adminChanged AndAlso Visible Then
+                If MessageBox.Show(GlobalMessages.GetText(GlobalMessages.PromptMessages.SettingChangedOnExit), "Save Changes?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
+                    e.Cancel = Not Save()
+                End If
+            End If
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    Private Sub frmAdmin_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If bwLoadTabSettings.IsBusy Then bwLoadTabSettings.CancelAsync()
+        If AdminForm Is Me Then AdminForm = Nothing
+    End Sub
+
+    Private Sub btnBrowseWebcamFolder_Click(sender As Object, e As EventArgs) Handles btnBrowseWebcamFolder.Click
+        Using dlg As New FolderBrowserDialog
+            dlg.SelectedPath = txtWebcamFolderLocation.Text
+            If dlg.ShowDialog(Me) = DialogResult.OK Then txtWebcamFolderLocation.Text = dlg.SelectedPath
+        End Using
+    End Sub
+
+    Private Sub btnGuestBrowseForSummaryPage_Click(sender As Object, e As EventArgs) Handles btnGuestBrowseForSummaryPage.Click, btnBrowseTemplate.Click
+        Dim target As TextBox = If(sender Is btnBrowseTemplate, txtTemplatePath, txtGuestSummaryPageLocation)
+        ofdUpload.Filter = If(sender Is btnBrowseTemplate, "Label Templates|*.label;*.lbl;*.repx|All Files (*.*)|*.*", "Web Pages|*.htm;*.html|All Files (*.*)|*.*")
+        ofdUpload.FileName = target.Text
+        If ofdUpload.ShowDialog(Me) = DialogResult.OK Then
+            target.Text = ofdUpload.FileName
+            adminChanged = True
+        End If
+    End Sub
+
+    Private Sub btnResetLabelCount_Click(sender As Object, e As EventArgs) Handles btnResetLabelCount.Click
+        nudInitialLabelCount.Value = Math.Max(nudInitialLabelCount.Minimum, Math.Min(nudInitialLabelCount.Maximum, g_LabelAlertsInitialLabelCount))
+        adminChanged = True
+    End Sub
+
+    Private Sub cmdStartStopCR5400_Click(sender As Object, e As EventArgs) Handles cmdStartStopCR5400.Click
+        Try
+            If GemaltoScannerCR5400 Is Nothing Then Return
+            If GemaltoScannerCR5400.IsRunning Then
+                StopGemaltoCR5400()
+            Else
+                StartGemaltoCR5400()
+            End If
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    Private Sub imgValidTempHelp_Click(sender As Object, e As EventArgs) Handles imgValidTempHelp.Click
+        AdvMessageBox.Show(GlobalMessages.GetText(GlobalMessages.PromptMessages.ValidTempHelp), "Help", AdvMessageBoxIcon.Information)
+    End Sub
+
+    Private Sub dgvTemplateFields_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles dgvTemplateFields.DataError
+        ' A stored user field that is no longer in the combo column is shown empty, not as an error.
+        e.ThrowException = False
+        Log.WriteLine(e.Exception)
+    End Sub
+
+    ''' <summary>
+    ''' Moves the selected status or returning button one place up or down and stores the new
+    ''' display order of both buttons.
+    ''' </summary>
+    Private Sub cmdUpStatus_Click(sender As Object, e As EventArgs) Handles cmdUpStatus.Click, cmdDownStatus.Click, cmdUpReturning.Click, cmdDownReturning.Click
+        Dim statusButtons As Boolean = sender Is cmdUpStatus OrElse sender Is cmdDownStatus
+        Dim lst As ListView = If(statusButtons, lstStatusButtons, lstReturningButtons)
+        If lst.SelectedItems.Count = 0 Then Return
+        Dim index As Integer = lst.SelectedItems(0).Index
+        Dim other As Integer = If(sender Is cmdUpStatus OrElse sender Is cmdUpReturning, index - 1, index + 1)
+        If other < 0 OrElse other >= lst.Items.Count Then Return
+        Dim keyColumn As String = If(statusButtons, "StatusButtonSys", "ReturningButtonSys")
+        Dim moved As DataRow = CType(lst.Items(index).Tag, DataRow)
+        Dim swapped As DataRow = CType(lst.Items(other).Tag, DataRow)
+        If Not StoreDisplayOrder(statusButtons, moved, other + 1) OrElse Not StoreDisplayOrder(statusButtons, swapped, index + 1) Then
+            AdvMessageBox.Show(If(statusButtons, "Error saving Status Button.", Globals.ErrorSavingReturningButton), "Error", AdvMessageBoxIcon.Exclamation)
+        End If
+        If statusButtons Then LoadStatusButtonsTab(Convert.ToInt32(moved(keyColumn))) Else LoadReturningButtonsTab(Convert.ToInt32(moved(keyColumn)))
+    End Sub
+
+    Private Function StoreDisplayOrder(ByVal statusButton As Boolean, ByVal row As DataRow, ByVal displayOrder As Integer) As Boolean
+        Dim t As DataColumnCollection = row.Table.Columns
+        Dim v = Function(column As String) If(t.Contains(column) AndAlso Not IsDBNull(row(column)), row(column).ToString, Nothing)
+        Dim sql As String
+        If statusButton Then
+            sql = "EXEC eb_StatusButtons_Update @StatusButtonSys = " & o.DataAccess.DBInNum(v("StatusButtonSys"), False)
+            sql &= ", @OrganizationSys = " & o.DataAccess.DBInNum(g_OrganizationSys, False)
+            sql &= ", @ButtonCaption = " & o.DataAccess.DBIn(v("ButtonCaption"), False, False, False, False)
+            sql &= ", @MappingStatusSys = " & o.DataAccess.DBInNum(v("MappingStatusSys"), True)
+            sql &= ", @UseStatusColor = " & o.DataAccess.DBInNum(If(v("UseStatusColor"), "0"), False)
+            sql &= ", @UseUnknownReturningTime = " & o.DataAccess.DBInNum(If(v("UseUnknownReturningTime"), "0"), False)
+        Else
+            sql = "EXEC eb_ReturningButtons_Update @ReturningButtonSys = " & o.DataAccess.DBInNum(v("ReturningButtonSys"), False)
+            sql &= ", @OrganizationSys = " & o.DataAccess.DBInNum(g_OrganizationSys, False)
+            sql &= ", @ButtonCaption = " & o.DataAccess.DBIn(v("ButtonCaption"), False, False, False, False)
+            sql &= ", @AmountOfTime = " & o.DataAccess.DBInNum(v("AmountOfTime"), True)
+            sql &= ", @UnitOfTime = " & If(v("UnitOfTime") Is Nothing, "NULL", o.DataAccess.DBIn(v("UnitOfTime"), False, False, False, False))
+            sql &= ", @AtHour = " & o.DataAccess.DBInNum(v("AtHour"), True)
+            sql &= ", @IsUnknown = " & o.DataAccess.DBInNum(If(v("IsUnknown"), "0"), False)
+            sql &= ", @IsCustom = " & o.DataAccess.DBInNum(If(v("IsCustom"), "0"), False)
+        End If
+        sql &= ", @DisplayOrder = " & o.DataAccess.DBInNum(displayOrder, False)
+        Return o.DataAccess.ExecuteSQLFromWeb(sql)
+    End Function
+
+End Class
