@@ -126,4 +126,15 @@ Public Class ImageProcessor
         Return original
     End Function
 
+    ''' <summary>
+    ''' Draws an SVG held as bytes at its own size times sizeFactor.
+    ''' </summary>
+    Public Shared Function GetSvgImageFromStream(ByVal svgBytes As Byte(), ByVal sizeFactor As Double) As Image
+        Using stream As New IO.MemoryStream(svgBytes)
+            Dim doc As Svg.SvgDocument = Svg.SvgDocument.Open(Of Svg.SvgDocument)(stream)
+            Dim size As SizeF = doc.GetDimensions()
+            Return doc.Draw(Math.Max(1, CInt(size.Width * sizeFactor)), Math.Max(1, CInt(size.Height * sizeFactor)))
+        End Using
+    End Function
+
 End Class
