@@ -172,7 +172,7 @@ Partial Public Class frmAdmin
     Private Sub btnSetSound_Click(sender As Object, e As EventArgs) Handles btnSetSound.Click
         ' Inside this block the name btnSetSound refers to the dialog, not the button. The dialog
         ' is disposed at End Using.
-        Using btnSetSound As OpenFileDialog = New OpenFileDialog
+        Using btnSetSound As System.Windows.Forms.OpenFileDialog = New System.Windows.Forms.OpenFileDialog
             ' Only .wav files can be picked.
             btnSetSound.Filter = "Sound Files|*.wav"
 

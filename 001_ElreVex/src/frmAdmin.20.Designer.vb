@@ -877,6 +877,7 @@ Partial Class frmAdmin
         Me.chkUseStartsWithSearch.Size = New System.Drawing.Size(198, 15)
         Me.chkUseStartsWithSearch.TabIndex = 15
         Me.chkUseStartsWithSearch.Text = "Search Names by First Letters"
+        Me.tabLabelAlerts.Controls.Add(Me.btnResetLabelCount)
         '
         'txtWatchlistEmail
         '

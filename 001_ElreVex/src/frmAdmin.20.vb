@@ -149,6 +149,8 @@ Partial Public Class frmAdmin
     Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
         Try
             Me.Close()
+            ' A save refused while closing keeps the screen open.
+            If Visible Then Return
             AdminForm = Nothing
             ShowDefaultMainScreen()
         Catch ex As Exception

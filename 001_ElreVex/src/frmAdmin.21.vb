@@ -153,9 +153,77 @@ Partial Public Class frmAdmin
             cboStartupScreen.Items.AddRange(New Object() {"Main", "Employee Login", "Visitor Login", "Status Board", "Resource Availability"})
             cboStartupScreen.SelectedItem = If(cboStartupScreen.Items.Contains(g_StartUpForm), g_StartUpForm, "Main")
             globalClass.FillLocationCombo(cmbShowLocationSelection, g_ShowLocationSelection.ToString, True)
+            LoadListSettings()
         Catch ex As Exception
             Log.WriteLine(ex)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Fills the lists SaveSettings reads the visitor defaults, languages, printer, unlock key and
+    ''' meeting room from, and selects the kiosk's current choices.
+    ''' </summary>
+    Private Sub LoadListSettings()
+        cmbUserTypes.FillWithEnum(Of UserTypes)(g_GuestUserTypeOption)
+        Dim source As New ComboBox
+        globalClass.FillStatusCombo(source, "", False)
+        cmbGuestStatuses.Items.Clear()
+        cmbGuestStatusesAfterPreregistered.Items.Clear()
+        For Each status As DAEIOBoard.BasicData.BDStatus In source.Items
+            cmbGuestStatuses.Items.Add(New Item(status.ToString, status))
+            If status.StatusSys = g_GuestStatusOption Then cmbGuestStatuses.SelectedIndex = cmbGuestStatuses.Items.Count - 1
+            cmbGuestStatusesAfterPreregistered.Items.Add(status)
+            If status.StatusSys = g_GuestStatusAfterPreregisteredOption Then cmbGuestStatusesAfterPreregistered.SelectedItem = status
+        Next
+        source.Items.Clear()
+        globalClass.FillGroupCombo(source, "", False)
+        cmbGuestGroups.Items.Clear()
+        For Each grp As Object In source.Items
+            If TypeOf grp IsNot Group Then Continue For
+            cmbGuestGroups.Items.Add(New Item(grp.ToString, grp))
+            If CType(grp, Group).GroupSys = g_GuestGroupOption Then cmbGuestGroups.SelectedIndex = cmbGuestGroups.Items.Count - 1
+        Next
+        source.Items.Clear()
+        globalClass.FillLocationCombo(source, "", False)
+        cmbGuestLocations.Items.Clear()
+        For Each loc As Object In source.Items
+            If TypeOf loc IsNot Location Then Continue For
+            cmbGuestLocations.Items.Add(New Item(loc.ToString, loc))
+            If Convert.ToString(CType(loc, Location).LocationSys) = g_GuestLocationOption.ToString Then cmbGuestLocations.SelectedIndex = cmbGuestLocations.Items.Count - 1
+        Next
+        source.Dispose()
+        cmbDefaultLocale.Items.Clear()
+        cmbSecondLanguage.Items.Clear()
+        cmbSecondLanguage.Items.Add("None")
+        cmbSecondLanguage.SelectedIndex = 0
+        For Each locale As DAEIOBoard.BasicData.BDLocale In colAvailableLocales
+            cmbDefaultLocale.Items.Add(locale)
+            If locale.LocaleSys = g_DefaultLocalization Then cmbDefaultLocale.SelectedItem = locale
+            cmbSecondLanguage.Items.Add(locale)
+            If locale.LocaleSys = g_SecondaryLanguage Then cmbSecondLanguage.SelectedItem = locale
+        Next
+        cmbPrinter.Items.Clear()
+        For Each printer As String In PrintingLabels.PrintingLabel.GetPrinterNames()
+            cmbPrinter.Items.Add(printer)
+        Next
+        If g_LabelPrintingPrinterName <> "" AndAlso cmbPrinter.Items.Contains(g_LabelPrintingPrinterName) Then cmbPrinter.SelectedItem = g_LabelPrintingPrinterName
+        cmbScreenLockingUnlockSeqKey.Items.Clear()
+        For key As Integer = Asc("A") To Asc("Z")
+            cmbScreenLockingUnlockSeqKey.Items.Add(Chr(key).ToString)
+        Next
+        If cmbScreenLockingUnlockSeqKey.Items.Contains(g_ScreenLockingUnlockSeqKey) Then cmbScreenLockingUnlockSeqKey.SelectedItem = g_ScreenLockingUnlockSeqKey
+        If g_WebcamName <> "" Then
+            cmbWebcam.Items.Add(g_WebcamName)
+            cmbWebcam.SelectedItem = g_WebcamName
+        End If
+        If g_OrganizationSys > 0 Then
+            cmbMeetingRoomResource.Items.Clear()
+            For Each resource As DAEIOBoard.BasicData.BDResource In DataSetEx.ToList(Of DAEIOBoard.BasicData.BDResource)(daBoard.GetResourceList_Async(CInt(g_OrganizationSys), Nothing, g_LoadAsyncTimeout))
+                cmbMeetingRoomResource.Items.Add(resource)
+                If resource.ResourceSys = g_MeetingRoomDisplayResourceSys Then cmbMeetingRoomResource.SelectedItem = resource
+            Next
+            btnRefreshTemplates_Click(Nothing, EventArgs.Empty)
+        End If
     End Sub
 
     Private Sub bwLoadTabSettings_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwLoadTabSettings.DoWork
@@ -432,5 +500,224 @@ Partial Public Class frmAdmin
         sql &= ", @DisplayOrder = " & o.DataAccess.DBInNum(displayOrder, False)
         Return o.DataAccess.ExecuteSQLFromWeb(sql)
     End Function
+
+    ''' <summary>
+    ''' The edit, delete and move buttons of a list act on its selected item, so they follow the
+    ''' selection.
+    ''' </summary>
+    Private Sub lst_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstStatusButtons.SelectedIndexChanged, lstReturningButtons.SelectedIndexChanged,
+            lstViews.SelectedIndexChanged, lstGuestQuestions.SelectedIndexChanged
+        Dim selected As Boolean = CType(sender, ListView).SelectedItems.Count > 0
+        If sender Is lstStatusButtons Then
+            cmdEditStatusButton.Enabled = selected : cmdDeleteStatusButton.Enabled = selected : cmdUpStatus.Enabled = selected : cmdDownStatus.Enabled = selected
+        ElseIf sender Is lstReturningButtons Then
+            cmdEditReturningButton.Enabled = selected : cmdDeleteReturningButton.Enabled = selected : cmdUpReturning.Enabled = selected : cmdDownReturning.Enabled = selected
+        ElseIf sender Is lstViews Then
+            cmdEditView.Enabled = selected : cmdDeleteView.Enabled = selected
+        Else
+            btnEditQuestion.Enabled = selected : btnDeleteQuestion.Enabled = selected : btnUpQuestion.Enabled = selected : btnDownQuestion.Enabled = selected
+        End If
+    End Sub
+
+    Private Sub lst_GotFocus(sender As Object, e As EventArgs) Handles lstStatusButtons.GotFocus, lstReturningButtons.GotFocus, lstViews.GotFocus
+        Dim lst As ListView = CType(sender, ListView)
+        If lst.SelectedItems.Count = 0 AndAlso lst.Items.Count > 0 Then lst.Items(0).Selected = True
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the selected status button, returning button or view on the server after asking.
+    ''' </summary>
+    Private Sub cmdDeleteStatusButton_Click(sender As Object, e As EventArgs) Handles cmdDeleteStatusButton.Click, cmdDeleteReturningButton.Click, cmdDeleteView.Click
+        Try
+            Dim sql As String
+            If sender Is cmdDeleteView Then
+                If lstViews.SelectedItems.Count = 0 Then Return
+                sql = "EXEC eb_Views_Delete @ViewSys = " & o.DataAccess.DBInNum(lstViews.SelectedItems(0).Tag.ToString, False)
+            ElseIf sender Is cmdDeleteStatusButton Then
+                If SelectedSys(lstStatusButtons, "StatusButtonSys") < 0 Then Return
+                sql = "EXEC eb_StatusButtons_Delete @StatusButtonSys = " & o.DataAccess.DBInNum(SelectedSys(lstStatusButtons, "StatusButtonSys"), False)
+            Else
+                If SelectedSys(lstReturningButtons, "ReturningButtonSys") < 0 Then Return
+                sql = "EXEC eb_ReturningButtons_Delete @ReturningButtonSys = " & o.DataAccess.DBInNum(SelectedSys(lstReturningButtons, "ReturningButtonSys"), False)
+            End If
+            If MessageBox.Show("Delete the selected item?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Return
+            If Not o.DataAccess.ExecuteSQLFromWeb(sql) Then
+                AdvMessageBox.Show("The item could not be deleted.", "Error", AdvMessageBoxIcon.Error)
+            End If
+            If sender Is cmdDeleteView Then
+                LoadViewsTabForServerChange()
+            ElseIf sender Is cmdDeleteStatusButton Then
+                LoadStatusButtonsTab(Nothing)
+            Else
+                LoadReturningButtonsTab(Nothing)
+            End If
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A visitor question is removed by making it no longer current; system questions stay.
+    ''' </summary>
+    Private Sub btnDeleteQuestion_Click(sender As Object, e As EventArgs) Handles btnDeleteQuestion.Click
+        Try
+            If lstGuestQuestions.SelectedItems.Count = 0 Then Return
+            Dim question As BDQuestion = CType(lstGuestQuestions.SelectedItems(0).Tag, BDQuestion)
+            If question.IsSystem Then
+                AdvMessageBox.Show("A system question cannot be deleted; it can be hidden instead.", "Delete", AdvMessageBoxIcon.Information)
+                Return
+            End If
+            If MessageBox.Show("Delete the question """ & question.QuestionText & """?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Return
+            question.CurrentValue = False
+            daBoard.InsertUpdateQuestions({question})
+            LoadQuestionProfile(Nothing, True)
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' New, Edit (rename) and Clone act on the question profile chosen in cmbQuestionProfiles
+    ''' with the name typed in txtProfileName; the profile lists are then reloaded.
+    ''' </summary>
+    Private Sub btnProfile_Click(sender As Object, e As EventArgs) Handles btnProfileNew.Click, btnProfileEdit.Click, btnProfileClone.Click
+        Try
+            Dim name As String = txtProfileName.Text.Trim
+            Dim profile As BDQuestionProfile = TryCast(cmbQuestionProfiles.SelectedItem, BDQuestionProfile)
+            If name = String.Empty Then
+                AdvMessageBox.Show(GlobalMessages.GetText(GlobalMessages.PromptMessages.ValueRequired), "Error", AdvMessageBoxIcon.Error)
+                Return
+            End If
+            If sender Is btnProfileNew Then
+                mQuestionProfileMode = QuestionProfileMode.NEW_
+                daBoard.InsertUpdateQuestionProfile(Nothing, CInt(g_OrganizationSys), name, Nothing)
+            ElseIf profile Is Nothing Then
+                Return
+            ElseIf sender Is btnProfileEdit Then
+                mQuestionProfileMode = QuestionProfileMode.EDIT
+                daBoard.InsertUpdateQuestionProfile(profile.QuestionProfileSys, CInt(g_OrganizationSys), name, profile.ScreeningSettingSys)
+            Else
+                mQuestionProfileMode = QuestionProfileMode.CLONE
+                daBoard.CloneQuestionProfile(CInt(g_OrganizationSys), name, profile.QuestionProfileSys)
+            End If
+            mQuestionProfileMode = QuestionProfileMode.NORMAL
+            txtProfileName.Text = String.Empty
+            If Not bwLoadTabSettings.IsBusy Then bwLoadTabSettings.RunWorkerAsync()
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the question profile chosen in cmbQuestionProfiles after asking; the kiosk's active
+    ''' profile is kept.
+    ''' </summary>
+    Private Sub btnProfileDelete_Click(sender As Object, e As EventArgs) Handles btnProfileDelete.Click
+        Try
+            Dim profile As BDQuestionProfile = TryCast(cmbQuestionProfiles.SelectedItem, BDQuestionProfile)
+            If profile Is Nothing Then Return
+            If profile.QuestionProfileSys = g_ActiveQuestionProfile Then
+                AdvMessageBox.Show("The active question profile cannot be deleted.", "Delete", AdvMessageBoxIcon.Information)
+                Return
+            End If
+            If MessageBox.Show("Delete the question profile """ & profile.ProfileName & """?", "Delete", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Return
+            If Not o.DataAccess.ExecuteSQLFromWeb("EXEC eb_QuestionProfiles_Delete @QuestionProfileSys = " & o.DataAccess.DBInNum(profile.QuestionProfileSys, False)) Then
+                AdvMessageBox.Show("The question profile could not be deleted.", "Error", AdvMessageBoxIcon.Error)
+            End If
+            If Not bwLoadTabSettings.IsBusy Then bwLoadTabSettings.RunWorkerAsync()
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    Private Sub btnGuestSignInAlertCustomList_Click(sender As Object, e As EventArgs) Handles btnGuestSignInAlertCustomList.Click
+        Using alertList As New frmGuestSignInAlertList(g_GuestAlertCustomUserList)
+            If alertList.ShowDialog(Me) = DialogResult.OK Then
+                g_GuestAlertCustomUserList = alertList.ContactToSeeList
+                saveGuestAlertOverrideSettings = True
+                adminChanged = True
+            End If
+        End Using
+    End Sub
+
+    Private Sub cmdRegister_Click(sender As Object, e As EventArgs) Handles cmdRegister.Click
+        Using registration As New frmRegistration
+            registration.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub cmdAssignCard_Click(sender As Object, e As EventArgs) Handles cmdAssignCard.Click
+        Main.o.LoadForm.CardEnrollment()
+    End Sub
+
+    Private Sub cmdRegisterFingerprint_Click(sender As Object, e As EventArgs) Handles cmdRegisterFingerprint.Click
+        Main.o.LoadForm.FingerPrintEnrollment(True)
+    End Sub
+
+    ''' <summary>
+    ''' The label templates of the organization, as the designer stores them on the server.
+    ''' </summary>
+    Private Sub btnRefreshTemplates_Click(sender As Object, e As EventArgs) Handles btnRefreshTemplates.Click
+        Try
+            PrintTemplates = DataSetEx.ToList(Of BDTemplate)(daBoard.GetReportTemplateList(CInt(g_OrganizationSys), Nothing))
+            cmbPrintTemplates.Items.Clear()
+            For Each template As BDTemplate In PrintTemplates
+                Dim index As Integer = cmbPrintTemplates.Items.Add(template)
+                If template.Name = g_LabelPrintingTemplatePath Then cmbPrintTemplates.SelectedIndex = index
+            Next
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    Private Sub btnDesignerTemplates_Click(sender As Object, e As EventArgs) Handles btnDesignerTemplates.Click
+        Try
+            Using designer As New PrintingLabels.Forms.TemplateSelector(CInt(g_OrganizationSys), 0)
+                designer.ShowDialog(Me)
+            End Using
+            btnRefreshTemplates_Click(sender, e)
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Renders the chosen template (a file typed in txtTemplatePath, else the selected server
+    ''' template) into PictureBoxTemplate and lists its fields with the user field linked to each.
+    ''' </summary>
+    Private Sub btnPreviewTemplate_Click(sender As Object, e As EventArgs) Handles btnPreviewTemplate.Click
+        Try
+            Dim fileName As String = txtTemplatePath.Text.Trim
+            Dim template As BDTemplate = TryCast(cmbPrintTemplates.SelectedItem, BDTemplate)
+            If fileName = String.Empty AndAlso template IsNot Nothing AndAlso template.TemplateData IsNot Nothing Then
+                fileName = IO.Path.Combine(IO.Path.GetTempPath(), template.Name)
+                IO.File.WriteAllBytes(fileName, template.TemplateData)
+            End If
+            If fileName = String.Empty OrElse Not IO.File.Exists(fileName) Then Return
+            If m_PrintingLabel Is Nothing Then m_PrintingLabel = New PrintingLabels.PrintingLabel
+            m_PrintingLabel.Initialize(fileName)
+            m_templateImage?.Dispose()
+            m_templateImage = m_PrintingLabel.RenderToPngImage()
+            PictureBoxTemplate.Image = m_templateImage
+            dgvTemplateFields.Rows.Clear()
+            If ColumnUserField.DataSource Is Nothing Then
+                Dim userFields As New DataTable
+                userFields.Columns.Add("Sys", GetType(Integer))
+                userFields.Columns.Add("Name", GetType(String))
+                userFields.Rows.Add(0, String.Empty)
+                For Each cc As BDCustomColumns In DataSetEx.ToList(Of BDCustomColumns)(daBoard.SearchCustomColumns(Nothing, , , True, , , , , g_OrganizationSys, , , , True))
+                    userFields.Rows.Add(cc.CustomColumnSys, cc.ToString)
+                Next
+                ColumnUserField.DataSource = userFields
+                ColumnUserField.ValueMember = "Sys"
+                ColumnUserField.DisplayMember = "Name"
+            End If
+            For Each objectName As String In m_PrintingLabel.ObjectNames
+                dgvTemplateFields.Rows.Add(objectName, GetLabelTemplateUserField(fileName, objectName), objectName)
+            Next
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
 
 End Class
