@@ -81,7 +81,7 @@ Partial Public Class frmAdmin
             Dim row As DataRow = table.NewRow
             row("Key") = CInt(value)
             row("Item") = ItemName(value)
-            If hasText Then row("Text") = GlobalMessages.GetText(value)
+            If hasText Then row("Text") = TextOf(value)
             If hasFont Then
                 row("Font") = GlobalMessages.GetRegistryFontFamily(value)
                 row("Size") = GlobalMessages.GetRegistryFontSize(value)
@@ -95,6 +95,16 @@ Partial Public Class frmAdmin
         Next
         table.AcceptChanges()
         Return table
+    End Function
+
+    ''' <summary>
+    ''' The stored text, else the built-in one, as typed (placeholders such as {GuestName_upper}
+    ''' are left in).
+    ''' </summary>
+    Private Shared Function TextOf(ByVal msg As Object) As String
+        Dim text As String = GlobalMessages.GetRegistryText(msg)
+        If String.IsNullOrEmpty(text) Then text = GlobalMessages.GetDefaultText(msg)
+        Return text
     End Function
 
     Private Sub BindGrid(ByVal grid As DataGridView, ByVal table As DataTable)
@@ -137,7 +147,7 @@ Partial Public Class frmAdmin
         End Select
         ' Unset values read back as the defaults, so the row shows what the kiosk will use.
         Select Case column
-            Case "Text" : row(column) = GlobalMessages.GetText(msg)
+            Case "Text" : row(column) = TextOf(msg)
             Case "Font" : row(column) = GlobalMessages.GetRegistryFontFamily(msg)
             Case "Size" : row(column) = GlobalMessages.GetRegistryFontSize(msg)
             Case "Style" : row(column) = GlobalMessages.GetRegistryFontStyle(msg)

@@ -64,7 +64,7 @@ Partial Class frmGuestSignInAlertList
         Me.MultipleUsersUC1.Anchor = System.Windows.Forms.AnchorStyles.None
         Me.MultipleUsersUC1.Location = New System.Drawing.Point(103, 17)
         Me.MultipleUsersUC1.Name = "MultipleUsersUC1"
-        Me.MultipleUsersUC1.SelectedUsers = CType(resources.GetObject("MultipleUsersUC1.SelectedUsers"), HelperLibrary.MapArrayList(Of Integer, System.Data.DataRow))
+        Me.MultipleUsersUC1.SelectedUsers = New HelperLibrary.MapArrayList(Of Integer, System.Data.DataRow)()
         Me.MultipleUsersUC1.Size = New System.Drawing.Size(252, 231)
         Me.MultipleUsersUC1.TabIndex = 10
         '
