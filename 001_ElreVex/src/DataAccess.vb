@@ -139,7 +139,7 @@ Public Class DataAccess
     Public Function DBOLong(ByVal vntValue As Object) As Long
         If IsDBNull(vntValue) Then
             DBOLong = 0
-        ElseIf vntValue = "true" Then
+        ElseIf CStr(vntValue) = "true" Then
             DBOLong = 1
         Else
             DBOLong = Val(vntValue)

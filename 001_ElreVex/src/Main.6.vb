@@ -29,7 +29,7 @@ Partial Module Main
                 End If
             Else
                 If g_EnableOfflineCaching Then
-                    dsLocations = LoadFromCache(DSName.OrganizationLocations)
+                    SaveToCache(DSName.OrganizationLocations, dsLocations)
                 End If
             End If
 

@@ -84,7 +84,7 @@ Partial Public Class frmMainScreen
     Public Async Sub EnableRelayControlTimer4()
         'Maker udp call to open door
 
-        Dim device = Globals.RelayDevices.Find(Function(x) x.IpAddress.Equals(g_EthernetRelayIpAddr4) And x.Port.Equals(g_EthernetRelayPortNumber4) And x.Terminal.Equals(g_EthernetRelayEndpoint4))
+        Dim device = Globals.RelayDevices.Find(Function(x) x.IpAddress.Equals(g_EthernetRelayIpAddr4) And x.Port.Equals(CStr(g_EthernetRelayPortNumber4)) And x.Terminal.Equals(CStr(g_EthernetRelayEndpoint4)))
 
         Dim relayNetwork As New RelayFormApp.NetworkComm
         Dim result As New RelayFormApp.RelayReturn

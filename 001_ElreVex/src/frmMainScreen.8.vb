@@ -32,29 +32,33 @@ Partial Public Class frmMainScreen
 
 
     ''' <summary>
-    ''' Switches on the relay that matches the first configured relay settings and keeps the door
-    ''' open for the open time of the given access rule. Being Async Sub, callers cannot await it,
+    ''' Switches on the relay that matches the relay settings of the given access rule and keeps the
+    ''' door open for that rule's open time. Being Async Sub, callers cannot await it,
     ''' so every failure is reported and logged here.
     ''' </summary>
     Public Async Sub EnableRelayControlTimerForAccessRule(rule As DoorAccessRule)
         Dim OpenTime As Integer
         OpenTime = g_DoorOpenTime
         Dim selectedDevice As BDIOTDevice
+        Dim ipAddr As String = g_EthernetRelayIpAddr, portNumber As Integer = g_EthernetRelayPortNumber, endpoint As Integer = g_EthernetRelayEndpoint
 
-        ' AccessRuleA and any rule not listed keep g_DoorOpenTime; rules B, C and D each have
-        ' their own open time.
+        ' AccessRuleA and any rule not listed keep g_DoorOpenTime and the first relay settings;
+        ' rules B, C and D each have their own open time and relay.
         If rule = DoorAccessRule.AccessRuleB Then
             OpenTime = g_DoorOpenTime2
+            ipAddr = g_EthernetRelayIpAddr2 : portNumber = g_EthernetRelayPortNumber2 : endpoint = g_EthernetRelayEndpoint2
         ElseIf rule = DoorAccessRule.AccessRuleC Then
             OpenTime = g_DoorOpenTime3
+            ipAddr = g_EthernetRelayIpAddr3 : portNumber = g_EthernetRelayPortNumber3 : endpoint = g_EthernetRelayEndpoint3
         ElseIf rule = DoorAccessRule.AccessRuleD Then
             OpenTime = g_DoorOpenTime4
+            ipAddr = g_EthernetRelayIpAddr4 : portNumber = g_EthernetRelayPortNumber4 : endpoint = g_EthernetRelayEndpoint4
         End If
         ' A device is used only if its IP address, port and terminal all match the settings.
         ' FirstOrDefault yields Nothing when none match, and the Else branch below handles that.
-        selectedDevice = Globals.RelayDevices.Where(Function(d) d.IpAddress = g_EthernetRelayIpAddr And
-                                                 d.Port = Str(g_EthernetRelayPortNumber) And
-                                                 d.Terminal = g_EthernetRelayEndpoint).FirstOrDefault()
+        selectedDevice = Globals.RelayDevices.Where(Function(d) d.IpAddress = ipAddr And
+                                                 d.Port = CStr(portNumber) And
+                                                 d.Terminal = endpoint).FirstOrDefault()
 
         Try
             If selectedDevice IsNot Nothing Then
@@ -119,7 +123,7 @@ Partial Public Class frmMainScreen
         Dim selectedDevice As Object
 
         selectedDevice = Globals.RelayDevices.Find(Function(d) d.IpAddress = g_EthernetRelayIpAddr And
-                                                d.Port = Str(g_EthernetRelayPortNumber) And
+                                                d.Port = CStr(g_EthernetRelayPortNumber) And
                                                 d.Terminal = g_EthernetRelayEndpoint)
         Try
             Dim relayControl As New RelayFormApp.NetworkComm()
@@ -180,7 +184,7 @@ Partial Public Class frmMainScreen
         Dim selectedDevice As Object
 
         selectedDevice = Globals.RelayDevices.Find(Function(d) d.IpAddress = g_EthernetRelayIpAddr2 And
-                                                d.Port = Str(g_EthernetRelayPortNumber2) And
+                                                d.Port = CStr(g_EthernetRelayPortNumber2) And
                                                 d.Terminal = g_EthernetRelayEndpoint2)
         Try
             Dim relayControl As New RelayFormApp.NetworkComm()
@@ -236,7 +240,7 @@ Partial Public Class frmMainScreen
         Dim selectedDevice As Object
 
         selectedDevice = Globals.RelayDevices.Find(Function(d) d.IpAddress = g_EthernetRelayIpAddr3 And
-                                                 d.Port = Str(g_EthernetRelayPortNumber3) And
+                                                 d.Port = CStr(g_EthernetRelayPortNumber3) And
                                                  d.Terminal = g_EthernetRelayEndpoint3)
 
 

@@ -14,16 +14,87 @@ Imports ElreVex
 ''' </summary>
 Public Module Kiosk
 
+    Public ReadOnly Property DataFile As String
+        Get
+            Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Configuration.ConfigurationManager.AppSettings("DAEIOBoard.DataFile"))
+        End Get
+    End Property
+
+    Private WithEvents dialogGuard As Timer
+    Public ReadOnly DialogsClosed As New List(Of String)
+
     Public Sub Fresh()
-        Dim file = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Configuration.ConfigurationManager.AppSettings("DAEIOBoard.DataFile"))
-        If IO.File.Exists(file) Then IO.File.Delete(file)
+        ' A modal dialog would hang the run: one that shows anyway is closed and recorded (tests assert there is none).
+        DialogsClosed.Clear()
+        If dialogGuard Is Nothing Then dialogGuard = New Timer With {.Interval = 100, .Enabled = True}
+        If File.Exists(DataFile) Then File.Delete(DataFile)
+        daBoard.ClearCache(DAEIOBoard.DSName.All) ' the offline cache beside the kiosk
         g_strEIOBoardServer = "http://127.0.0.1/"
         g_OrganizationSys = 1
         g_DeviceInfoSys = 0
         g_StartUpForm = "Main"
         g_ConnectionInteruption = False
         g_EnableOfflineCaching = False
+        g_DoorControl = False
+        g_EthernetRelayDoorCtlEnabled = False
+        g_EnableFingerPrint = False
+        g_ScreenLockingEnabled = False
+        g_Intranet = Nothing
+        g_UserName = ""
+        g_Password = ""
         o.DataAccess.SetWebServiceURL()
+        If Not Log.IsLogToFileEnabled Then ' the kiosk's log, beside the test assembly
+            Log.SetWorkingFile(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "elrevex-tests.log"), 10000000)
+            Log.IsLogToFileEnabled = True
+        End If
+        daBoard.CheckNetwork_Async(g_LoadAsyncTimeout) ' makes the data file from the stand-in's schema
+    End Sub
+
+    Private Sub dialogGuard_Tick(sender As Object, e As EventArgs) Handles dialogGuard.Tick
+        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+            DialogsClosed.Add(f.GetType().Name & ": " & f.Text)
+            f.Close()
+        Next
+    End Sub
+
+    ''' <summary>Arranges rows in the server's store (what the server's own admin would enter): parameterised SQL on the data file.</summary>
+    Public Sub Seed(sql As String, ParamArray nameValues() As Object)
+        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & DataFile & ";Version=3;")
+            cn.Open()
+            Using cmd As New Mono.Data.Sqlite.SqliteCommand(sql, cn)
+                For i = 0 To nameValues.Length - 2 Step 2
+                    cmd.Parameters.AddWithValue(CStr(nameValues(i)), nameValues(i + 1))
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>The statements the server could not run (the stand-in keeps them in its Anomalies table), with the error.</summary>
+    Public Function Anomalies() As String()
+        Dim found As New List(Of String)
+        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & DataFile & ";Version=3;")
+            cn.Open()
+            Using cmd As New Mono.Data.Sqlite.SqliteCommand("SELECT ErrorMessage, SQLString FROM Anomalies", cn), r = cmd.ExecuteReader()
+                While r.Read()
+                    found.Add(r.GetString(0) & ": " & r.GetString(1))
+                End While
+            End Using
+        End Using
+        Return found.ToArray()
+    End Function
+
+    ''' <summary>An employee of organisation 1 (ContactSys = UserSys).</summary>
+    Public Sub SeedEmployee(userSys As Integer, userID As String, first As String, last As String, Optional pin As String = Nothing)
+        Seed("INSERT INTO Users (UserSys, ContactSys, OrganizationSys, UserID, UserPIN, FirstName, LastName) VALUES (@s, @s, 1, @id, @pin, @f, @l)",
+             "@s", userSys, "@id", userID, "@pin", pin, "@f", first, "@l", last)
+    End Sub
+
+    ''' <summary>The kiosk's admin account (registry AdminUserName / AdminPassword, read by LoadEIOBoardSettings).</summary>
+    Public Sub SeedAdmin()
+        Seed("INSERT INTO Users (UserSys, ContactSys, OrganizationSys, UserName, Password) VALUES (900, 900, 1, @n, @p)", "@n", "kioskadmin", "@p", "secret")
+        g_UserName = "kioskadmin"
+        g_Password = "secret"
     End Sub
 
     ''' <summary>Reads a Friend member of the program (designer controls, workers) by name.</summary>
@@ -40,6 +111,16 @@ Public Module Kiosk
         Return target.GetType().GetMethod(name, flags).Invoke(target, args)
     End Function
 
+    ''' <summary>Pumps the kiosk's messages (its timers and awaited continuations) until the condition holds or the time is up.</summary>
+    Public Function PumpUntil(condition As Func(Of Boolean), Optional timeoutMs As Integer = 10000) As Boolean
+        Dim sw = Stopwatch.StartNew()
+        While Not condition() AndAlso sw.ElapsedMilliseconds < timeoutMs
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        End While
+        Return condition()
+    End Function
+
     ''' <summary>Runs a form's background worker and waits (pumping messages) until its RunWorkerCompleted has run.</summary>
     Public Sub RunWorker(worker As BackgroundWorker, Optional timeoutMs As Integer = 20000)
         Dim done As Boolean = False
@@ -47,11 +128,7 @@ Public Module Kiosk
         AddHandler worker.RunWorkerCompleted, handler
         Try
             worker.RunWorkerAsync()
-            Dim sw = Stopwatch.StartNew()
-            While Not done AndAlso sw.ElapsedMilliseconds < timeoutMs
-                Application.DoEvents()
-                Threading.Thread.Sleep(5)
-            End While
+            PumpUntil(Function() done, timeoutMs)
         Finally
             RemoveHandler worker.RunWorkerCompleted, handler
         End Try

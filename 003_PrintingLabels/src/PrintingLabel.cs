@@ -54,21 +54,19 @@ namespace PrintingLabels
             get { return label == null ? new string[0] : label.ObjectNames; }
         }
 
-        public ObjectType GetObjectType(string objectName)
+        /// <summary>The kind of the object in the label file; the kiosk fills the person kinds (Visitor, Host, ...) with text.</summary>
+        public DTypeObject GetObjectType(string objectName)
         {
             DTypeObject type;
             if (label == null || !Enum.TryParse(label.GetObjectTypeName(objectName), out type))
-                return ObjectType.Unknown;
-            if (type == DTypeObject.QRCodeObject)
-                return ObjectType.Barcode;
-            // DTypeObject's label file objects keep ObjectType's numbers up to ShapeObject.
-            return type <= DTypeObject.ShapeObject ? (ObjectType)type : ObjectType.Unknown;
+                return DTypeObject.UnknownObject;
+            return type;
         }
 
         public void SetObjectValue(string objectName, string value)
         {
-            ObjectType type = GetObjectType(objectName);
-            if (type == ObjectType.Image || type == ObjectType.Shape || type == ObjectType.Unknown)
+            DTypeObject type = GetObjectType(objectName);
+            if (type == DTypeObject.ImageObject || type == DTypeObject.ShapeObject || type == DTypeObject.UnknownObject)
                 throw new NotSupportedException(string.Format("Label object '{0}' of type {1} does not take text.", objectName, type));
             label.SetObjectText(objectName, value);
             IsFormatted = true;
@@ -76,8 +74,8 @@ namespace PrintingLabels
 
         public void SetObjectValue(string objectName, Image value)
         {
-            ObjectType type = GetObjectType(objectName);
-            if (type != ObjectType.Image)
+            DTypeObject type = GetObjectType(objectName);
+            if (type != DTypeObject.ImageObject)
                 throw new NotSupportedException(string.Format("Label object '{0}' of type {1} does not take a picture.", objectName, type));
             using (var png = new MemoryStream())
             {

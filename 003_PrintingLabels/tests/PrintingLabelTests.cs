@@ -37,7 +37,7 @@ namespace PrintingLabels.Tests
             var label = new PrintingLabel();
             label.Initialize(template);
             Assert.Equal(new[] { "VisitorName", "Photo" }, label.ObjectNames);
-            Assert.Equal(ObjectType.Picture, label.GetObjectType("Photo"));
+            Assert.Equal(DTypeObject.Image, label.GetObjectType("Photo"));
 
             label.SetObjectValue("VisitorName", "Jane Visitor");
             using (var photo = new Bitmap(40, 40))

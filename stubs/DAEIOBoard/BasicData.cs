@@ -504,7 +504,7 @@ namespace DAEIOBoard.BasicData
         public bool HideOnPrereg { get; set; }
         public bool RequireOnPrereg { get; set; }
         public int TextAlignment { get; set; }
-        public ContentAlignment TextContentAlignment { get; set; }
+        public ContentAlignment TextContentAlignment => Enum.IsDefined(typeof(ContentAlignment), TextAlignment) ? (ContentAlignment)TextAlignment : ContentAlignment.TopLeft;
         public bool AllowHTML { get; set; }
         public bool AllowRichText { get; set; }
         public int? QuestionRenderTypeSys { get; set; }

@@ -13,8 +13,11 @@ public static class Caching
     private static DataTable statusButtons;
     private static DataTable statuses;
 
-    /// <summary>The server time of the last check; MinValue before the first.</summary>
-    public static DateTime CacheTime { get; private set; } = DateTime.MinValue;
+    // Before the first check: the least date the server's datetime holds (the kiosk writes CacheTime into its EXEC batch).
+    private static readonly DateTime NeverChecked = new DateTime(1753, 1, 1);
+
+    /// <summary>The server time of the last check; NeverChecked before the first.</summary>
+    public static DateTime CacheTime { get; private set; } = NeverChecked;
 
     /// <summary>
     /// Takes the result of eb_CheckCachedData (or asks for it when given Nothing) and, when the server's data changed
@@ -31,7 +34,7 @@ public static class Caching
                 {
                     var org = organizationSys ?? OnlyOrganization();
                     if (org == null) return;
-                    checkResult = Server.Instance.Call("eb_CheckCachedData", "@LastCachedTime", CacheTime == DateTime.MinValue ? (object)null : CacheTime, "@OrganizationSys", org);
+                    checkResult = Server.Instance.Call("eb_CheckCachedData", "@LastCachedTime", CacheTime == NeverChecked ? (object)null : CacheTime, "@OrganizationSys", org);
                 }
                 if (checkResult.Tables.Count == 0 || checkResult.Tables[0].Rows.Count == 0) return;
                 var row = checkResult.Tables[0].Rows[0];

@@ -43,6 +43,12 @@ namespace DAEIOBoard
                 Register("GetView" + part, "@Sys @ViewSys @CustomColumnSys", c => One(c.Query(
                     "SELECT * FROM " + table + " WHERE (@V IS NULL OR ViewSys = @V)" + (part == "CustomColumns" ? " ORDER BY ColumnDisplayOrder" : ""), "@V", c.Int("@ViewSys"))));
             }
+            Register("eb_Views_Delete", "@ViewSys", c =>
+            {
+                foreach (var table in new[] { "ViewCustomColumns", "ViewFilters", "ViewGroupByHeaders", "Views" })
+                    c.Execute("DELETE FROM " + table + " WHERE ViewSys = @V", "@V", c.Int("@ViewSys"));
+                return null;
+            });
             Register("eb_InsertUpdateViewCustomColumns", "@ViewSys @CustomColumnSys @ColumnWidth @ColumnDisplayOrder @UseStatusColor @CustomDisplayName", c =>
             {
                 var args = new object[] { "@V", c.Int("@ViewSys"), "@C", c.Int("@CustomColumnSys"), "@W", c.Int("@ColumnWidth"), "@O", c.Int("@ColumnDisplayOrder"),

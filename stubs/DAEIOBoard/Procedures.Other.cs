@@ -74,13 +74,19 @@ namespace DAEIOBoard
                 "@SettingValueTypeSys", c.Int("@SettingValueTypeSys"), "@CurrentValue", c.Bool("@CurrentValue"), "@ColumnCategorySys", c.Int("@ColumnCategorySys"),
                 "@DataTypeFormatSys", c.Int("@DataTypeFormatSys"))));
 
-            // Each of the organisation's columns (or the ones asked for) with the contact's value: the visit's value first, else the contact's latest.
+            // Each of the organisation's columns (or the ones asked for) with the contact's value: the visit's value first, else the contact's latest,
+            // else, for a column mapped to a field of the contact (MappedColumnName), that field of the contact's Users row.
             Register("GetContactAllColumnValuesFormatted", "@OrganizationSys @ContactSys @GuestLogSys @CustomColumnSys", c =>
             {
                 var t = c.Query(CustomColumnSelect.Replace("FROM CustomColumns c", @",
-                        (SELECT v.ColumnValue FROM CustomColumnValues v WHERE v.CustomColumnSys = c.CustomColumnSys AND v.ContactSys = @ContactSys
+                        coalesce((SELECT v.ColumnValue FROM CustomColumnValues v WHERE v.CustomColumnSys = c.CustomColumnSys AND v.ContactSys = @ContactSys
                             AND (v.GuestLogSys = @GuestLogSys OR v.GuestLogSys IS NULL OR @GuestLogSys IS NULL)
-                         ORDER BY (v.GuestLogSys = @GuestLogSys) DESC, v.DateUpdated DESC, v.CustomColumnValueSys DESC LIMIT 1) AS UnformattedColumnValue,
+                         ORDER BY (v.GuestLogSys = @GuestLogSys) DESC, v.DateUpdated DESC, v.CustomColumnValueSys DESC LIMIT 1),
+                        (SELECT CASE c.MappedColumnName WHEN 'FirstName' THEN u.FirstName WHEN 'LastName' THEN u.LastName WHEN 'CompanyName' THEN u.CompanyName
+                                    WHEN 'UserID' THEN u.UserID WHEN 'Email' THEN u.Email
+                                    WHEN 'Name' THEN trim(coalesce(u.FirstName, '') || ' ' || coalesce(u.LastName, ''))
+                                    WHEN 'FirstLastName' THEN trim(coalesce(u.FirstName, '') || ' ' || coalesce(u.LastName, '')) END
+                           FROM Users u WHERE u.ContactSys = @ContactSys)) AS UnformattedColumnValue,
                         f.StringDataFormat
                       FROM CustomColumns c LEFT JOIN DataTypeFormats f ON f.DataTypeFormatSys = c.DataTypeFormatSys") +
                     @"WHERE c.OrganizationSys = @OrganizationSys AND c.CurrentValue = 1 AND (@Columns IS NULL OR ',' || @Columns || ',' LIKE '%,' || c.CustomColumnSys || ',%')
@@ -198,6 +204,11 @@ namespace DAEIOBoard
                 if (sys <= 0 || c.Execute("UPDATE QuestionProfiles SET OrganizationSys = @OrganizationSys, ProfileName = @ProfileName, ScreeningSettingSys = @Screening WHERE QuestionProfileSys = @Sys", args) == 0)
                     sys = c.Insert("INSERT INTO QuestionProfiles (OrganizationSys, ProfileName, ScreeningSettingSys) VALUES (@OrganizationSys, @ProfileName, @Screening)", args);
                 return One(c.Query("SELECT * FROM QuestionProfiles WHERE QuestionProfileSys = @Sys", "@Sys", sys));
+            });
+            Register("eb_QuestionProfiles_Delete", "@QuestionProfileSys", c =>
+            {
+                c.Execute("UPDATE QuestionProfiles SET CurrentValue = 0 WHERE QuestionProfileSys = @Sys", "@Sys", c.Int("@QuestionProfileSys"));
+                return null;
             });
             Register("CloneQuestionProfile", "@OrganizationSys @ProfileName @QuestionProfileSys", c =>
             {

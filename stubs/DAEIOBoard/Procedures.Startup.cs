@@ -296,10 +296,10 @@ namespace DAEIOBoard
                   LEFT JOIN Locations l ON l.OrganizationLocationSys = h.LocationSys
                   WHERE u.CurrentValue = 1 AND (@OrganizationSys IS NULL OR u.OrganizationSys = @OrganizationSys)
                     AND ((@UserSys IS NOT NULL AND u.UserSys = @UserSys)
-                      OR (@UserSys IS NULL AND coalesce(@IsBiometricID, 0) = 0 AND u.UserID = @UserID COLLATE NOCASE)
+                      OR (@UserSys IS NULL AND coalesce(@IsBiometricID, 0) = 0 AND (coalesce(@IgnoreUserID, 0) = 1 OR u.UserID = @UserID COLLATE NOCASE))
                       OR (@UserSys IS NULL AND @IsBiometricID = 1 AND u.BiometricID = @UserID))
                     AND (coalesce(@IgnorePIN, 1) = 1 OR coalesce(u.UserPIN, '') = coalesce(@UserPIN, ''))",
-                "@UserSys", c.Int("@UserSys") > 0 ? c.Int("@UserSys") : null, "@UserID", c.Str("@UserID"), "@IsBiometricID", c.Int("@IsBiometricID"),
+                "@UserSys", c.Int("@UserSys") > 0 ? c.Int("@UserSys") : null, "@UserID", c.Str("@UserID"), "@IsBiometricID", c.Int("@IsBiometricID"), "@IgnoreUserID", c.Int("@IgnoreUserID"),
                 "@IgnorePIN", c.Int("@IgnorePIN"), "@UserPIN", c.Str("@UserPIN"), "@OrganizationSys", c.Int("@OrganizationSys") > 0 ? c.Int("@OrganizationSys") : null,
                 "@Offset", (int)Math.Round((DateTime.UtcNow - DateTime.Now).TotalMinutes), "@Now", DateTime.Now);
             if (user.Rows.Count == 0) return null;

@@ -1,0 +1,65 @@
+Imports System.IO
+Imports ElreVex
+Imports DYMO.Label.Framework
+
+''' <summary>
+''' Badge printing as a visitor's sign-in leads to it: the label template set in the kiosk's settings, its
+''' field mapped to the visitor's name column, printed by the main screen's label worker through 003's
+''' PrintingLabel on the DYMO printer the stand-in offers (appSettings DYMO.Printers / DYMO.PrintFolder).
+''' </summary>
+Public Class BadgeTests
+    Implements IDisposable
+
+    Private Const Printer As String = "DYMO LabelWriter 450"
+    Private ReadOnly template As String = Path.Combine(Path.GetTempPath(), "htest2-badge-" & Guid.NewGuid().ToString("N") & ".label")
+
+    Public Sub New()
+        ' A badge with one person field (a Visitor object) named VisitorName.
+        File.WriteAllText(template,
+            "<DieCutLabel Version=""8.0"" Units=""twips""><PaperOrientation>Landscape</PaperOrientation>" &
+            "<DrawCommands><RoundRectangle X=""0"" Y=""0"" Width=""1581"" Height=""5040"" Rx=""270"" Ry=""270"" /></DrawCommands>" &
+            "<ObjectInfo><Visitor><Name>VisitorName</Name><StyledText><Element><String>NAME</String>" &
+            "<Attributes><Font Family=""Arial"" Size=""14"" Bold=""True"" /></Attributes></Element></StyledText></Visitor>" &
+            "<Bounds X=""200"" Y=""200"" Width=""4600"" Height=""600"" /></ObjectInfo></DieCutLabel>")
+        OnUI(Sub()
+                 StartVisitorKiosk()
+                 ' Visitors' contacts numbered from 120 on (the label worker prints only for ContactSys 100 and up).
+                 Seed("INSERT INTO Users (UserSys, ContactSys, OrganizationSys, FirstName, LastName) VALUES (120, 120, 1, 'Henry', 'Host');" &
+                      "INSERT INTO CustomColumns (CustomColumnSys, OrganizationSys, ColumnName, SettingValueTypeSys, MappedColumnName) VALUES (2, 1, 'Visitor Name', 1, 'FirstLastName')")
+                 g_PrintingLabel = Nothing
+             End Sub)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        OnUI(Sub()
+                 CloseScreens()
+                 g_PrintingLabel = Nothing
+                 Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Sytaria\EIOBoardKiosk\" & Path.GetFileNameWithoutExtension(template), False)
+             End Sub)
+        File.Delete(template)
+    End Sub
+
+    <Fact>
+    Public Sub SignInPrintsTheVisitorsBadge()
+        OnUI(Sub()
+                 Using New NoDialog
+                     ' The admin's label settings: printing on, the printer, the template and its field's column.
+                     Setting("LabelPrintingEnabled", True)
+                     Setting("LabelPrintingPrinterName", Printer)
+                     Setting("LabelPrintingTemplatePath", template)
+                     SetLabelTemplateUserField(template, "VisitorName", 2)
+                     LoadEIOBoardSettings()
+                     Dim before = Framework.PrintedLabels.Count
+
+                     SignIn("Jane Visitor", "Delivery")
+                     PumpUntil(Function() Framework.PrintedLabels.Count > before)
+
+                     Dim printed = Framework.PrintedLabels.Skip(before).Single()
+                     Assert.Equal(Printer, printed.PrinterName)
+                     Assert.Equal("Jane Visitor", printed.Text)
+                     Assert.True(File.Exists(printed.FileName))
+                 End Using
+             End Sub)
+    End Sub
+
+End Class
