@@ -589,9 +589,11 @@ Public Class StatusBoardUC
                     ' ColumnWidth is required on every view row; a DBNull becomes an empty string
                     ' and Convert.ToInt32 throws. A width of 0 hides the column.
                     Dim columnWidth As Integer = Convert.ToInt32(m_ViewColumnDataSource.Rows(r)("ColumnWidth").ToString())
-                    gridViewColumn.Width = columnWidth
+                    ' A column can't be narrower than its MinimumWidth, so a hidden one keeps its width.
                     If columnWidth = 0 Then
                         gridViewColumn.Visible = False
+                    Else
+                        gridViewColumn.Width = columnWidth
                     End If
                     ''Configure Group Column
                     If Not String.IsNullOrEmpty(m_groupByField) AndAlso m_groupByField.Equals(actualColumnName, StringComparison.InvariantCultureIgnoreCase) Then
@@ -740,7 +742,7 @@ FillGrids:
     ''' two-name cases return a comma list usable as a DataView sort; otherwise the combined column
     ''' name is returned. Unknown names pass through unchanged.
     ''' </summary>
-    Private Function GetColumnMappingName(MappedColumnName As String, Optional isForSort As Boolean = False) As String
+    Friend Function GetColumnMappingName(MappedColumnName As String, Optional isForSort As Boolean = False) As String
         Select Case MappedColumnName
             Case "StatusName"
                 Return "Status"

@@ -762,7 +762,7 @@ Public Class frmGuestConfirmation
                         o.LoadForm.GuestSummary()
                     Else
                         Call MainScreenForm.CheckDoorAccess(False)
-                        If Not MainScreenForm.bwPrintLabel.IsBusy Then
+                        If Not MainScreenForm.bwPrintLabel.IsBusy OrElse Not (g_LabelPrintingEnabled AndAlso (o.CurrentUser.Guest OrElse Not g_LabelPrintingNotForStaff)) Then
                             GuestLogOff()
                         End If
                     End If

@@ -257,7 +257,7 @@ Public Class frmGuestSignOut
 
     Private Sub lsvGuests_DrawItem(sender As Object, e As DrawListViewItemEventArgs) Handles lsvGuests.DrawItem
         e.DrawDefault = True
-        If e.ItemIndex Mod 2 = 1 Then
+        If e.ItemIndex Mod 2 = 1 AndAlso e.Item.BackColor <> Color.FromArgb(247, 249, 252) Then
             e.Item.BackColor = Color.FromArgb(247, 249, 252)
             e.Item.UseItemStyleForSubItems = True
         End If

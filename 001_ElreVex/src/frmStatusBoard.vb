@@ -59,7 +59,7 @@ Public Class frmStatusBoard
         If view.DisplayGuests AndAlso Not view.DisplayUsers Then
             boardDS = daBoard.GetAllAtOnceUserStatuses_FlattenContactColumnValues_Async(g_OrganizationSys, Nothing, Nothing, Nothing, Nothing, Nothing, 2, 2, True, g_LoadAsyncTimeout)
         Else
-            boardDS = daBoard.GetAllAtOnceUserStatusesForGrouping_FlattenContactColumnValues_Async(g_OrganizationSys, view.FilterLocationSys, view.FilterStatusSys, view.FilterGroupSys, view.FilterStatusLocationSys, Nothing, If(view.DisplayGuests, 2, Nothing), g_DefaultView, Nothing, True, g_LoadAsyncTimeout)
+            boardDS = daBoard.GetAllAtOnceUserStatusesForGrouping_FlattenContactColumnValues_Async(g_OrganizationSys, view.FilterLocationSys, view.FilterStatusSys, view.FilterGroupSys, view.FilterStatusLocationSys, Nothing, If(view.DisplayGuests, 2, CType(Nothing, Integer?)), g_DefaultView, Nothing, True, g_LoadAsyncTimeout)
         End If
         If boardDS IsNot Nothing AndAlso boardDS.Count > 0 Then dsUserStatuses = boardDS(0)
     End Sub
@@ -78,11 +78,11 @@ Public Class frmStatusBoard
                 Me.CloseStatusBoard()
                 Return
             ElseIf dsUserStatuses IsNot Nothing AndAlso dsUserStatuses.Tables.Count > 0 Then
-                If dsViewColumns IsNot Nothing AndAlso dsViewColumns.Tables.Count > 0 Then ucStatusBoard.ViewColumnDataSource = dsViewColumns.Tables(0)
+                ucStatusBoard.ViewColumnDataSource = BoardColumns()
                 ucStatusBoard.CustomColumns = customColumns.ToDictionary(Function(p) p.CustomColumnSys, Function(p) p)
                 ucStatusBoard.DataTypeFormats = DataTypeFormatsList.ToDictionary(Function(p) p.DataTypeFormatSys, Function(p) p)
                 ucStatusBoard.UserStatusDataSource = dsUserStatuses.Tables(0)
-                ucStatusBoard.LoadGrid(dsUserStatuses.Tables(0))
+                ucStatusBoard.LoadGrid(BoardRows(dsUserStatuses.Tables(0), ucStatusBoard.ViewColumnDataSource))
             End If
         Catch ex As Exception
             Log.WriteLine(ex)
@@ -90,6 +90,65 @@ Public Class frmStatusBoard
         m_counter = RefreshSeconds
         tmrRefreshData.Enabled = True
     End Sub
+
+    ''' <summary>
+    ''' The board's columns as StatusBoardUC reads them: the view's columns with their custom column's names, then the
+    ''' hidden system columns its Get* functions find at the end of each block.
+    ''' </summary>
+    Private Function BoardColumns() As DataTable
+        Dim t As New DataTable
+        t.Columns.Add("ColumnName")
+        t.Columns.Add("MappedColumnName")
+        t.Columns.Add("CustomDisplayName")
+        t.Columns.Add("ColumnWidth", GetType(Integer))
+        t.Columns.Add("CustomColumnSys", GetType(Integer))
+        If dsViewColumns IsNot Nothing AndAlso dsViewColumns.Tables.Count > 0 Then
+            For Each r As DataRow In dsViewColumns.Tables(0).Select("", "ColumnDisplayOrder")
+                Dim column = customColumns.FirstOrDefault(Function(c) c.CustomColumnSys = CInt(r("CustomColumnSys")))
+                If column IsNot Nothing Then t.Rows.Add(column.ColumnName, column.MappedColumnName, r("CustomDisplayName"), r("ColumnWidth"), column.CustomColumnSys)
+            Next
+        End If
+        For Each systemColumn As String In {"FullName", "Status", "WaitTimeStartDate", "WaitTimeEndDate", "UserSys", "UserID", "UserTypeSys", "ContactSys"}
+            t.Rows.Add(systemColumn & "_SystemCol", systemColumn & "_SystemCol", Nothing, 0, DBNull.Value)
+        Next
+        Return t
+    End Function
+
+    ''' <summary>
+    ''' The people as StatusBoardUC binds them: RepeatColumnsBy people a row, each value under its grid column's name
+    ''' "{block}_{view column}_{name}", e.g. "0_0_FirstName LastName".
+    ''' </summary>
+    Private Function BoardRows(people As DataTable, columns As DataTable) As DataTable
+        Dim perRow As Integer = Math.Max(1, ucStatusBoard.RepeatColumnsBy)
+        Dim names = columns.Rows.Cast(Of DataRow)().Select(Function(c) ucStatusBoard.GetColumnMappingName(If(String.IsNullOrEmpty(Convert.ToString(c("MappedColumnName"))), Convert.ToString(c("ColumnName")), Convert.ToString(c("MappedColumnName"))))).ToList()
+        Dim t As New DataTable
+        For i As Integer = 0 To perRow - 1
+            For r As Integer = 0 To names.Count - 1
+                t.Columns.Add(String.Format("{0}_{1}_{2}", i, r, names(r)), GetType(Object))
+            Next
+        Next
+        For p As Integer = 0 To people.Rows.Count - 1 Step perRow
+            Dim row = t.NewRow()
+            For i As Integer = 0 To Math.Min(perRow, people.Rows.Count - p) - 1
+                For r As Integer = 0 To names.Count - 1
+                    row(String.Format("{0}_{1}_{2}", i, r, names(r))) = PersonValue(people.Rows(p + i), names(r))
+                Next
+            Next
+            t.Rows.Add(row)
+        Next
+        Return t
+    End Function
+
+    ''' <summary>A person's value for a board column name: a column of that name, or its parts joined ("FirstName LastName").</summary>
+    Private Shared Function PersonValue(person As DataRow, name As String) As Object
+        name = name.Replace("_SystemCol", "")
+        If name = "FullName" Then name = "FirstName LastName"
+        If person.Table.Columns.Contains(name) Then Return person(name)
+        Dim separator As String = If(name.Contains(", "), ", ", " ")
+        Dim parts = name.Split(New String() {separator}, StringSplitOptions.None)
+        If Not parts.All(Function(x) person.Table.Columns.Contains(x)) Then Return DBNull.Value
+        Return String.Join(separator, parts.Select(Function(x) Convert.ToString(person(x))))
+    End Function
 
     Private Sub tmrRefreshData_Tick(sender As Object, e As EventArgs) Handles tmrRefreshData.Tick
         m_counter -= 1

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Windows.Forms
 Imports ElreVex
 Imports DYMO.Label.Framework
 
@@ -21,7 +22,7 @@ Public Class BadgeTests
             "<ObjectInfo><Visitor><Name>VisitorName</Name><StyledText><Element><String>NAME</String>" &
             "<Attributes><Font Family=""Arial"" Size=""14"" Bold=""True"" /></Attributes></Element></StyledText></Visitor>" &
             "<Bounds X=""200"" Y=""200"" Width=""4600"" Height=""600"" /></ObjectInfo></DieCutLabel>")
-        OnUI(Sub()
+        OnUIThread(Sub()
                  StartVisitorKiosk()
                  ' Visitors' contacts numbered from 120 on (the label worker prints only for ContactSys 100 and up).
                  Seed("INSERT INTO Users (UserSys, ContactSys, OrganizationSys, FirstName, LastName) VALUES (120, 120, 1, 'Henry', 'Host');" &
@@ -31,35 +32,75 @@ Public Class BadgeTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        OnUI(Sub()
-                 CloseScreens()
-                 g_PrintingLabel = Nothing
-                 Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Sytaria\EIOBoardKiosk\" & Path.GetFileNameWithoutExtension(template), False)
-             End Sub)
-        File.Delete(template)
+        Try
+            EndVisitorKiosk(Sub() g_PrintingLabel = Nothing)
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Sytaria\EIOBoardKiosk\" & Path.GetFileNameWithoutExtension(template), False)
+            File.Delete(template)
+        End Try
+    End Sub
+
+    ''' <summary>The admin's label settings: printing on, the printer, the template and its field's column.</summary>
+    Private Sub LabelSettings(Optional preview As Boolean = False)
+        Setting("LabelPrintingEnabled", True)
+        Setting("LabelPrintingShowPrintPreview", preview)
+        Setting("LabelPrintingPrinterName", Printer)
+        Setting("LabelPrintingTemplatePath", template)
+        SetLabelTemplateUserField(template, "VisitorName", 2)
+        LoadEIOBoardSettings()
     End Sub
 
     <Fact>
     Public Sub SignInPrintsTheVisitorsBadge()
-        OnUI(Sub()
-                 Using New NoDialog
-                     ' The admin's label settings: printing on, the printer, the template and its field's column.
-                     Setting("LabelPrintingEnabled", True)
-                     Setting("LabelPrintingPrinterName", Printer)
-                     Setting("LabelPrintingTemplatePath", template)
-                     SetLabelTemplateUserField(template, "VisitorName", 2)
-                     LoadEIOBoardSettings()
-                     Dim before = Framework.PrintedLabels.Count
+        OnUIThread(Sub()
+                       LabelSettings()
+                       Dim before = Framework.PrintedLabels.Count
 
-                     SignIn("Jane Visitor", "Delivery")
-                     PumpUntil(Function() Framework.PrintedLabels.Count > before)
+                       SignIn("Jane Visitor", "Delivery")
+                       PumpUntil(Function() Framework.PrintedLabels.Count > before)
 
-                     Dim printed = Framework.PrintedLabels.Skip(before).Single()
-                     Assert.Equal(Printer, printed.PrinterName)
-                     Assert.Equal("Jane Visitor", printed.Text)
-                     Assert.True(File.Exists(printed.FileName))
-                 End Using
-             End Sub)
+                       Dim printed = Framework.PrintedLabels.Skip(before).Single()
+                       Assert.Equal(Printer, printed.PrinterName)
+                       Assert.Equal("Jane Visitor", printed.Text)
+                       Assert.True(File.Exists(printed.FileName))
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ''' <summary>With the print preview on, the preview screen offers the DYMO printer (its native name shortened) and Print prints the badge.</summary>
+    <Fact>
+    Public Sub PreviewOffersTheLabelPrinterAndPrints()
+        OnUIThread(Sub()
+                       LabelSettings(preview:=True)
+                       Dim before = Framework.PrintedLabels.Count
+
+                       SignIn("Jane Visitor", "Delivery")
+                       Dim preview = GuestLabelPrintingForm
+                       Assert.NotNull(preview)
+                       Dim printers = Member(Of ComboBox)(preview, "cmbPrinter")
+                       Assert.Equal({"[Choose a Printer]", Printer}, printers.Items.Cast(Of String)().ToArray())
+                       Assert.Equal(Printer, printers.SelectedItem)
+                       CallPrivate(preview, "cmdPrint_Click", preview, EventArgs.Empty)
+
+                       Assert.Equal("Jane Visitor", Framework.PrintedLabels.Skip(before).Single().Text)
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ''' <summary>Two visitors in a row: the label kept between them (g_PrintingLabel) must carry the second one's name, not the first's.</summary>
+    <Fact>
+    Public Sub NextVisitorGetsTheirOwnBadge()
+        OnUIThread(Sub()
+                       LabelSettings()
+                       Dim before = Framework.PrintedLabels.Count
+                       SignIn("Jane Visitor", "Delivery")
+                       PumpUntil(Function() Framework.PrintedLabels.Count > before)
+                       SignIn("John Caller", "Interview")
+                       PumpUntil(Function() Framework.PrintedLabels.Count > before + 1)
+
+                       Assert.Equal({"Jane Visitor", "John Caller"}, Framework.PrintedLabels.Skip(before).Select(Function(l) l.Text).ToArray())
+                       NoDialogs()
+                   End Sub)
     End Sub
 
 End Class

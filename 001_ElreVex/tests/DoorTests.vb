@@ -1,4 +1,3 @@
-Imports System.Threading
 Imports System.Windows.Forms
 Imports DAEIOBoard.BasicData
 Imports ElreVex
@@ -10,32 +9,34 @@ Public Class DoorTests
     ' switches it off again when the door's open time is up. Two doors on one board: rule B opens door B's relay only.
     <Fact>
     Public Sub OpenDoorSwitchesItsOwnRelayOnAndOffAfterItsOpenTime()
-        Kiosk.Fresh()
-        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-        Using board As New RelayBoard.Board(0), f As New frmMainScreen
-            For Each terminal In {"3", "5"}
-                daBoard.InsertUpdateIOTDevice(New BDIOTDevice With {.IOTDeviceName = "Door " & terminal, .IpAddress = "127.0.0.1", .Port = CStr(board.Port),
-                                                                   .Terminal = terminal, .DeviceTypeId = "1", .CurrentValue = True}, Nothing, 1)
-            Next
-            Globals.RelayDevices = daBoard.GetIOTDevices(CInt(g_OrganizationSys)) ' as CheckDoorAccess fetches them
-            g_DoorControl = True
-            g_EthernetRelayDoorCtlEnabled = True
-            g_EthernetRelayDeviceSys = Globals.RelayDevices(0).IOTDeviceSys
-            g_EthernetRelayIpAddr = "127.0.0.1"
-            g_EthernetRelayPortNumber = board.Port
-            g_EthernetRelayEndpoint = 3
-            g_EthernetRelayDeviceSys2 = Globals.RelayDevices(1).IOTDeviceSys
-            g_EthernetRelayIpAddr2 = "127.0.0.1"
-            g_EthernetRelayPortNumber2 = board.Port
-            g_EthernetRelayEndpoint2 = 5
-            g_DoorOpenTime2 = 1
+        OnUIThread(
+            Sub()
+                Kiosk.Fresh()
+                Using board As New RelayBoard.Board(0), f As New frmMainScreen
+                    For Each terminal In {"3", "5"}
+                        daBoard.InsertUpdateIOTDevice(New BDIOTDevice With {.IOTDeviceName = "Door " & terminal, .IpAddress = "127.0.0.1", .Port = CStr(board.Port),
+                                                                           .Terminal = terminal, .DeviceTypeId = "1", .CurrentValue = True}, Nothing, 1)
+                    Next
+                    Globals.RelayDevices = daBoard.GetIOTDevices(CInt(g_OrganizationSys)) ' as CheckDoorAccess fetches them
+                    g_DoorControl = True
+                    g_EthernetRelayDoorCtlEnabled = True
+                    g_EthernetRelayDeviceSys = Globals.RelayDevices(0).IOTDeviceSys
+                    g_EthernetRelayIpAddr = "127.0.0.1"
+                    g_EthernetRelayPortNumber = board.Port
+                    g_EthernetRelayEndpoint = 3
+                    g_EthernetRelayDeviceSys2 = Globals.RelayDevices(1).IOTDeviceSys
+                    g_EthernetRelayIpAddr2 = "127.0.0.1"
+                    g_EthernetRelayPortNumber2 = board.Port
+                    g_EthernetRelayEndpoint2 = 5
+                    g_DoorOpenTime2 = 1
 
-            f.OpenDoor(DoorAccessRule.AccessRuleB)
+                    f.OpenDoor(DoorAccessRule.AccessRuleB)
 
-            Assert.True(PumpUntil(Function() board.Relays(4)), "door B's relay 5 switched on; dialogs: " & String.Join(", ", DialogsClosed))
-            Assert.False(board.Relays(2), "door A's relay 3 stays off")
-            Assert.True(PumpUntil(Function() Not board.Relays(4) AndAlso Not g_SendingDoorControl), "relay 5 switched off after door B's open time")
-        End Using
+                    Assert.True(PumpUntil(Function() board.Relays(4)), "door B's relay 5 switched on; dialogs: " & String.Join(", ", DialogsClosed))
+                    Assert.False(board.Relays(2), "door A's relay 3 stays off")
+                    Assert.True(PumpUntil(Function() Not board.Relays(4) AndAlso Not g_SendingDoorControl), "relay 5 switched off after door B's open time")
+                End Using
+            End Sub)
     End Sub
 
 End Class

@@ -31,38 +31,41 @@ Public Class FingerprintTests
     ' employee (MyService.Identify), another finger as nobody.
     <Fact>
     Public Sub EnrolledFingerIsIdentifiedAsItsEmployee()
-        Kiosk.Fresh()
-        SeedEmployee(10, "E100", "Ada", "Lovelace")
-        g_EnableFingerPrint = True
-        Capturer = New DPFP.Capture.Capture ' as CheckSensorStatus starts it when the reader's SDK is installed
-        Capturer.EventHandler = New UrUAuthentication
-        Capturer.StartCapture()
-        Capturer.Connect("UrU-4500")
-        Try
-            o.LoadForm.FingerPrintEnrollment(False, New User With {.UserSys = 10, .FirstName = "Ada", .LastName = "Lovelace"}, False)
-            Dim enrol = FingerPrintsEnrollmentForm
-            Member(Of Button)(enrol, "cmdEnroll").PerformClick()
-            For Each n In {1, 2, 3}
-                Capturer.Put(Finger(n))
-            Next
-            Member(Of Button)(enrol, "cmdFinish").PerformClick()
-            Dim message = Member(Of TextBox)(enrol, "txtMessage")
-            Assert.True(PumpUntil(Function() message.Text.StartsWith("Congratulations")), message.Text)
-            enrol.Close()
+        OnUIThread(
+            Sub()
+                Kiosk.Fresh()
+                SeedEmployee(10, "E100", "Ada", "Lovelace")
+                g_EnableFingerPrint = True
+                Capturer = New DPFP.Capture.Capture ' as CheckSensorStatus starts it when the reader's SDK is installed
+                Capturer.EventHandler = New UrUAuthentication
+                Capturer.StartCapture()
+                Capturer.Connect("UrU-4500")
+                Try
+                    o.LoadForm.FingerPrintEnrollment(False, New User With {.UserSys = 10, .FirstName = "Ada", .LastName = "Lovelace"}, False)
+                    Dim enrol = FingerPrintsEnrollmentForm
+                    Member(Of Button)(enrol, "cmdEnroll").PerformClick()
+                    For Each n In {1, 2, 3}
+                        Capturer.Put(Finger(n))
+                    Next
+                    Member(Of Button)(enrol, "cmdFinish").PerformClick()
+                    Dim message = Member(Of TextBox)(enrol, "txtMessage")
+                    Assert.True(PumpUntil(Function() message.Text.StartsWith("Congratulations")), message.Text)
+                    enrol.Close()
 
-            Using login As New FingerprintLogin
-                FPAuthenticationHandlers.SetActiveForm(login)
-                login.AssignEvents()
-                Capturer.Put(Finger(2))
-                Assert.Equal(10, login.Identified)
-                Capturer.Put(Finger(7))
-                Assert.Equal(-1, login.Identified)
-            End Using
-        Finally
-            Capturer.StopCapture()
-            Capturer = Nothing
-        End Try
-        Assert.Empty(DialogsClosed)
+                    Using login As New FingerprintLogin
+                        FPAuthenticationHandlers.SetActiveForm(login)
+                        login.AssignEvents()
+                        Capturer.Put(Finger(2))
+                        Assert.Equal(10, login.Identified)
+                        Capturer.Put(Finger(7))
+                        Assert.Equal(-1, login.Identified)
+                    End Using
+                Finally
+                    Capturer.StopCapture()
+                    Capturer = Nothing
+                End Try
+                Assert.Empty(DialogsClosed)
+            End Sub)
     End Sub
 
 End Class

@@ -52,9 +52,45 @@ Public Module Kiosk
 
     Private Sub dialogGuard_Tick(sender As Object, e As EventArgs) Handles dialogGuard.Tick
         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-            DialogsClosed.Add(f.GetType().Name & ": " & f.Text)
+            DialogsClosed.Add(f.GetType().Name & ": " & String.Join(" | ", Texts(f)))
             f.Close()
         Next
+    End Sub
+
+    Private Function Texts(c As Control) As IEnumerable(Of String)
+        Return {c.Text}.Concat(c.Controls.Cast(Of Control)().SelectMany(AddressOf Texts)).Where(Function(t) Not String.IsNullOrEmpty(t))
+    End Function
+
+    Private uiThread As Threading.Thread
+    Private uiControl As Control
+
+    ''' <summary>
+    ''' Runs a test's steps on one thread of its own that keeps a message loop, as the kiosk's one UI thread does: its
+    ''' forms, timers and workers' completions all live there. A step that does not end within a minute fails the test.
+    ''' </summary>
+    Public Sub OnUIThread(steps As Action)
+        If uiThread Is Nothing Then
+            Dim ready As New Threading.ManualResetEvent(False)
+            uiThread = New Threading.Thread(Sub()
+                                                uiControl = New Control()
+                                                uiControl.CreateControl()
+                                                ready.Set()
+                                                Application.Run()
+                                            End Sub) With {.IsBackground = True}
+            uiThread.SetApartmentState(Threading.ApartmentState.STA)
+            uiThread.Start()
+            ready.WaitOne()
+        End If
+        Dim failure As Exception = Nothing
+        Dim result = uiControl.BeginInvoke(New MethodInvoker(Sub()
+                                                                 Try
+                                                                     steps()
+                                                                 Catch ex As Exception
+                                                                     failure = ex
+                                                                 End Try
+                                                             End Sub))
+        Assert.True(result.AsyncWaitHandle.WaitOne(60000), "the kiosk did not finish within a minute")
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
     ''' <summary>Arranges rows in the server's store (what the server's own admin would enter): parameterised SQL on the data file.</summary>

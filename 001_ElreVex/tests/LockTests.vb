@@ -22,24 +22,27 @@ Public Class LockTests
     ' either the top row or the number pad) brings up the lock screen; other keys go on to the screen.
     <Fact>
     Public Sub TheConfiguredKeySequenceLocksTheScreen()
-        Kiosk.Fresh()
-        g_ScreenLockingEnabled = True
-        g_ScreenLockingUnlockSeqCtrl = True
-        g_ScreenLockingUnlockSeqAlt = False
-        g_ScreenLockingUnlockSeqShift = False
-        g_ScreenLockingUnlockSeqKey = "5"
-        Using s As New Screen
-            Assert.True(s.Press(Keys.Control Or Keys.D5))
-            Assert.True(s.Press(Keys.Control Or Keys.NumPad5))
-            Assert.False(s.Press(Keys.Control Or Keys.Alt Or Keys.D5))
-            Assert.False(s.Press(Keys.Control Or Keys.D6))
-            Assert.False(s.Press(Keys.D5))
-            Assert.Equal(2, s.Locks)
+        OnUIThread(
+            Sub()
+                Kiosk.Fresh()
+                g_ScreenLockingEnabled = True
+                g_ScreenLockingUnlockSeqCtrl = True
+                g_ScreenLockingUnlockSeqAlt = False
+                g_ScreenLockingUnlockSeqShift = False
+                g_ScreenLockingUnlockSeqKey = "5"
+                Using s As New Screen
+                    Assert.True(s.Press(Keys.Control Or Keys.D5))
+                    Assert.True(s.Press(Keys.Control Or Keys.NumPad5))
+                    Assert.False(s.Press(Keys.Control Or Keys.Alt Or Keys.D5))
+                    Assert.False(s.Press(Keys.Control Or Keys.D6))
+                    Assert.False(s.Press(Keys.D5))
+                    Assert.Equal(2, s.Locks)
 
-            g_ScreenLockingEnabled = False
-            Assert.False(s.Press(Keys.Control Or Keys.D5))
-            Assert.Equal(2, s.Locks)
-        End Using
+                    g_ScreenLockingEnabled = False
+                    Assert.False(s.Press(Keys.Control Or Keys.D5))
+                    Assert.Equal(2, s.Locks)
+                End Using
+            End Sub)
     End Sub
 
 End Class

@@ -9,39 +9,6 @@ Imports DAEIOBoard.BasicData
 ''' </summary>
 Public Module VisitorSide
 
-    Private uiThread As Threading.Thread
-    Private uiControl As Control
-
-    ''' <summary>
-    ''' Runs a test's steps on one thread of its own that keeps a message loop, as the kiosk's one UI thread does:
-    ''' its forms, timers and workers' completions all live there (screens made on xunit's changing threads hang X11).
-    ''' A step that does not end within a minute fails the test.
-    ''' </summary>
-    Public Sub OnUI(steps As Action)
-        If uiThread Is Nothing Then
-            Dim ready As New Threading.ManualResetEvent(False)
-            uiThread = New Threading.Thread(Sub()
-                                                uiControl = New Control()
-                                                uiControl.CreateControl()
-                                                ready.Set()
-                                                Application.Run()
-                                            End Sub) With {.IsBackground = True}
-            uiThread.SetApartmentState(Threading.ApartmentState.STA)
-            uiThread.Start()
-            ready.WaitOne()
-        End If
-        Dim failure As Exception = Nothing
-        Dim result = uiControl.BeginInvoke(New MethodInvoker(Sub()
-                                                                 Try
-                                                                     steps()
-                                                                 Catch ex As Exception
-                                                                     failure = ex
-                                                                 End Try
-                                                             End Sub))
-        Assert.True(result.AsyncWaitHandle.WaitOne(60000), "the kiosk did not finish within a minute")
-        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
-    End Sub
-
     ''' <summary>Runs SQL on the store through the kiosk's own data access (test data only).</summary>
     Public Function Store(sql As String) As DataTable
         Dim ds As DataSet = o.DataAccess.LoadSQLFromWeb(sql)
@@ -69,8 +36,8 @@ Public Module VisitorSide
     End Sub
 
     ''' <summary>
-    ''' A fresh store and a kiosk installed against it (server and organisation in its settings), started as far as
-    ''' its main screen's loads take it: registry settings, then the store's statuses (bwLoadEIOBoardDBSettings).
+    ''' A fresh store and a kiosk installed against it (server, organisation and admin account in its settings), started as far as
+    ''' its main screen takes it: registry settings, then the store's statuses (bwLoadEIOBoardDBSettings).
     ''' The store holds one question profile, the active one, with a free-form question.
     ''' </summary>
     Public Sub StartVisitorKiosk()
@@ -82,10 +49,32 @@ Public Module VisitorSide
         Setting("OrganizationSys", 1)
         Setting("QuestionProfile", 1)
         Setting("StartUpForm", "Main")
-        LoadEIOBoardSettings()
+        SeedAdmin()
+        Setting("AdminUserName", g_UserName)
+        Setting("AdminPassword", g_Password)
         If globalClass Is Nothing Then globalClass = New Globals
-        If MainScreenForm Is Nothing OrElse MainScreenForm.IsDisposed Then MainScreenForm = New frmMainScreen
-        RunWorker(Member(Of BackgroundWorker)(MainScreenForm, "bwLoadEIOBoardDBSettings"))
+        ' Screens earlier tests left are not reused.
+        MainBackgroundForm = Nothing
+        EmployeeLoginForm = Nothing
+        LoggedInForm = Nothing
+        AdminForm = Nothing
+        GuestLoginForm = Nothing
+        StatusBoardForm = Nothing
+        StatusDetailForm = Nothing
+        ' The main screen of an earlier test is kept when it is this thread's and idle (its load done): never closed,
+        ' since closing it ends the program.
+        If MainScreenForm IsNot Nothing AndAlso (MainScreenForm.IsDisposed OrElse MainScreenForm.InvokeRequired OrElse
+            Not PumpUntil(Function() Not Member(Of BackgroundWorker)(MainScreenForm, "bwLoadEIOBoardDBSettings").IsBusy, 2000)) Then MainScreenForm = Nothing
+        If MainScreenForm Is Nothing Then
+            ' As the start does: the main screen opens, reads the settings and loads the store's (bwLoadEIOBoardDBSettings).
+            o.LoadForm.MainScreen()
+            Dim dbSettings = Member(Of BackgroundWorker)(MainScreenForm, "bwLoadEIOBoardDBSettings")
+            PumpUntil(Function() Not dbSettings.IsBusy AndAlso g_TemperatureSensorService IsNot Nothing)
+            Application.DoEvents()
+        Else
+            LoadEIOBoardSettings()
+            RunWorker(Member(Of BackgroundWorker)(MainScreenForm, "bwLoadEIOBoardDBSettings"))
+        End If
         g_BDGuestLoginQuestionsCache.Clear()
         o.CurrentUser = New User
     End Sub
@@ -97,6 +86,7 @@ Public Module VisitorSide
 
     ''' <summary>Closes what the kiosk left open, so that one test leaves no screen to the next.</summary>
     Public Sub CloseScreens()
+        PumpUntil(Function() False, 500) ' what the last steps left pending (delayed closes, log-offs) runs first
         For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not TypeOf x Is frmMainScreen AndAlso Not TypeOf x Is frmMainBackground).ToList()
             Try
                 f.Close()
@@ -105,15 +95,27 @@ Public Module VisitorSide
         Next
         GuestConfirmationForm = Nothing
         GuestSignOutForm = Nothing
+        LogOff(True)
         o.CurrentUser = New User
-        RestoreSettings()
+    End Sub
+
+    ''' <summary>Ends a test: closes the screens on the UI thread (with the test's own clean-up first), then puts the settings back even if that fails.</summary>
+    Public Sub EndVisitorKiosk(Optional cleanUp As Action = Nothing)
+        Try
+            OnUIThread(Sub()
+                           If cleanUp IsNot Nothing Then cleanUp()
+                           CloseScreens()
+                       End Sub)
+        Finally
+            RestoreSettings()
+        End Try
     End Sub
 
     ''' <summary>
     ''' Signs a visitor in as the kiosk's screens do: the questions of the active profile load, Next opens the
     ''' free-form question, its Next keeps the answer and opens the confirmation, whose Confirm signs in.
     ''' </summary>
-    Public Sub SignIn(guestName As String, answer As String)
+    Public Sub SignIn(guestName As String, answer As String, Optional autoConfirm As Boolean = False)
         o.CurrentUser.GuestName = guestName
         o.CurrentUser.Guest = True
         o.LoadForm.LoadGuestLoginQuestions()
@@ -122,8 +124,12 @@ Public Module VisitorSide
         Assert.NotNull(question)
         Member(Of TextBox)(question, "txtAnswer").Text = answer
         CallPrivate(question, "cmdNext_Click", question, EventArgs.Empty)
-        Assert.NotNull(GuestConfirmationForm)
-        Confirm()
+        If autoConfirm Then
+            Idle()
+        Else
+            Assert.NotNull(GuestConfirmationForm)
+            Confirm()
+        End If
     End Sub
 
     ''' <summary>Presses Confirm on the confirmation screen once the kiosk is idle (its label worker done), as a visitor would.</summary>
@@ -136,11 +142,7 @@ Public Module VisitorSide
     ''' <summary>Lets the kiosk's message loop run until its label worker has finished and its delayed closes (CloseMyself) are done.</summary>
     Public Sub Idle()
         Dim sw = Stopwatch.StartNew()
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(5)
-        Loop While (MainScreenForm.bwPrintLabel.IsBusy OrElse sw.ElapsedMilliseconds < 500) AndAlso sw.ElapsedMilliseconds < 10000
-        Application.DoEvents()
+        PumpUntil(Function() Not MainScreenForm.bwPrintLabel.IsBusy AndAlso sw.ElapsedMilliseconds >= 500)
     End Sub
 
     ''' <summary>Opens the sign-out screen as the visitor login's Sign Out button does and waits for its list (eb_GetGuestsSignedIn).</summary>
@@ -148,11 +150,7 @@ Public Module VisitorSide
         o.LoadForm.GuestSignOut()
         Dim f = GuestSignOutForm
         Dim worker = Member(Of BackgroundWorker)(f, "bwLoadData")
-        Dim sw = Stopwatch.StartNew()
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(5)
-        Loop While worker.IsBusy AndAlso sw.ElapsedMilliseconds < 10000
+        PumpUntil(Function() Not worker.IsBusy)
         Application.DoEvents()
         Return f
     End Function
@@ -172,29 +170,14 @@ Public Module VisitorSide
     End Function
 
     ''' <summary>
-    ''' Closes any modal dialog (AdvMessageBox, MsgBox) the kiosk opens while it is in use, so that a test never hangs;
-    ''' Dispose fails the test if one came up.
+    ''' Fails the test if the kiosk showed a modal dialog (AdvMessageBox, MsgBox) since its start (Kiosk.Fresh); Kiosk's
+    ''' guard closes any that shows, so none hangs the run. Expected: text of a dialog the path is known to show (a licence
+    ''' check's refusal), not counted.
     ''' </summary>
-    Public Class NoDialog
-        Implements IDisposable
-        Private ReadOnly timer As New Timer With {.Interval = 100}
-        Private ReadOnly seen As New List(Of String)
-
-        Public Sub New()
-            AddHandler timer.Tick, Sub()
-                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                           seen.Add(f.GetType().Name & ": " & String.Join(" | ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                                           f.Close()
-                                       Next
-                                   End Sub
-            timer.Start()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            timer.Dispose()
-            Assert.Empty(seen)
-        End Sub
-    End Class
+    Public Sub NoDialogs(Optional expected As String = Nothing)
+        PumpUntil(Function() False, 100) ' the guard's last round
+        Assert.Empty(Kiosk.DialogsClosed.Where(Function(d) expected Is Nothing OrElse Not d.Contains(expected)))
+    End Sub
 
 End Module
 
@@ -202,58 +185,116 @@ Public Class VisitorTests
     Implements IDisposable
 
     Public Sub New()
-        OnUI(AddressOf StartVisitorKiosk)
+        OnUIThread(AddressOf StartVisitorKiosk)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        OnUI(AddressOf CloseScreens)
+        EndVisitorKiosk()
     End Sub
 
     <Fact>
     Public Sub SignInWithAnAnswerStoresItAndListsTheVisitor()
-        OnUI(Sub()
-                 Using New NoDialog
-                     SignIn("Jane Visitor", "Board meeting")
+        OnUIThread(Sub()
+                       SignIn("Jane Visitor", "Board meeting")
 
-                     Dim visit = Store("SELECT GuestLogSys FROM GuestLogs WHERE SignOutTime IS NULL").Rows.Cast(Of DataRow)().Single()
-                     Dim answers = daBoard.GetQuestionAnswers(1, CStr(visit("GuestLogSys"))).Tables(0)
-                     Assert.Equal("Board Meeting", answers.Rows.Cast(Of DataRow)().Single()("Answer"))
-                     Assert.Equal({"Jane Visitor"}, SignedInList())
-                 End Using
-             End Sub)
+                       Dim visit = Store("SELECT GuestLogSys FROM GuestLogs WHERE SignOutTime IS NULL").Rows.Cast(Of DataRow)().Single()
+                       Dim answers = daBoard.GetQuestionAnswers(1, CStr(visit("GuestLogSys"))).Tables(0)
+                       Assert.Equal("Board Meeting", answers.Rows.Cast(Of DataRow)().Single()("Answer"))
+                       Assert.Equal({"Jane Visitor"}, SignedInList())
+                       NoDialogs()
+                   End Sub)
     End Sub
 
     <Fact>
     Public Sub SignOutTakesTheVisitorOffTheSignedInList()
-        OnUI(Sub()
-                 Using New NoDialog
-                     SignIn("Jane Visitor", "Delivery")
+        OnUIThread(Sub()
+                       SignIn("Jane Visitor", "Delivery")
 
-                     ' The sign-out screen lists who is in; the visitor picks her name, Next opens the confirmation.
-                     Dim signOut = SignOutScreen()
-                     Assert.Equal({"Jane Visitor"}, Listed(signOut))
-                     Member(Of ListView)(signOut, "lsvGuests").Items(0).Selected = True
-                     CallPrivate(signOut, "cmdNext_Click", signOut, EventArgs.Empty)
-                     Assert.True(o.CurrentUser.GuestSignedIn)
-                     Confirm()
+                       ' The sign-out screen lists who is in; the visitor picks her name, Next opens the confirmation.
+                       Dim signOut = SignOutScreen()
+                       Assert.Equal({"Jane Visitor"}, Listed(signOut))
+                       Member(Of ListView)(signOut, "lsvGuests").Items(0).Selected = True
+                       CallPrivate(signOut, "cmdNext_Click", signOut, EventArgs.Empty)
+                       Assert.True(o.CurrentUser.GuestSignedIn)
+                       Confirm()
 
-                     Assert.Empty(SignedInList())
-                     Assert.False(IsDBNull(Store("SELECT SignOutTime FROM GuestLogs").Rows(0)(0)))
-                 End Using
-             End Sub)
+                       Assert.Empty(SignedInList())
+                       Assert.False(IsDBNull(Store("SELECT SignOutTime FROM GuestLogs").Rows(0)(0)))
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ''' <summary>A question screen shows its question and its keyboard (the question's text alignment must be a valid one).</summary>
+    <Fact>
+    Public Sub QuestionScreenShowsTheQuestionAndItsKeyboard()
+        OnUIThread(Sub()
+                       o.CurrentUser.GuestName = "Jane Visitor"
+                       o.CurrentUser.Guest = True
+                       o.LoadForm.LoadGuestLoginQuestions()
+                       o.LoadForm.GuestNextButton()
+                       Dim question = Showing(Of frmGuestQuestionFreeForm)()
+                       Assert.Contains("Reason for your visit?", Member(Of Label)(question, "lblQuestionText").Text)
+                       Assert.True(Member(Of Panel)(question, "panelKeyBoard").Visible)
+                   End Sub)
+    End Sub
+
+    ''' <summary>A name with an apostrophe goes into the kiosk's SQL text quoted and comes back whole.</summary>
+    <Fact>
+    Public Sub VisitorNameWithApostropheIsListedWhole()
+        OnUIThread(Sub()
+                       SignIn("Seán O'Brien", "Delivery")
+                       Assert.Equal({"Seán O'Brien"}, SignedInList())
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ''' <summary>A patient kiosk: the name splits at its last space, the answers are kept on the patient (column values) and the patients' list shows her.</summary>
+    <Fact>
+    Public Sub PatientSignInSplitsTheNameAndKeepsTheAnswers()
+        OnUIThread(Sub()
+                       Setting("GuestUserTypeOption", CInt(UserTypes.Patient))
+                       LoadEIOBoardSettings()
+                       SignIn("Mary Ann Smith", "Checkup")
+
+                       Dim patient = Store("SELECT FirstName, LastName, ContactSys FROM Users WHERE UserTypeSys = 3").Rows.Cast(Of DataRow)().Single()
+                       Assert.Equal({"Mary Ann", "Smith"}, {CStr(patient("FirstName")), CStr(patient("LastName"))})
+                       Assert.Equal("Checkup", Store("SELECT ColumnValue FROM CustomColumnValues WHERE CustomColumnSys = 1 AND ContactSys = " & CInt(patient("ContactSys"))).Rows(0)(0))
+                       Assert.Equal({"Mary Ann Smith"}, SignedInList())
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ''' <summary>With no confirmation time (GuestConfirmTimeout 0) the kiosk confirms at once, then logs the visitor off and goes back to its start screen.</summary>
+    <Fact>
+    Public Sub AutoConfirmedVisitorIsLoggedOff()
+        OnUIThread(Sub()
+                       Setting("GuestConfirmTimeout", 0)
+                       LoadEIOBoardSettings()
+                       SignIn("Jane Visitor", "Delivery", autoConfirm:=True)
+
+                       Assert.Equal({"Jane Visitor"}, SignedInList())
+                       Assert.False(o.CurrentUser.LoggedIn)
+                       Assert.Empty(Application.OpenForms.OfType(Of frmGuestQuestionFreeForm)().Where(Function(f) f.Visible))
+                       NoDialogs()
+                   End Sub)
     End Sub
 
     ''' <summary>The sign-out screen with two visitors in: it must list both and stay responsive (its rows' colours are set while painting).</summary>
     <Fact>
     Public Sub SignOutScreenListsSeveralVisitors()
-        OnUI(Sub()
-                 Seed("INSERT INTO Users (UserSys, ContactSys, OrganizationSys, FirstName, LastName, UserTypeSys, Guest) VALUES (50, 50, 1, 'John', 'Caller', 2, 1);" &
-                      "INSERT INTO GuestLogs (OrganizationSys, ContactSys, UserSys, UserTypeSys, SignInTime) VALUES (1, 50, 50, 2, @t)", "@t", Date.Now.AddHours(-1))
-                 SignIn("Jane Visitor", "Delivery")
-                 Dim started = Stopwatch.StartNew()
-                 Assert.Equal({"John Caller", "Jane Visitor"}, SignedInList())
-                 Assert.True(started.ElapsedMilliseconds < 10000, "the sign-out screen froze")
-             End Sub)
+        OnUIThread(Sub()
+                       Seed("INSERT INTO Users (UserSys, ContactSys, OrganizationSys, FirstName, LastName, UserTypeSys, Guest) VALUES (50, 50, 1, 'John', 'Caller', 2, 1);" &
+                            "INSERT INTO GuestLogs (OrganizationSys, ContactSys, UserSys, UserTypeSys, SignInTime) VALUES (1, 50, 50, 2, @t)", "@t", Date.Now.AddHours(-1))
+                       SignIn("Jane Visitor", "Delivery")
+                       ' A frozen screen would stay so until its own timeout: 5 s here.
+                       Setting("GuestQuestionTimeout", 5)
+                       LoadEIOBoardSettings()
+                       Dim started = Stopwatch.StartNew()
+                       Dim signOut = SignOutScreen()
+                       Assert.True(started.ElapsedMilliseconds < 4000, "the sign-out screen froze")
+                       Assert.Equal({"John Caller", "Jane Visitor"}, Listed(signOut))
+                       NoDialogs()
+                   End Sub)
     End Sub
 
 End Class

@@ -466,8 +466,8 @@ namespace DAEIOBoard
             "@KioskID", "@EventSys", "@OrganizationSys", "@EventName", "@EventDescription", "@StartDateTime", "@EndDateTime", "@UserSys", "@ContactSys", "@AllDay", "@ExcludeMe",
             "@AddFutureStatus", "@MeOnly", "@FutureStatus", "@AutoReturnStatus", "@FutureStatusMessage", "@PrivateNote", "@EmailNote", "@AutoAccept", "@ResourceSysString",
             "@ContactSysString", "@AccountSys", "@LocationSys", "@Recurrence", "@RecurringTypeSys", "@RunOnceLaunchDateTime", "@DailyFrequencyTypeSys", "@DurationStartDate",
-            "@DurationEndDate", "@DailyStartTime", "@DailyEndTime", "@DailyOccursOnceTime", "@DailyOccursEvery", "@MonthlyFrequencyTypeSys", "@MonthlyDay", "@MonthlyWeekOrderSys",
-            "@RecursEveryPeriod", "@SelectedDayCode", "@OccurrenceDurationInSeconds", "@ScheduleDescription",
+            "@DurationEndDate", "@DailyStartTime", "@DailyEndTime", "@DailyOccursOnceTime", "@DailyOccursEvery", "@RecursEveryPeriod", "@SelectedDayCode", "@MonthlyDay",
+            "@MonthlyFrequencyTypeSys", "@MonthlyWeekOrderSys", "@OccurrenceDurationInSeconds", "@ScheduleDescription",
         };
 
         public DataSet InsertUpdateEvents(params object[] args) => Srv.Call("InsertUpdateEvents", Positional(args, EventParams));
