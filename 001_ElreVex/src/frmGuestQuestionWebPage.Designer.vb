@@ -25,7 +25,7 @@ Partial Class frmGuestQuestionWebPage
         Me.cmdNext = New System.Windows.Forms.Button()
         Me.lblError = New System.Windows.Forms.Label()
         Me.tblPanelQuestionText = New ElreVex.CustomTableLayoutPanel()
-        Me.webBrowserPage = New System.Windows.Forms.WebBrowser()
+        Me.webBrowserPage = New CefSharp.WinForms.ChromiumWebBrowser("about:blank")
         Me.tblPanelQuestionText.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -95,12 +95,10 @@ Partial Class frmGuestQuestionWebPage
         '
         'webBrowserPage
         '
-        Me.webBrowserPage.AllowWebBrowserDrop = False
         Me.webBrowserPage.Anchor = System.Windows.Forms.AnchorStyles.None
         Me.webBrowserPage.Location = New System.Drawing.Point(13, 25)
         Me.webBrowserPage.MinimumSize = New System.Drawing.Size(20, 20)
         Me.webBrowserPage.Name = "webBrowserPage"
-        Me.webBrowserPage.ScriptErrorsSuppressed = True
         Me.webBrowserPage.Size = New System.Drawing.Size(294, 201)
         Me.webBrowserPage.TabIndex = 20
         '
@@ -134,5 +132,5 @@ Partial Class frmGuestQuestionWebPage
     Friend WithEvents cmdNext As Button
     Friend WithEvents lblError As Label
     Friend WithEvents tblPanelQuestionText As CustomTableLayoutPanel
-    Friend WithEvents webBrowserPage As WebBrowser
+    Friend WithEvents webBrowserPage As CefSharp.WinForms.ChromiumWebBrowser
 End Class

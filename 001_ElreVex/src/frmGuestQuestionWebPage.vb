@@ -1,5 +1,6 @@
 Imports DAEIOBoard
 Imports DAEIOBoard.BasicData
+Imports CefSharp
 Imports HelperLibrary
 
 ''' <summary>
@@ -12,6 +13,19 @@ Public Class frmGuestQuestionWebPage
     ''' The address shown, which is also stored as the answer.
     ''' </summary>
     Private pageAddress As String = String.Empty
+
+    Public Sub New()
+        ' The browser takes the kiosk's scheme as the HTML status board registers it; the first Cef.Initialize stands.
+        Dim settings As New CefSettings
+        settings.RegisterScheme(New CefCustomScheme() With {
+            .SchemeName = "eioboard",
+            .SchemeHandlerFactory = New HTMLBoardSchemeHandlerFactory
+        })
+        Cef.Initialize(settings)
+
+        ' This call is required by the designer.
+        InitializeComponent()
+    End Sub
 
 #Region " Button Events "
 
@@ -96,7 +110,7 @@ Public Class frmGuestQuestionWebPage
 
             pageAddress = GetPageAddress()
             If Not String.IsNullOrWhiteSpace(pageAddress) Then
-                webBrowserPage.Navigate(pageAddress)
+                webBrowserPage.Load(pageAddress)
             End If
 
             Main.o.LoadForm.MainBackground(Me)
