@@ -212,6 +212,7 @@ Public Class frmReviewTimeRecords
     ts.GridColumnStyles.Add(cs)
     cs = Nothing
     ts.RowHeadersVisible = False
+    dgvReviewTimeRecord.TableStyles.Clear()
     dgvReviewTimeRecord.TableStyles.Add(ts)
   End Sub
 

@@ -1,4 +1,5 @@
 Imports ElreVex
+Imports System.Windows.Forms
 
 Public Class EmployeeTests
 
@@ -37,6 +38,130 @@ Public Class EmployeeTests
                 Assert.False(CheckLogin("", 0, "9999", False, True, True))
                 Assert.ThrowsAny(Of Exception)(Function() CheckLogin("", 0, "4321", False, True, True))
             End Sub)
+    End Sub
+
+End Class
+
+''' <summary>
+''' Employees at work, behind the licence check: the organisation's statuses In, Out and Lunch with a status button each
+''' (Out with an unknown returning time), a returning button, and two employees.
+''' </summary>
+Public Class EmployeeStatusTests
+    Implements IDisposable
+
+    Public Sub New()
+        OnUIThread(Sub()
+                       StartVisitorKiosk()
+                       Seed("INSERT INTO Statuses (StatusSys, OrganizationSys, Status, StatusTypeName, DisplayOrder) VALUES (3, 1, 'Lunch', 'Out', 3);" &
+                            "INSERT INTO StatusButtons (OrganizationSys, ButtonCaption, MappingStatusSys, UseUnknownReturningTime, DisplayOrder) VALUES (1, 'In', 1, 0, 1), (1, 'Lunch', 3, 0, 2), (1, 'Out', 2, 1, 3);" &
+                            "INSERT INTO ReturningButtons (OrganizationSys, ButtonCaption, AmountOfTime, UnitOfTime, DisplayOrder) VALUES (1, '30 min', 30, 'minutes', 1)")
+                       SeedEmployee(10, "E100", "Ada", "Lovelace")
+                       SeedEmployee(11, "E200", "Grace", "Hopper")
+                       ' The kiosk's cache of the organisation's buttons starts afresh with the fresh store, as at its first start.
+                       Caching.CheckCachedData(o.DataAccess.LoadSQLFromWeb("EXEC eb_CheckCachedData @LastCachedTime = NULL, @OrganizationSys = 1"))
+                   End Sub)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        EndVisitorKiosk(Sub()
+                            g_QuickSignInOut = False
+                            g_CardSwiped = False
+                            ReviewTimeRecordsForm = Nothing
+                        End Sub)
+    End Sub
+
+    ''' <summary>Fills o.CurrentUser from eb_LoginIDCheck as CheckLogin does once its licence check passes.</summary>
+    Private Shared Sub FillCurrentUser(userID As String)
+        Dim ds = o.DataAccess.LoadSQLFromWeb("EXEC eb_LoginIDCheck @UserID = " & o.DataAccess.DBIn(userID, False, False, False, False) & ", @UserPIN = '', @LoadContactInfo = '1', @IgnorePIN = 1, @OrganizationSys = 1")
+        Dim r = ds.Tables(0).Rows(0)
+        With o.CurrentUser
+            .FirstName = r("FirstName") : .LastName = r("LastName") : .UserID = r("UserID") : .UserSys = r("UserSys") : .ContactSys = r("ContactSys")
+            .OrganizationSys = r("OrganizationSys") : .OrganizationName = r("OrgName") : .OrganizationLocationSys = r("OrganizationLocationSys") : .UserTypeSys = r("UserTypeSys")
+            .ContactStatus = ds.Tables(1) : .ContactNotesUnread = ds.Tables(2) : .EmployeeDetail = ds.Tables(3) : .LoggedIn = True
+        End With
+        g_lngInStatusSys = r("InStatusSys")
+        g_lngOutStatusSys = r("OutStatusSys")
+    End Sub
+
+    ''' <summary>The employee logs in on the Employee Login screen (its success step): the logged-in screen's status buttons.</summary>
+    Private Shared Function LogIn(userID As String) As IEnumerable(Of Button)
+        o.LoadForm.EmployeeLogin()
+        FillCurrentUser(userID)
+        CallPrivate(EmployeeLoginForm, "LoginSucceeded")
+        Return Member(Of Panel)(LoggedInForm, "panelStatusButtons").Controls.OfType(Of Button)()
+    End Function
+
+    ''' <summary>The employee logs in and presses a status button.</summary>
+    Private Shared Sub Press(userID As String, caption As String)
+        Dim buttons = LogIn(userID)
+        Assert.Equal({"In", "Lunch", "Out"}, buttons.Select(Function(b) b.Text))
+        buttons.Single(Function(b) b.Text = caption).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The status history of a contact: status and comment, oldest first.</summary>
+    Private Shared Function History(contactSys As Integer) As String()
+        Return Store("SELECT StatusSys, Comment, ReturningTime FROM StatusHistory WHERE ContactSys = " & contactSys & " ORDER BY StatusHistorySys").Rows.Cast(Of DataRow)().
+            Select(Function(r) $"{r(0)} {r(1)}{If(IsDBNull(r(2)), "", " back")}").ToArray()
+    End Function
+
+    ' In, Lunch (a comment and a returning time on the status detail screen) and Out, pressed by two employees on the
+    ' logged-in screen's status buttons (eb_StatusButtons_GetByOrganizationSys), land in their status history (eb_SetStatus).
+    <Fact>
+    Public Sub EmployeesPressInLunchAndOut()
+        OnUIThread(Sub()
+                       For Each id In {"E100", "E200"}
+                           Press(id, "In")
+                           Press(id, "Lunch")
+                           Member(Of TextBox)(StatusDetailForm, "txtComment").Text = "Canteen"
+                           Member(Of Panel)(StatusDetailForm, "panelReturningButtons").Controls.OfType(Of Button)().Single().PerformClick()
+                           Press(id, "Out")
+                       Next
+                       For Each contactSys In {10, 11}
+                           Assert.Equal({"1 (Kiosk Punch)", "3 Canteen (Kiosk Punch) back", "2 (Kiosk Punch)"}, History(contactSys))
+                       Next
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ' Quick sign in/out: a badge login (the main screen's DoLoginSuccess) of an employee who has no status yet signs him In.
+    <Fact>
+    Public Sub QuickSignInOfANewEmployeeWritesIn()
+        OnUIThread(Sub()
+                       SeedEmployee(12, "E300", "Alan", "Turing")
+                       g_QuickSignInOut = True
+                       g_CardSwiped = True
+                       FillCurrentUser("E300")
+                       CallPrivate(MainScreenForm, "DoLoginSuccess")
+                       Assert.Equal({"1 (Kiosk Punch)"}, History(12))
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ' Time Records: a day punched In at 9:00 and Out at 17:00 through the kiosk counts 8 hours, on the screen's first
+    ' Show and again after another date range.
+    <Fact>
+    Public Sub TimeRecordsCountThePunchedHours()
+        OnUIThread(Sub()
+                       Press("E100", "In")
+                       Press("E100", "Out")
+                       ' The two punches are moved to yesterday's 9:00 and 17:00: a test can't wait for the hours to pass.
+                       Dim day = Date.Today.AddDays(-1)
+                       Seed("UPDATE StatusHistory SET DateUpdated = CASE StatusSys WHEN 1 THEN @in ELSE @out END", "@in", day.AddHours(9), "@out", day.AddHours(17))
+                       LogIn("E100")
+                       Member(Of Button)(LoggedInForm, "cmdTimeRecords").PerformClick()
+                       Dim f = ReviewTimeRecordsForm
+                       Dim dateText = Function(d As Date) Format(d, Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern)
+                       For Each from In {day.AddDays(-3), day}
+                           Member(Of DateTimePicker)(f, "dtpFromDate").Value = from
+                           Member(Of Button)(f, "btnShow").PerformClick()
+                           Dim rows = CType(Member(Of DataGrid)(f, "dgvReviewTimeRecord").DataSource, DataTable).Rows.Cast(Of DataRow)()
+                           Assert.Equal(dateText(from), rows.First()("Date"))
+                           Assert.Equal("8.00", rows.Single(Function(r) r("Date") = dateText(day))("Time"))
+                           Assert.Equal("8.00", rows.Last()("Time")) ' the totals
+                       Next
+                       NoDialogs()
+                   End Sub)
     End Sub
 
 End Class

@@ -9,13 +9,14 @@ namespace DAEIOBoard
 {
     internal sealed partial class Server
     {
-        // The columns of a contact's current status, shared by eb_GetContactStatus and eb_LoginIDCheck.
+        // The columns of a contact's current status, shared by eb_GetContactStatus and eb_LoginIDCheck: one row for the
+        // contact, its status columns empty while it has none (the callers read Rows(0) of any table they get).
         private const string ContactStatusSelect =
-            @"SELECT h.StatusHistorySys, h.ContactSys, h.StatusSys, s.Status, s.StatusTypeName, s.ColorCode, h.Comment, h.ReturningDate, h.ReturningTime,
+            @"SELECT h.StatusHistorySys, u.ContactSys, h.StatusSys, s.Status, s.StatusTypeName, s.ColorCode, h.Comment, h.ReturningDate, h.ReturningTime,
                      h.LocationSys, l.LocationName, h.AccountSys, h.DateUpdated, u.ImageSys, u.SignatureSys,
-                     (SELECT group_concat(g.GroupSys) FROM GroupUsers g WHERE g.ContactSys = h.ContactSys) AS GroupSysList
-              FROM Users u JOIN StatusHistory h ON h.StatusHistorySys = u.StatusHistorySys
-              JOIN Statuses s ON s.StatusSys = h.StatusSys
+                     (SELECT group_concat(g.GroupSys) FROM GroupUsers g WHERE g.ContactSys = u.ContactSys) AS GroupSysList
+              FROM Users u LEFT JOIN StatusHistory h ON h.StatusHistorySys = u.StatusHistorySys
+              LEFT JOIN Statuses s ON s.StatusSys = h.StatusSys
               LEFT JOIN Locations l ON l.OrganizationLocationSys = h.LocationSys
               WHERE u.ContactSys = @ContactSys";
 
@@ -217,7 +218,7 @@ namespace DAEIOBoard
         {
             const string statusButtons =
                 @"SELECT b.StatusButtonSys, b.OrganizationSys, b.ButtonCaption, b.MappingStatusSys, b.MappingStatusSys AS StatusSys, s.Status, s.ColorCode,
-                         b.UseStatusColor, b.UseUnknownReturningTime, b.DisplayOrder
+                         b.UseStatusColor, b.UseUnknownReturningTime, b.IsCustom, b.DisplayOrder
                   FROM StatusButtons b LEFT JOIN Statuses s ON s.StatusSys = b.MappingStatusSys ";
             Register("eb_StatusButtons_GetByOrganizationSys", "@OrganizationSys", c => One(c.Query(statusButtons +
                 "WHERE b.OrganizationSys = @OrganizationSys ORDER BY b.DisplayOrder, b.StatusButtonSys", "@OrganizationSys", c.Int("@OrganizationSys"))));
@@ -314,7 +315,7 @@ namespace DAEIOBoard
             return tables;
         }
 
-        /// <summary>Records a new status for the contact; it becomes the contact's current one.</summary>
+        /// <summary>Records a new status for the contact; it becomes the contact's current one, the earlier ones stay in its history (the time records count them).</summary>
         private static IEnumerable<DataTable> SetStatus(ProcedureContext c)
         {
             var contactSys = c.Int("@ContactSys");
@@ -323,7 +324,6 @@ namespace DAEIOBoard
             var statusSys = c.Int("@StatusSys");
             if (statusSys == null || c.Scalar("SELECT COUNT(*) FROM Statuses WHERE StatusSys = @StatusSys", "@StatusSys", statusSys).ToString() == "0")
                 throw new InvalidOperationException(string.Format("eb_SetStatus: no status {0}.", statusSys));
-            c.Execute("UPDATE StatusHistory SET CurrentValue = 0 WHERE ContactSys = @ContactSys AND CurrentValue = 1", "@ContactSys", contactSys);
             var sys = c.Insert(
                 @"INSERT INTO StatusHistory (ContactSys, StatusSys, Comment, ReturningDate, ReturningTime, LocationSys, AccountSys, UserSys, SessionSys, NotificationsWatch, DateUpdated, CurrentValue)
                   VALUES (@ContactSys, @StatusSys, @Comment, @ReturningDate, @ReturningTime, @LocationSys, @AccountSys, @UserSys, @SessionSys, @NotificationsWatch, @Now, 1)",
