@@ -439,7 +439,8 @@ Public Class frmGuestConfirmation
                                         questionAnswer("CustomColumnOptionSys") > 0 Then
                                         columnValueString = Convert.ToString(questionAnswer("CustomColumnOptionSys"))
                                     ElseIf currentQuestion.CustomColumn.SettingValueType = SettingValueTypes.Signature OrElse
-                                        currentQuestion.CustomColumn.SettingValueType = SettingValueTypes.Picture Then
+                                        currentQuestion.CustomColumn.SettingValueType = SettingValueTypes.Picture OrElse
+                                        currentQuestion.CustomColumn.SettingValueType = SettingValueTypes.Webcam Then
                                         Dim img As BDImage = Nothing
                                         o.CurrentUser.GuestImages.TryGetValue(currentQuestion.QuestionSys, img)
                                         If Not img Is Nothing Then columnValueString = Convert.ToString(img.ImageSys)
@@ -504,7 +505,8 @@ Public Class frmGuestConfirmation
                                         ' check here for signature picture and if value is 0
                                         ' And then check again in eb_InsertUpdateQuestionAnswers, and just worry about updating answers from the table there.
                                         If currentQuestion.CustomColumn.SettingValueType = SettingValueTypes.Signature OrElse
-                                            currentQuestion.CustomColumn.SettingValueType = SettingValueTypes.Picture Then
+                                            currentQuestion.CustomColumn.SettingValueType = SettingValueTypes.Picture OrElse
+                                            currentQuestion.CustomColumn.SettingValueType = SettingValueTypes.Webcam Then
                                             Dim img As BDImage = Nothing
                                             o.CurrentUser.GuestImages.TryGetValue(currentQuestion.QuestionSys, img)
 
@@ -974,7 +976,8 @@ Public Class frmGuestConfirmation
                         GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.VisitorConfirmationLabel, lblQuestion, False)
 
                         If blQuestion.CustomColumn.SettingValueType = SettingValueTypes.Signature OrElse
-                           blQuestion.CustomColumn.SettingValueType = SettingValueTypes.Picture Then
+                           blQuestion.CustomColumn.SettingValueType = SettingValueTypes.Picture OrElse
+                           blQuestion.CustomColumn.SettingValueType = SettingValueTypes.Webcam Then
                             Dim img As BDImage = Nothing
                             o.CurrentUser.GuestImages.TryGetValue(blQuestion.QuestionSys, img)
                             If Not img Is Nothing AndAlso (img.ImageSys > 0 OrElse img.ImageData IsNot Nothing) Then

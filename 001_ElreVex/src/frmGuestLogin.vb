@@ -43,6 +43,8 @@ Public Class frmGuestLogin
 
     Private Sub cmdGuestSignIn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGuestSignIn.Click
         Try
+            ' Whoever signs in here is a visitor, as the document reader's sign-in marks them (the form's load logged off).
+            o.CurrentUser.Guest = True
 
             Me.cmdGuestSignIn.Text = GlobalMessages.GetText(GlobalMessages.LabelMessages.GuestSignInLoading)
             ' A transparent button stays transparent, and any other colour becomes WhiteSmoke

@@ -186,9 +186,15 @@ Public Class frmGuestSignIn
             timerError.Interval = g_TextBoxErrorTimerInterval
             lblError.Text = String.Empty
 
-            ' The name already given (an earlier pass or a scanned ID) is shown again.
+            ' The name already given (an earlier pass or a scanned ID) is shown again. A scanned licence or card
+            ' gives the whole name only (GuestName), split here at its last space.
             txtFirstName.Text = o.CurrentUser.FirstName
             txtLastName.Text = o.CurrentUser.LastName
+            If txtFirstName.Text = "" AndAlso txtLastName.Text = "" AndAlso o.CurrentUser.GuestName <> "" Then
+                Dim name As String = o.CurrentUser.GuestName.Trim()
+                txtFirstName.Text = name.Substring(0, name.LastIndexOf(" ") + 1).Trim()
+                txtLastName.Text = name.Substring(name.LastIndexOf(" ") + 1)
+            End If
 
             panelKeyBoard.Width = Me.Width - 10
             panelKeyBoard.Left = 5

@@ -297,4 +297,100 @@ Public Class VisitorTests
                    End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A full question profile (name, here-to-see, company, badge number, location, an option list shown as buttons, a webcam
+    ''' photo): a visitor who presses Sign In and types her name is asked each question, and the visit keeps the answers; a
+    ''' second visitor's licence barcode puts his name in the name boxes.
+    ''' </summary>
+    <Fact>
+    Public Sub VisitorsAreAskedTheWholeProfile()
+        OnUIThread(Sub()
+                       SeedFullProfile()
+                       VisitorScreen().cmdGuestSignIn.PerformClick()
+
+                       Answer(Of frmGuestSignIn)(Sub(f)
+                                                     Member(Of TextBox)(f, "txtFirstName").Text = "Jane"
+                                                     Member(Of TextBox)(f, "txtLastName").Text = "Visitor"
+                                                 End Sub)
+                       Answer(Of frmGuestQuestionFreeForm)(Sub(f) Member(Of TextBox)(f, "txtAnswer").Text = "Meeting")
+                       Answer(Of frmGuestToSee)(Sub(f)
+                                                    Dim people = Member(Of ListView)(f, "lsvContacts").Items.Cast(Of ListViewItem)()
+                                                    Assert.Superset(New HashSet(Of String)({"Host", "Other"}), New HashSet(Of String)(people.Select(Function(i) i.Text)))
+                                                    Pick(people.First(Function(i) i.Text = "Host"))
+                                                End Sub)
+                       Answer(Of frmGuestCompany)(Sub(f) Member(Of TextBox)(f, "txtCompanyName").Text = "Acme")
+                       Answer(Of frmAssignID)(Sub(f) Member(Of TextBox)(f, "txtUserID").Text = "B42")
+                       Answer(Of frmGuestQuestionLocationList)(Sub(f)
+                                                                   Dim locations = Member(Of ListView)(f, "lstOptions")
+                                                                   PumpUntil(Function() locations.Items.Count > 1)
+                                                                   Pick(locations.Items.Cast(Of ListViewItem)().Last())
+                                                               End Sub)
+                       Answer(Of frmGuestQuestionOptionButton)(Sub(f) CallPrivate(f, "OptionButton_Click", Member(Of TableLayoutPanel)(f, "tableLayoutPanelOptionButtons").Controls(1), EventArgs.Empty))
+                       Answer(Of frmGuestPictureWebcam)(Sub(f)
+                                                            Assert.True(PumpUntil(Function() f.SourceImage IsNot Nothing), "no frame from the camera")
+                                                            f.CapturePicture()
+                                                        End Sub)
+                       Confirm()
+
+                       Dim visit = Store("SELECT g.ToSeeContactSys, g.LocationSys, u.CompanyName, u.UserID FROM GuestLogs g JOIN Users u ON u.ContactSys = g.ContactSys").Rows.Cast(Of DataRow)().Single()
+                       Assert.Equal({"10", "1", "Acme", "B42"}, visit.ItemArray.Select(Function(v) v.ToString()))
+                       Dim answers = Store("SELECT QuestionSys, Answer FROM QuestionAnswers WHERE Answer <> '' ORDER BY QuestionSys").Rows.Cast(Of DataRow)()
+                       Assert.Equal({"1=Meeting", "3=Ann Host", "5=B42", "6=Main", "7=Lot A", "8=1"}, answers.Select(Function(r) r(0) & "=" & r(1)))
+
+                       ' The second visitor's licence is read while the visitor screen is up.
+                       VisitorScreen()
+                       Dim licence As New Sytaria.IDCheck.SytariaIDParser()
+                       licence.ParseData(Nothing, "@" & vbLf & ChrW(30) & vbCr & "ANSI 636014080102DL00410288ZC03290015DLDAQD1234562" & vbLf & "DCSDOE" & vbLf & "DACJOHN" & vbLf & "DBB07041985" & vbCr, Nothing)
+                       InvokeIDCardParsed(licence)
+                       Answer(Of frmGuestSignIn)(Sub(f) Assert.Equal({"JOHN", "DOE"}, {Member(Of TextBox)(f, "txtFirstName").Text, Member(Of TextBox)(f, "txtLastName").Text}))
+                       Assert.NotNull(Showing(Of frmGuestQuestionFreeForm)())
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The store's profile gets the questions of a full visitor profile after its free-form one: name (LastName), here-to-see
+    ''' (the organisation's default here-to-see profile, staff Ann Host and Bob Other), company, badge number (UserID), location,
+    ''' an option list shown as buttons and a webcam photo (a plugged camera the kiosk's WebcamName setting names).
+    ''' </summary>
+    Private Sub SeedFullProfile()
+        SeedEmployee(10, "E10", "Ann", "Host")
+        SeedEmployee(11, "E11", "Bob", "Other")
+        Store("INSERT INTO GuestHereToSeeProfiles (GuestHereToSeeProfileSys, OrganizationSys, ProfileName, DefaultProfile, FilterTypeOption, DisplayTypeOption) VALUES (1, 1, 'Staff', 1, 1, 1);" &
+              "INSERT INTO CustomColumns (CustomColumnSys, OrganizationSys, ColumnName, SettingValueTypeSys, MappedColumn, ShowOptionAsButton) VALUES " &
+              "(2, 1, 'Name', 1, 4, 0), (3, 1, 'Here to see', 1, 12, 0), (4, 1, 'Company', 1, 6, 0), (5, 1, 'Badge', 1, 20, 0), (6, 1, 'Location', 1, 18, 0), (7, 1, 'Parking', 122, 0, 1), (8, 1, 'Photo', 38, 0, 0);" &
+              "INSERT INTO CustomColumnOptions (CustomColumnOptionSys, CustomColumnSys, OrganizationSys, OptionName) VALUES (1, 7, 1, 'Lot A'), (2, 7, 1, 'Lot B');" &
+              "INSERT INTO Questions (QuestionSys, CustomColumnSys, QuestionProfileSys, QuestionText, DisplayOrder) VALUES " &
+              "(2, 2, 1, 'Your name', 2), (3, 3, 1, 'Here to see', 3), (4, 4, 1, 'Company', 4), (5, 5, 1, 'Badge number', 5), (6, 6, 1, 'Location', 6), (7, 7, 1, 'Parking', 7), (8, 8, 1, 'Photo', 8);")
+        Dim picture = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "camera.png")
+        Using frame As New Drawing.Bitmap(64, 48)
+            frame.Save(picture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        AForge.Video.DirectShow.FilterInfoCollection.Plug("Test Camera", picture)
+        Setting("WebcamName", "Test Camera")
+        Setting("GuestHereToSeeProfileHasBeenConverted", True)
+        LoadEIOBoardSettings()
+    End Sub
+
+    ''' <summary>The visitor screen, as the main screen's Guest Sign In Out button opens it.</summary>
+    Private Function VisitorScreen() As frmGuestLogin
+        CallPrivate(MainScreenForm, "cmdGuestSignInOut_Click", Nothing, EventArgs.Empty)
+        Application.DoEvents()
+        Return Showing(Of frmGuestLogin)()
+    End Function
+
+    ''' <summary>Picks a list's item as a click does: it alone is selected.</summary>
+    Private Sub Pick(item As ListViewItem)
+        item.ListView.SelectedItems.Clear()
+        item.Selected = True
+    End Sub
+
+    ''' <summary>Waits for the question screen of a type, fills it in as the visitor would and presses its Next.</summary>
+    Private Sub Answer(Of T As Form)(fill As Action(Of T))
+        Assert.True(PumpUntil(Function() Showing(Of T)() IsNot Nothing), GetType(T).Name & " was not shown")
+        Dim f = Showing(Of T)()
+        fill(f)
+        CallPrivate(f, "cmdNext_Click", f, EventArgs.Empty)
+    End Sub
+
 End Class

@@ -430,6 +430,7 @@ namespace DAEIOBoard.BasicData
             switch (SettingValueType)
             {
                 case SettingValueTypes.Picture:
+                case SettingValueTypes.Webcam:
                 case SettingValueTypes.Signature:
                 case SettingValueTypes.Video:
                 case SettingValueTypes.File:

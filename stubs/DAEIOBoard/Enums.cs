@@ -1,6 +1,7 @@
 // Stands in for the maker's data-access library DAEIOBoard (not in the repository): its enums,
 // written from the kiosk's callers. Values are fixed here; the numbers the kiosk uses (SettingValueTypeSys 2 and 122,
-// ColumnCategorySystems 1 and 2, BoardType 1) fit.
+// ColumnCategorySystems 1 and 2, BoardType 1) fit. Names that one Select Case of the kiosk tests in separate branches
+// (Picture and Webcam) have values of their own.
 namespace DAEIOBoard
 {
     public enum SettingValueTypes
@@ -44,6 +45,7 @@ namespace DAEIOBoard
         Url = 35,
         Video = 36,
         WebPageViewer = 37,
+        Webcam = 38,
         Nothing = None,
         NotSet = None,
         Unknown = None,
@@ -70,7 +72,6 @@ namespace DAEIOBoard
         UploadedFiles = File,
         WebPage = WebPageViewer,
         WebViewer = WebPageViewer,
-        Webcam = Picture,
     }
 
     public enum ExtendedProperties
@@ -285,8 +286,8 @@ namespace DAEIOBoard
         LastName,
         FirstLastName,
         Company,
-        CompanyName,
-        DOB,
+        CompanyName = Company, // one column: the visitor questions test Company, the sign-in and the admin's editor CompanyName
+        DOB = Company + 2,
         HereToSee,
         GuestHereToSee,
         GuestHereToSeeProfile,

@@ -11,7 +11,7 @@ namespace DAEIOBoard
     {
         private const string CustomColumnSelect =
             @"SELECT c.CustomColumnSys, c.OrganizationSys, c.ColumnName, c.SettingValueTypeSys, c.MappedColumn, c.MappedColumnName, c.DataTypeFormatSys,
-                     c.ColumnCategorySys, c.ProfileSys, c.FileSys, c.DefaultText, c.AutoAccountForTimezone, c.IsVisibleInKioskView, c.ForGuests, c.IsSystem, c.CurrentValue
+                     c.ColumnCategorySys, c.ProfileSys, c.FileSys, c.DefaultText, c.AutoAccountForTimezone, c.IsVisibleInKioskView, c.ForGuests, c.IsSystem, c.CurrentValue, c.ShowOptionAsButton
               FROM CustomColumns c ";
 
         private void RegisterOtherProcedures()
@@ -331,12 +331,20 @@ namespace DAEIOBoard
                     "@New", sys, "@Source", source);
                 return One(c.Query(profileSelect + "WHERE GuestHereToSeeProfileSys = @Sys", "@Sys", sys));
             });
+            // The people (FilterTypeOption 1: staff, by ContactSys) or groups (2) a visitor may pick: those of the profile's details, or all
+            // of the organisation when it has none or ShowAll (the admin's filter saves no details when every one is checked).
             Register("GetGuestHereToSeeProfileDetails", "@GuestHereToSeeProfileSys", c => One(c.Query(
-                @"SELECT d.GuestHereToSeeProfileSys, d.FilterSys, d.FilterSys AS EntitySys, p.FilterTypeOption AS FilterType, coalesce(p.ShowAll, 0) AS ShowAll,
-                         CASE WHEN p.FilterTypeOption = 2 THEN g.GroupName ELSE trim(coalesce(u.FirstName, '') || ' ' || coalesce(u.LastName, '')) END AS Name
-                  FROM GuestHereToSeeProfileDetails d JOIN GuestHereToSeeProfiles p ON p.GuestHereToSeeProfileSys = d.GuestHereToSeeProfileSys
-                  LEFT JOIN Groups g ON g.GroupSys = d.FilterSys LEFT JOIN Users u ON u.ContactSys = d.FilterSys
-                  WHERE d.GuestHereToSeeProfileSys = @Sys", "@Sys", c.Int("@GuestHereToSeeProfileSys"))));
+                @"SELECT p.GuestHereToSeeProfileSys, coalesce(g.GroupSys, u.ContactSys) AS FilterSys, coalesce(g.GroupSys, u.ContactSys) AS EntitySys,
+                         p.FilterTypeOption AS FilterType, coalesce(p.ShowAll, 0) AS ShowAll,
+                         coalesce(g.GroupName, trim(coalesce(u.FirstName, '') || ' ' || coalesce(u.LastName, ''))) AS Name,
+                         u.ContactSys, u.FirstName, u.LastName, g.GroupSys, g.GroupName
+                  FROM GuestHereToSeeProfiles p
+                  LEFT JOIN Groups g ON p.FilterTypeOption = 2 AND g.OrganizationSys = p.OrganizationSys AND g.CurrentValue = 1
+                  LEFT JOIN Users u ON coalesce(p.FilterTypeOption, 1) <> 2 AND u.OrganizationSys = p.OrganizationSys AND u.UserTypeSys = 1 AND u.CurrentValue = 1
+                  WHERE p.GuestHereToSeeProfileSys = @Sys AND coalesce(g.GroupSys, u.ContactSys) IS NOT NULL
+                    AND (coalesce(p.ShowAll, 0) = 1 OR NOT EXISTS (SELECT 1 FROM GuestHereToSeeProfileDetails d WHERE d.GuestHereToSeeProfileSys = @Sys)
+                         OR coalesce(g.GroupSys, u.ContactSys) IN (SELECT d.FilterSys FROM GuestHereToSeeProfileDetails d WHERE d.GuestHereToSeeProfileSys = @Sys))
+                  ORDER BY g.GroupName, u.LastName, u.FirstName", "@Sys", c.Int("@GuestHereToSeeProfileSys"))));
             Register("DeleteGuestHereToSeeProfileDetails", "@GuestHereToSeeProfileSys", c =>
             {
                 c.Execute("DELETE FROM GuestHereToSeeProfileDetails WHERE GuestHereToSeeProfileSys = @Sys", "@Sys", c.Int("@GuestHereToSeeProfileSys"));

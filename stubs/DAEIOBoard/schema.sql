@@ -46,7 +46,7 @@ CREATE TABLE ExtendedProperties (ExtendedPropertySys INTEGER PRIMARY KEY, Extend
 CREATE TABLE CustomColumns (CustomColumnSys INTEGER PRIMARY KEY, OrganizationSys INTEGER NOT NULL, ColumnName TEXT NOT NULL, SettingValueTypeSys INTEGER NOT NULL DEFAULT 1,
   MappedColumn INTEGER NULL, MappedColumnName TEXT NULL, DataTypeFormatSys INTEGER NULL, ColumnCategorySys INTEGER NULL, ProfileSys INTEGER NULL, FileSys INTEGER NULL,
   DefaultText TEXT NULL, AutoAccountForTimezone BIT NOT NULL DEFAULT 0, IsVisibleInKioskView BIT NOT NULL DEFAULT 1, ForGuests BIT NOT NULL DEFAULT 1,
-  IsSystem BIT NOT NULL DEFAULT 0, CurrentValue BIT NOT NULL DEFAULT 1);
+  IsSystem BIT NOT NULL DEFAULT 0, CurrentValue BIT NOT NULL DEFAULT 1, ShowOptionAsButton BIT NOT NULL DEFAULT 0);
 CREATE TABLE CustomColumnOptions (CustomColumnOptionSys INTEGER PRIMARY KEY, CustomColumnSys INTEGER NOT NULL, OrganizationSys INTEGER NULL, OptionName TEXT NULL,
   Description TEXT NULL, DisplayOrder INTEGER NULL, CurrentValue BIT NOT NULL DEFAULT 1);
 CREATE TABLE CustomColumnOptionLocalization (CustomColumnOptionSys INTEGER NOT NULL, LocaleSys INTEGER NOT NULL, OptionName TEXT NULL, PRIMARY KEY (CustomColumnOptionSys, LocaleSys));
