@@ -8,6 +8,9 @@ missing=""
 command -v mono >/dev/null || missing="$missing mono-devel"
 command -v xvfb-run >/dev/null || missing="$missing xvfb xauth"
 command -v socat >/dev/null || missing="$missing socat"
+# stubs/Win32 (the stand-in for user32.dll and kernel32.dll) is a native library built with gcc and libXss.
+command -v gcc >/dev/null || missing="$missing gcc libc6-dev"
+[ -f /usr/include/X11/extensions/scrnsaver.h ] || missing="$missing libxss-dev"
 if [ -n "$missing" ]; then
   apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $missing >/dev/null || exit 1
 fi

@@ -1,0 +1,96 @@
+Imports System.Reflection
+Imports ElreVex
+Imports TemperatureServiceHost
+
+''' <summary>
+''' The jobs that go through Win32.vb's calls into user32.dll and kernel32.dll, which Mono answers from the stand-in
+''' stubs/Win32 (the dllmap in ElreVex.exe.config): bringing a window forward and the kiosk's idle time.
+''' </summary>
+Public Class Win32Tests
+    Implements IDisposable
+
+    Public Sub New()
+        OnUIThread(AddressOf StartVisitorKiosk)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        EndVisitorKiosk(Sub() HTMLStatusBoardForm = Nothing)
+    End Sub
+
+    ''' <summary>The kiosk's idle wait is five minutes at least; the tests don't wait that long.</summary>
+    Private Sub NoIdleWait(target As Object)
+        target.GetType().GetField("_idleWaitMS", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(target, 0)
+    End Sub
+
+    ' The start with the status board as its first screen and an HTML board as the default view.
+    <Fact>
+    Public Sub HTMLBoardOpensAtTheStart()
+        OnUIThread(Sub()
+                       Seed("INSERT INTO HTMLStatusBoards (HTMLStatusBoardSys, OrganizationSys, HTMLStatusBoardName, HTMLStatusBoardTypeSys) VALUES (1, 1, 'Lobby', 1);" &
+                            "INSERT INTO Views (ViewSys, ViewName, OrganizationSys, DisplayUsers, BoardType, HTMLStatusBoardSys) VALUES (1, 'Lobby', 1, 1, 1, 1)")
+                       Setting("StartUpForm", "Status Board")
+                       Setting("EnableStatusView", True)
+                       Setting("DefaultView", 1)
+                       LoadEIOBoardSettings()
+                       ShowDefaultMainScreen()
+                       Assert.True(HTMLStatusBoardForm IsNot Nothing AndAlso HTMLStatusBoardForm.Visible)
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ' A newer version in the Versions row, inside the idle window: the updater downloads the file that HttpURL names
+    ' from the server's listener and runs it.
+    <Fact>
+    Public Sub IdleUpdaterDownloadsTheNewerVersionAndRunsIt()
+        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        free.Start()
+        Dim port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
+        free.Stop()
+        Dim setup = IO.Path.Combine(IO.Path.GetTempPath(), "ElreVexSetup.msi")
+        Dim data As Byte() = {1, 2, 3}
+        Using DAEIOBoard.WebEndpoints.Start($"http://127.0.0.1:{port}/")
+            OnUIThread(Sub()
+                           IO.File.Delete(setup)
+                           Seed("INSERT INTO Files (OriginalFileName, FileData) VALUES ('ElreVexSetup.msi', @d);" &
+                                "INSERT INTO Versions (ProductSys, VersionNumber, HttpURL) VALUES (6, '1.0.1', @u)", "@d", data, "@u", $"http://127.0.0.1:{port}/ElreVexSetup.msi")
+                           Dim updater = MainScreenForm.IdleUpdater
+                           updater.IdleWindowStart = "0:00"
+                           updater.IdleWindowEnd = "23:59"
+                           NoIdleWait(updater)
+                           Log.MaxCachedItems = 100
+                           CallPrivate(updater, "idleTimer_Elapsed", Nothing, Nothing)
+                           updater.StopTimer()
+                           Assert.True(PumpUntil(Function() Log.CachedItems.Any(Function(l) l.EndsWith("Running Installer now."))), "not handed to ShellExecute")
+                           Log.MaxCachedItems = 0
+                           Assert.Equal(data, IO.File.ReadAllBytes(setup))
+                           IO.File.Delete(setup)
+                       End Sub)
+        End Using
+    End Sub
+
+    ' The face sync's minute, the kiosk idle and a face scanner connected: the tick (on the timer's thread) opens the sync,
+    ' which asks the server for the biometrics and takes a user the server no longer keeps off the scanner.
+    <Fact>
+    Public Sub FaceSyncTickAsksTheServerAndSyncsTheScanner()
+        OnUIThread(Sub()
+                       Seed("INSERT INTO Biometrics (OrganizationSys, BiometricID, ContactSys, ContactName, CurrentValue) VALUES (1, '7', 10, 'Ann Employee', 0)")
+                       Dim scanner As New TempSensorWebSocket(g_TemperatureServicePort) ' the face scanner's link, as the kiosk opens it
+                       g_TempSensorWebSocket = scanner
+                       scanner.ScannerConnected()
+                       AddHandler scanner.TempLogMessage, Sub(s, e) If e.Message = "Sent: getuserlist" Then scanner.ReceiveUserList(New List(Of UserRecord) From {New UserRecord With {.enrollid = 7}})
+                       NoIdleWait(MainScreenForm)
+                       g_TimeForFaceSyncString = Date.Now.ToString("H:mm")
+                       ' The tick's completions come back to this thread: it pumps, with Kiosk's dialog guard paused, since the sync's dialog closes itself.
+                       Dim guard = CType(GetType(Kiosk).GetField("_dialogGuard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Windows.Forms.Timer)
+                       guard.Stop()
+                       Dim tick = Task.Run(Sub() MainScreenForm.g_FaceSyncTimer_Elapsed(Nothing, Nothing))
+                       Dim ended = PumpUntil(Function() tick.IsCompleted, 30000)
+                       guard.Start()
+                       g_TimeForFaceSyncString = ""
+                       g_TempSensorWebSocket = Nothing
+                       Assert.True(ended, "the face sync did not end")
+                       Assert.Equal({"getuserlist", "deleteuser 7 13"}, scanner.SentCommands)
+                   End Sub)
+    End Sub
+
+End Class
