@@ -136,8 +136,9 @@ Partial Public Class frmAddEditGuestQuestion
         CurrentQuestion.HideOnPrereg = chkHideOnPrereg.Checked
         CurrentQuestion.RequireOnPrereg = chkRequireOnPrereg.Checked
 
-        'Save
-        Main.daBoard.InsertUpdateQuestions({CurrentQuestion})
+        'Save; a new question takes its QuestionSys from the server's reply
+        Dim saved As DataSet = Main.daBoard.InsertUpdateQuestions({CurrentQuestion})
+        If CurrentQuestion.QuestionSys <= 0 Then CurrentQuestion.QuestionSys = Convert.ToInt32(saved.Tables(0).Rows(0)("QuestionSys"))
 
         'Save Extended Properties
         SaveExtendedProperties()

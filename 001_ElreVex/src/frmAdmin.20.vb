@@ -140,10 +140,29 @@ Partial Public Class frmAdmin
     Private Sub btnNewQuestion_Click(sender As Object, e As EventArgs) Handles btnNewQuestion.Click, btnEditQuestion.Click, lstGuestQuestions.MouseDoubleClick
         If sender IsNot btnNewQuestion AndAlso lstGuestQuestions.SelectedItems.Count = 0 Then Return
         AddEditGuestQuestion = New frmAddEditGuestQuestion
-        AddEditGuestQuestion.CurrentQuestionProfileSys = g_ActiveQuestionProfile
+        ' The question belongs to the profile the list shows.
+        AddEditGuestQuestion.CurrentQuestionProfileSys = If(TryCast(cmbQuestionProfiles.SelectedItem, BDQuestionProfile)?.QuestionProfileSys, g_ActiveQuestionProfile)
         If sender IsNot btnNewQuestion Then AddEditGuestQuestion.CurrentQuestionSys = CType(lstGuestQuestions.SelectedItems(0).Tag, BDQuestion).QuestionSys
         AddEditGuestQuestion.Show()
         Me.Hide()
+    End Sub
+
+    ''' <summary>
+    ''' "View Email Alerts": the email alerts queued on the server from the start date to the end
+    ''' date (that whole day), listed in dgvLog.
+    ''' </summary>
+    Private Sub btnDispatchQueue_Click(sender As Object, e As EventArgs) Handles btnDispatchQueue.Click
+        Try
+            lblSlowLogsQuery.Visible = True
+            lblSlowLogsQuery.Update()
+            Dim ds As DataSet = o.DataAccess.LoadSQLFromWeb("EXEC eb_GetDispatchQueue @StartDateTime = " & o.DataAccess.DBInDate(dtpDispatchStart.Value.Date) &
+                                                            ", @EndDateTime = " & o.DataAccess.DBInDate(dtpDispatchEnd.Value.Date.AddDays(1)))
+            dgvLog.DataSource = If(ds Is Nothing OrElse ds.Tables.Count = 0, Nothing, ds.Tables(0))
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        Finally
+            lblSlowLogsQuery.Visible = False
+        End Try
     End Sub
 
     Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
@@ -196,7 +215,8 @@ Partial Public Class frmAdmin
     Private Sub lst_DrawItem(sender As Object, e As DrawListViewItemEventArgs) Handles lstGuestQuestions.DrawItem,
             lstReturningButtons.DrawItem, lstStatusButtons.DrawItem, lstViews.DrawItem
         e.DrawDefault = True
-        If e.ItemIndex Mod 2 = 1 Then
+        ' Setting a colour repaints the item, so it is set only once (else the list repaints for ever).
+        If e.ItemIndex Mod 2 = 1 AndAlso e.Item.BackColor <> Color.FromArgb(247, 249, 252) Then
             e.Item.BackColor = Color.FromArgb(247, 249, 252)
             e.Item.ForeColor = Color.Black
             e.Item.UseItemStyleForSubItems = True

@@ -255,6 +255,10 @@ Partial Public Class frmAdmin
                 LoadReturningButtonsTab(Nothing)
                 LoadQuestionProfile()
                 LoadScreeningSettingsTab()
+                ' The lists have loaded, so items can be added to them.
+                cmdNewView.Enabled = True
+                cmdNewStatusButton.Enabled = True
+                cmdNewReturningButton.Enabled = True
             End If
         Catch ex As Exception
             Log.WriteLine(ex)
@@ -265,6 +269,7 @@ Partial Public Class frmAdmin
     End Sub
 
     Private Sub cmbQuestionProfiles_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbQuestionProfiles.SelectedIndexChanged
+        btnNewQuestion.Enabled = cmbQuestionProfiles.SelectedItem IsNot Nothing
         If bwLoadTabSettings.IsBusy Then Return
         LoadQuestionProfile()
         Setting_Changed(sender, e)
@@ -578,12 +583,19 @@ Partial Public Class frmAdmin
 
     ''' <summary>
     ''' New, Edit (rename) and Clone act on the question profile chosen in cmbQuestionProfiles
-    ''' with the name typed in txtProfileName; the profile lists are then reloaded.
+    ''' with the name typed in txtProfileName: the first press shows that box over the list, the
+    ''' next one acts; the profile lists are then reloaded.
     ''' </summary>
     Private Sub btnProfile_Click(sender As Object, e As EventArgs) Handles btnProfileNew.Click, btnProfileEdit.Click, btnProfileClone.Click
         Try
             Dim name As String = txtProfileName.Text.Trim
             Dim profile As BDQuestionProfile = TryCast(cmbQuestionProfiles.SelectedItem, BDQuestionProfile)
+            If Not txtProfileName.Visible Then
+                txtProfileName.Text = If(sender Is btnProfileEdit AndAlso profile IsNot Nothing, profile.ProfileName, String.Empty)
+                txtProfileName.Visible = True
+                txtProfileName.Focus()
+                Return
+            End If
             If name = String.Empty Then
                 AdvMessageBox.Show(GlobalMessages.GetText(GlobalMessages.PromptMessages.ValueRequired), "Error", AdvMessageBoxIcon.Error)
                 Return
@@ -602,6 +614,7 @@ Partial Public Class frmAdmin
             End If
             mQuestionProfileMode = QuestionProfileMode.NORMAL
             txtProfileName.Text = String.Empty
+            txtProfileName.Visible = False
             If Not bwLoadTabSettings.IsBusy Then bwLoadTabSettings.RunWorkerAsync()
         Catch ex As Exception
             Log.WriteLine(ex)

@@ -1,3 +1,4 @@
+Imports System.ComponentModel
 Imports System.Windows.Forms
 Imports ElreVex
 Imports Microsoft.Win32
@@ -68,6 +69,90 @@ Public Class AdminTests
                        Assert.Equal("secret", g_Password)
                        NoDialogs()
                    End Sub)
+    End Sub
+
+    ''' <summary>New on each admin list (view, status button, returning button, question profile, question): the row is stored and
+    ''' listed at once. Fails on a New button left disabled.</summary>
+    <Fact>
+    Public Sub NewAddsEachItemAndListsIt()
+        OnUIThread(Sub()
+                       Seed("INSERT INTO CustomColumns (OrganizationSys, ColumnName, ColumnCategorySys, ProfileSys) VALUES (1, @n, 2, 1)", "@n", "Company")
+                       Dim admin = OpenAdmin()
+                       Press(admin, "cmdNewView", frmAdmin.AdminTabPages.Views)
+                       PumpUntil(Function() Not AddEditView.bwLoadView.IsBusy)
+                       Member(Of TextBox)(AddEditView, "txtViewName").Text = "Lobby"
+                       Member(Of TextBox)(AddEditView, "txtInterval").Text = "30" ' a new view's 1 second is refused
+                       Member(Of TabControl)(AddEditView, "tabViewSettings").SelectedIndex = 3 ' Columns
+                       Press(AddEditView, "cmdShowAll")
+                       Press(AddEditView, "cmdSave")
+                       Listed(admin, "lstViews", "Lobby", "SELECT ViewName FROM Views")
+
+                       Press(admin, "cmdNewStatusButton", frmAdmin.AdminTabPages.StatusButtons)
+                       Member(Of TextBox)(DefineStatusButtonForm, "txtCaption").Text = "At lunch"
+                       Press(DefineStatusButtonForm, "cmdSave")
+                       Listed(admin, "lstStatusButtons", "At lunch", "SELECT ButtonCaption FROM StatusButtons")
+
+                       Press(admin, "cmdNewReturningButton", frmAdmin.AdminTabPages.ReturningButtons)
+                       Member(Of TextBox)(DefineReturningButtonForm, "txtCaption").Text = "Soon"
+                       Press(DefineReturningButtonForm, "cmdSave")
+                       Listed(admin, "lstReturningButtons", "Soon", "SELECT ButtonCaption FROM ReturningButtons")
+
+                       Press(admin, "btnProfileNew", frmAdmin.AdminTabPages.GuestQuestions)
+                       Member(Of TextBox)(admin, "txtProfileName").Text = "Contractors"
+                       Press(admin, "btnProfileNew")
+                       PumpUntil(Function() Not Member(Of BackgroundWorker)(admin, "bwLoadTabSettings").IsBusy)
+                       Assert.Contains("Contractors", Store("SELECT ProfileName FROM QuestionProfiles").Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString))
+                       Assert.Contains("Contractors", Member(Of ComboBox)(admin, "cmbQuestionProfiles").Items.Cast(Of Object)().Select(Function(p) p.ToString))
+
+                       Press(admin, "btnNewQuestion")
+                       Dim question = AddEditGuestQuestion
+                       PumpUntil(Function() Not Member(Of BackgroundWorker)(question, "bwLoadQuestion").IsBusy)
+                       Member(Of ComboBox)(question, "cmbCustomFields").SelectedIndex = 1
+                       Member(Of TextBox)(question, "txtQuestion").Text = "Your company?"
+                       Press(question, "cmdSave")
+                       Listed(admin, "lstGuestQuestions", "Your company?", "SELECT QuestionText FROM Questions")
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ''' <summary>View Email Alerts lists the alerts queued between the two dates, none outside them.</summary>
+    <Fact>
+    Public Sub ViewEmailAlertsListsThoseQueuedBetweenTheDates()
+        OnUIThread(Sub()
+                       For Each queued In {New Date(2024, 3, 1, 9, 0, 0), New Date(2024, 3, 5, 17, 0, 0), New Date(2024, 2, 29, 23, 0, 0), New Date(2024, 3, 6, 8, 0, 0)}
+                           Seed("INSERT INTO Emails (EmailAddress, Subject, DateCreated) VALUES ('desk@example.com', @s, @d)", "@s", queued.ToString("MMM d"), "@d", queued)
+                       Next
+                       Dim admin = OpenAdmin()
+                       admin.SelectTabPage(frmAdmin.AdminTabPages.Logs)
+                       Member(Of DateTimePicker)(admin, "dtpDispatchStart").Value = New Date(2024, 3, 1)
+                       Member(Of DateTimePicker)(admin, "dtpDispatchEnd").Value = New Date(2024, 3, 5)
+                       Press(admin, "btnDispatchQueue")
+                       Dim grid = Member(Of DataGridView)(admin, "dgvLog")
+                       Assert.Equal({"Mar 1", "Mar 5"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells("Subject").Value.ToString))
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    Private Function OpenAdmin() As frmAdmin
+        o.LoadForm.Admin()
+        PumpUntil(Function() Not Member(Of BackgroundWorker)(AdminForm, "bwLoadTabSettings").IsBusy)
+        Application.DoEvents()
+        Return AdminForm
+    End Function
+
+    ''' <summary>Presses a button as a user does: on its tab, only when it is enabled.</summary>
+    Private Sub Press(form As Form, button As String, Optional page As frmAdmin.AdminTabPages? = Nothing)
+        If page.HasValue Then CType(form, frmAdmin).SelectTabPage(page.Value)
+        Dim b = Member(Of Button)(form, button)
+        Assert.True(b.CanSelect, button & " is disabled or hidden")
+        b.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The new item is stored and the admin list shows it.</summary>
+    Private Sub Listed(admin As frmAdmin, list As String, text As String, stored As String)
+        Assert.Contains(text, Store(stored).Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString))
+        Assert.Contains(text, Member(Of ListView)(admin, list).Items.Cast(Of ListViewItem)().SelectMany(Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(x) x.Text)))
     End Sub
 
 End Class

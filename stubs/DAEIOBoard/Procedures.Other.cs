@@ -416,6 +416,11 @@ namespace DAEIOBoard
                 c.Execute("DELETE FROM FingerprintEnrollments WHERE UserSys = @U", "@U", c.Int("@UserSys"));
                 return null;
             });
+
+            // ---- the email alerts queued (Emails) from the start up to the end, for the admin's log ----
+            Register("eb_GetDispatchQueue", "@StartDateTime @EndDateTime", c => One(c.Query(
+                "SELECT DateCreated, EmailAddress, Subject, EmailBody, FromName, FromAddress FROM Emails WHERE DateCreated >= @Start AND DateCreated < @End ORDER BY DateCreated",
+                "@Start", c.Date("@StartDateTime"), "@End", c.Date("@EndDateTime"))));
         }
     }
 }
