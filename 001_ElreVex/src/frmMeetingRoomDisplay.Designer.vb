@@ -24,6 +24,7 @@ Partial Class frmMeetingRoomDisplay
         Me.lstResources = New System.Windows.Forms.ListView()
         Me.colResource = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.colAvailable = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.colEvent = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.cmdReserveNow = New System.Windows.Forms.Button()
         Me.cmdBack = New System.Windows.Forms.Button()
         Me.tmrRefresh = New System.Windows.Forms.Timer(Me.components)
@@ -41,7 +42,7 @@ Partial Class frmMeetingRoomDisplay
         '
         'lstResources
         '
-        Me.lstResources.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.colResource, Me.colAvailable})
+        Me.lstResources.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.colResource, Me.colAvailable, Me.colEvent})
         Me.lstResources.Font = New System.Drawing.Font("Tahoma", 9.75!)
         Me.lstResources.FullRowSelect = True
         Me.lstResources.HideSelection = False
@@ -62,6 +63,11 @@ Partial Class frmMeetingRoomDisplay
         '
         Me.colAvailable.Text = "Availability"
         Me.colAvailable.Width = 110
+        '
+        'colEvent
+        '
+        Me.colEvent.Text = "Event"
+        Me.colEvent.Width = 350
         '
         'cmdReserveNow
         '
@@ -106,6 +112,7 @@ Partial Class frmMeetingRoomDisplay
     Friend WithEvents lstResources As System.Windows.Forms.ListView
     Friend WithEvents colResource As System.Windows.Forms.ColumnHeader
     Friend WithEvents colAvailable As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colEvent As System.Windows.Forms.ColumnHeader
     Friend WithEvents cmdReserveNow As System.Windows.Forms.Button
     Friend WithEvents cmdBack As System.Windows.Forms.Button
     Friend WithEvents tmrRefresh As System.Windows.Forms.Timer

@@ -4,8 +4,9 @@ Imports HelperLibrary
 ''' <summary>
 ''' The meeting room display: the availability of the kiosk's room (g_MeetingRoomDisplayResourceSys,
 ''' or every resource of the organization when none is set), reloaded every
-''' g_RoomViewRefreshInterval seconds. Reserve Now opens the event editor for the chosen resource
-''' when reservations are enabled; Back returns to the default screen.
+''' g_RoomViewRefreshInterval seconds, each with its current or next event. Activating a resource opens
+''' that event's details; Reserve Now opens the event editor for the chosen resource when reservations
+''' are enabled; Back returns to the default screen.
 ''' </summary>
 Public Class frmMeetingRoomDisplay
 
@@ -35,6 +36,9 @@ Public Class frmMeetingRoomDisplay
                 If status.ResourceSys <= 0 Then Continue For
                 Dim item As New ListViewItem(status.ResourceName)
                 item.SubItems.Add(status.ResourceStatusName)
+                Dim ev As BDEvents = DataSetEx.ToList(Of BDEvents)(daBoard.CheckResourceAvailability(g_OrganizationSys, Nothing, Now, Now.AddYears(1), status.ResourceSys)).OrderBy(Function(x) x.StartDateTime).FirstOrDefault()
+                If ev IsNot Nothing Then ev.Happening = ev.StartDateTime <= Now
+                item.SubItems.Add(If(ev Is Nothing, "", String.Format("{0} {1:g}", ev.EventName, ev.StartDateTime))).Tag = ev
                 item.Tag = status
                 lstResources.Items.Add(item)
                 If status.ResourceSys = selectedSys OrElse lstResources.Items.Count = 1 Then item.Selected = True
@@ -51,6 +55,13 @@ Public Class frmMeetingRoomDisplay
         End Get
     End Property
 
+    Private ReadOnly Property SelectedEvent As BDEvents
+        Get
+            If lstResources.SelectedItems.Count = 0 Then Return Nothing
+            Return CType(lstResources.SelectedItems(0).SubItems(2).Tag, BDEvents)
+        End Get
+    End Property
+
     Private Sub tmrRefresh_Tick(sender As Object, e As EventArgs) Handles tmrRefresh.Tick
         Try
             DisplayResources()
@@ -64,6 +75,16 @@ Public Class frmMeetingRoomDisplay
             If SelectedResource Is Nothing Then Return
             tmrRefresh.Stop()
             Main.o.LoadForm.AddEditEvent(SelectedResource, Nothing, Me)
+        Catch ex As Exception
+            Log.WriteLine(ex)
+        End Try
+    End Sub
+
+    Private Sub lstResources_ItemActivate(sender As Object, e As EventArgs) Handles lstResources.ItemActivate
+        Try
+            If SelectedEvent Is Nothing Then Return
+            tmrRefresh.Stop()
+            Main.o.LoadForm.EventDetails(SelectedResource, SelectedEvent, Me)
         Catch ex As Exception
             Log.WriteLine(ex)
         End Try

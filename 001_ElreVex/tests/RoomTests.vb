@@ -3,8 +3,9 @@ Imports ElreVex
 Imports DAEIOBoard.BasicData
 
 ''' <summary>
-''' Rooms as the kiosk's room screens book them: frmAddEditEvent's Reserve Now (CheckResourceAvailability,
-''' InsertUpdateEvents) and frmResourceStatus's In Use / Available (SetResourceStatus), over a store with one room.
+''' Rooms as the kiosk's room screens book them: the time screen (frmEventTime), frmAddEditEvent's Reserve Now
+''' (CheckResourceAvailability, InsertUpdateEvents), the room display with its event details, and frmResourceStatus's
+''' In Use / Available (SetResourceStatus), over a store with one room.
 ''' </summary>
 Public Class RoomTests
     Implements IDisposable
@@ -27,12 +28,25 @@ Public Class RoomTests
         EndVisitorKiosk(Sub()
                             AddEditEventForm = Nothing
                             MeetingRoomDisplayForm = Nothing
+                            EventDetailsForm = Nothing
+                            EmployeeLoginResourceSchedulingForm = Nothing
                         End Sub)
     End Sub
 
     ''' <summary>Books the room on the reservation screen as a visitor would: a title, the time, Reserve Now. Returns the screen's message (none when booked).</summary>
     Private Function Book(title As String, start As Date, minutes As Integer, Optional eventSys As Integer = 0) As String
-        o.LoadForm.AddEditEvent(boardRoom, New BDEvents With {.EventSys = eventSys, .StartDateTime = start, .EndDateTime = start.AddMinutes(minutes)})
+        ' The start as How Long's Reserved From takes it from its time screen: the day shown, hour and minute typed, OK.
+        Dim ev As New BDEvents With {.EventSys = eventSys}
+        Dim time As New frmEventTime With {.SelectedResource = boardRoom, .SelectedEvent = ev, .EventStartDateTime = start.Date, .ReservedFrom = True}
+        time.Show()
+        Dim picker = Member(Of HelperLibrary.AdvDateTimePicker)(time, "dtpDateTime")
+        Member(Of TextBox)(picker, "txtHour").Text = start.ToString("HH")
+        Member(Of TextBox)(picker, "txtMinute").Text = start.ToString("mm")
+        CallPrivate(time, "cmdOK_Click", time, EventArgs.Empty)
+        ev.StartDateTime = time.EventStartDateTime
+        ev.EndDateTime = ev.StartDateTime.AddMinutes(minutes)
+        time.Close()
+        o.LoadForm.AddEditEvent(boardRoom, ev)
         Dim screen = AddEditEventForm
         Member(Of Button)(screen, "btnEventTitle").Text = title
         CallPrivate(screen, "cmdSave_Click", screen, EventArgs.Empty)
@@ -44,7 +58,7 @@ Public Class RoomTests
     End Function
 
     Private Function Bookings() As String()
-        Return Store("SELECT EventName FROM Events WHERE ResourceSysString = '1' ORDER BY StartDateTime").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray()
+        Return Store("SELECT EventName, StartDateTime FROM Events WHERE ResourceSysString = '1' ORDER BY StartDateTime").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0)) & " " & CDate(r(1)).ToString("HH:mm")).ToArray()
     End Function
 
     <Fact>
@@ -54,8 +68,8 @@ Public Class RoomTests
                        ' (kept in force) refuses here with a message: that one is expected.
                        Assert.Equal("", Book("Budget review", nine, 60))
                        Assert.Equal(GlobalMessages.GetText(GlobalMessages.LabelMessages.ResourceUnavailable), Book("Sales call", nine.AddMinutes(30), 60))
-                       Assert.Equal("", Book("Standup", nine.AddMinutes(60), 15))
-                       Assert.Equal({"Budget review", "Standup"}, Bookings())
+                       Assert.Equal("", Book("Standup", nine.AddMinutes(75), 15))
+                       Assert.Equal({"Budget review 09:00", "Standup 10:15"}, Bookings())
 
                        ' Taken now: the room's status screen marks it in use, and the store's current status says so.
                        Dim status As New frmResourceStatus With {.SelectedResource = boardRoom}
@@ -63,6 +77,36 @@ Public Class RoomTests
                        Dim room = daBoard.GetResourcesCurrentStatus(1, 1, Nothing).Tables(0).Rows(0)
                        Assert.Equal("In Use", room("ResourceStatusName"))
                        Assert.True(CBool(room("Unavailable")))
+                       NoDialogs("IsAddonLicensed")
+                   End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The room display (opened as LoadForm.MeetingRoomDisplay opens it once the add-on check passes) shows the room's next
+    ''' event and opens its details; Edit there asks for an employee login, after which the editor holds that event.
+    ''' </summary>
+    <Fact>
+    Public Sub RoomDisplayOpensTheEventWhoseEditLeadsThroughALoginToTheEditor()
+        OnUIThread(Sub()
+                       Setting("ResourceEventEditEnabled", True)
+                       Setting("ResourceEventEditReqAuth", True)
+                       LoadEIOBoardSettings()
+                       Assert.Equal("", Book("Budget review", nine, 60))
+                       MeetingRoomDisplayForm = New frmMeetingRoomDisplay
+                       MeetingRoomDisplayForm.Show()
+                       Assert.Equal("Budget review " & nine.ToString("g"), Member(Of ListView)(MeetingRoomDisplayForm, "lstResources").Items(0).SubItems(2).Text)
+                       CallPrivate(MeetingRoomDisplayForm, "lstResources_ItemActivate", Nothing, EventArgs.Empty)
+                       Assert.Equal("Budget review", Member(Of Label)(EventDetailsForm, "lblTitle").Text)
+
+                       CallPrivate(EventDetailsForm, "cmdUpdate_Click", Nothing, EventArgs.Empty)
+                       Assert.True(EmployeeLoginResourceSchedulingForm.Visible)
+                       ' The login's licence check (ValidateKeyEx) refuses here: go on behind it as CheckLogin fills the user.
+                       o.CurrentUser.UserSys = 10
+                       o.CurrentUser.ContactSys = 10
+                       o.CurrentUser.FirstName = "Ada"
+                       CallPrivate(EmployeeLoginResourceSchedulingForm, "LoginSucceeded")
+                       Assert.Equal("Budget review", Member(Of Button)(AddEditEventForm, "btnEventTitle").Text)
+                       Assert.Equal(nine, AddEditEventForm.SelectedEvent.StartDateTime)
                        NoDialogs("IsAddonLicensed")
                    End Sub)
     End Sub

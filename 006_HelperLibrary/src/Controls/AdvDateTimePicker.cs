@@ -81,7 +81,7 @@ namespace HelperLibrary
         private readonly KeyboardControl keyPad;
         private readonly List<Part> _parts = new List<Part>();
         private DateTimePickerFormat _format = DateTimePickerFormat.ShortDate;
-        private string _customFormat = "MM/dd/yyyy";
+        private string _customFormat = "MM/dd/yyyy HH:mm";
         private DateTime? _value;
         private bool _initializing;
         private bool _enableDateKeyPad;
@@ -136,6 +136,9 @@ namespace HelperLibrary
             set { _format = value; BuildParts(); }
         }
 
+        /// <summary>
+        /// The pattern of Format Custom; by default date and time (the kiosk's event time screens set Custom and leave this).
+        /// </summary>
         public string CustomFormat
         {
             get { return _customFormat; }
@@ -513,11 +516,11 @@ namespace HelperLibrary
                 {
                     part.Box.AutoCompleteMode = AutoCompleteMode.None;
                 }
-                part.Caption = new Label { AutoSize = true, Dock = DockStyle.Top, TextAlign = ContentAlignment.MiddleCenter };
-                TableLayoutPanel cell = new TableLayoutPanel { ColumnCount = 1, RowCount = 2, AutoSize = true, BackColor = Color.Transparent, Margin = new Padding(2) };
-                part.Box.Dock = DockStyle.Fill;
-                cell.Controls.Add(part.Caption, 0, 0);
-                cell.Controls.Add(part.Box, 0, 1);
+                part.Caption = new Label { AutoSize = true, Anchor = AnchorStyles.Left | AnchorStyles.Right, TextAlign = ContentAlignment.MiddleCenter };
+                // A column of its own per part (Mono's TableLayoutPanel takes the whole row's width as its preferred size).
+                FlowLayoutPanel cell = new FlowLayoutPanel { FlowDirection = FlowDirection.TopDown, WrapContents = false, AutoSize = true, BackColor = Color.Transparent, Margin = new Padding(2) };
+                cell.Controls.Add(part.Caption);
+                cell.Controls.Add(part.Box);
                 pnlParts.Controls.Add(cell);
                 _parts.Add(part);
             }
