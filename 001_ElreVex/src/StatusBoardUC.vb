@@ -268,10 +268,10 @@ Public Class StatusBoardUC
         ' them, breaks all the Get* lookups and the wait-time counter.
         If dataGridView.GroupIndex IsNot Nothing Then
             ''Status column index is added always at the end of columns collection.
-            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", (noOfColumns - 8), "_Status_SystemCol")
+            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", CStr(noOfColumns - 8), "_Status_SystemCol")
         Else
             ''Status column index is added always at the end of columns collection.
-            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", (noOfColumns - 7), "_Status_SystemCol")
+            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", CStr(noOfColumns - 7), "_Status_SystemCol")
         End If
 
         If Not String.IsNullOrEmpty(mappedColumnName) Then
@@ -303,10 +303,10 @@ Public Class StatusBoardUC
 
         If dataGridView.GroupIndex IsNot Nothing Then
             ''FullName column index is added always at the end of columns collection.
-            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", (noOfColumns - 9), "_FullName_SystemCol")
+            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", CStr(noOfColumns - 9), "_FullName_SystemCol")
         Else
             ''FullName column index is added always at the end of columns collection.
-            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", (noOfColumns - 8), "_FullName_SystemCol")
+            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", CStr(noOfColumns - 8), "_FullName_SystemCol")
         End If
 
         If Not String.IsNullOrEmpty(mappedColumnName) Then
@@ -335,10 +335,10 @@ Public Class StatusBoardUC
 
         If dataGridView.GroupIndex IsNot Nothing Then
             ''UserSys column index is added always at the end of columns collection.
-            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", (noOfColumns - 5), "_UserSys_SystemCol")
+            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", CStr(noOfColumns - 5), "_UserSys_SystemCol")
         Else
             ''UserSys column index is added always at the end of columns collection.
-            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", (noOfColumns - 4), "_UserSys_SystemCol")
+            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", CStr(noOfColumns - 4), "_UserSys_SystemCol")
         End If
 
         If Not String.IsNullOrEmpty(mappedColumnName) Then
@@ -373,10 +373,10 @@ Public Class StatusBoardUC
 
         If dataGridView.GroupIndex IsNot Nothing Then
             ''UserID column index is added always at the end of columns collection.
-            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", (noOfColumns - 4), "_UserID_SystemCol")
+            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", CStr(noOfColumns - 4), "_UserID_SystemCol")
         Else
             ''UserID column index is added always at the end of columns collection.
-            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", (noOfColumns - 3), "_UserID_SystemCol")
+            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", CStr(noOfColumns - 3), "_UserID_SystemCol")
         End If
 
 
@@ -406,10 +406,10 @@ Public Class StatusBoardUC
 
         If dataGridView.GroupIndex IsNot Nothing Then
             ''UserTypeSys column index is added always at the end of columns collection.
-            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", (noOfColumns - 3), "_UserTypeSys_SystemCol")
+            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", CStr(noOfColumns - 3), "_UserTypeSys_SystemCol")
         Else
             ''UserTypeSys column index is added always at the end of columns collection.
-            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", (noOfColumns - 2), "_UserTypeSys_SystemCol")
+            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", CStr(noOfColumns - 2), "_UserTypeSys_SystemCol")
         End If
 
         If Not String.IsNullOrEmpty(mappedColumnName) Then
@@ -441,10 +441,10 @@ Public Class StatusBoardUC
 
         If dataGridView.GroupIndex IsNot Nothing Then
             ''ContactSys column index is added always at the end of columns collection.
-            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", (noOfColumns - 2), "_ContactSys_SystemCol")
+            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", CStr(noOfColumns - 2), "_ContactSys_SystemCol")
         Else
             ''ContactSys column index is added always at the end of columns collection.
-            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", (noOfColumns - 1), "_ContactSys_SystemCol")
+            mappedColumnName = String.Concat(dataGridView.Columns(selectedCellColumnIndex).Name.Split("_"c)(0), "_", CStr(noOfColumns - 1), "_ContactSys_SystemCol")
         End If
 
         If Not String.IsNullOrEmpty(mappedColumnName) Then
@@ -958,11 +958,11 @@ FillGrids:
                                     ' Start and end dates come from the hidden columns of the same
                                     ' repeat block, at noOfColumns - 6 and - 5, each one lower
                                     ' when grouped.
-                                    waitTimeStartColumn = String.Concat(columnName.Split("_"c)(0), "_", (noOfColumns - 7), "_WaitTimeStartDate_SystemCol")
-                                    waitTimeEndColumn = String.Concat(columnName.Split("_"c)(0), "_", (noOfColumns - 6), "_WaitTimeEndDate_SystemCol")
+                                    waitTimeStartColumn = String.Concat(columnName.Split("_"c)(0), "_", CStr(noOfColumns - 7), "_WaitTimeStartDate_SystemCol")
+                                    waitTimeEndColumn = String.Concat(columnName.Split("_"c)(0), "_", CStr(noOfColumns - 6), "_WaitTimeEndDate_SystemCol")
                                 Else
-                                    waitTimeStartColumn = String.Concat(columnName.Split("_"c)(0), "_", (noOfColumns - 6), "_WaitTimeStartDate_SystemCol")
-                                    waitTimeEndColumn = String.Concat(columnName.Split("_"c)(0), "_", (noOfColumns - 5), "_WaitTimeEndDate_SystemCol")
+                                    waitTimeStartColumn = String.Concat(columnName.Split("_"c)(0), "_", CStr(noOfColumns - 6), "_WaitTimeStartDate_SystemCol")
+                                    waitTimeEndColumn = String.Concat(columnName.Split("_"c)(0), "_", CStr(noOfColumns - 5), "_WaitTimeEndDate_SystemCol")
                                 End If
 
                                 If Not String.IsNullOrEmpty(gridview.Rows(iRow).Cells(waitTimeStartColumn).Value) Then

@@ -5,7 +5,7 @@ Imports HelperLibrary.GroupGridView
 
 ''' <summary>
 ''' The status board (frmStatusBoard with its StatusBoardUC) as the kiosk opens it for its default view:
-''' the people of the store with their current statuses.
+''' the people of the store with their current statuses; a click on one logs that person in.
 ''' </summary>
 Public Class BoardTests
     Implements IDisposable
@@ -23,6 +23,7 @@ Public Class BoardTests
                             "INSERT INTO ViewCustomColumns (ViewSys, CustomColumnSys, ColumnWidth, ColumnDisplayOrder) VALUES (1, 3, 200, 1), (1, 4, 100, 2)", "@t", Date.Now)
                        Setting("DefaultView", 1)
                        Setting("EnableStatusView", True)
+                       Setting("AllowStatusChangesFromTheStatusView", True)
                        LoadEIOBoardSettings()
                    End Sub)
     End Sub
@@ -32,20 +33,24 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub BoardShowsThePeopleWithTheirStatuses()
+    Public Sub BoardShowsThePeopleAndAClickOnOneReachesTheirLogin()
         OnUIThread(Sub()
-                       o.LoadForm.StatusBoard()
-                       Dim worker = Member(Of BackgroundWorker)(StatusBoardForm, "bwLoadData")
-                       PumpUntil(Function() Not worker.IsBusy)
+                       CallPrivate(MainScreenForm, "cmdStatusBoard_Click", MainScreenForm, EventArgs.Empty)
+                       Assert.True(PumpUntil(Function() StatusBoardForm IsNot Nothing AndAlso Not Member(Of BackgroundWorker)(StatusBoardForm, "bwLoadData").IsBusy))
                        Application.DoEvents()
 
                        Dim board = Member(Of StatusBoardUC)(StatusBoardForm, "ucStatusBoard")
-                       Dim shown = board.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of GroupGridView)()).
-                           SelectMany(Function(g) g.Rows.Cast(Of DataGridViewRow)()).
+                       Dim grid = board.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of GroupGridView)()).Single()
+                       Dim shown = grid.Rows.Cast(Of DataGridViewRow)().
                            Select(Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell)().Where(Function(c) c.OwningColumn.Visible).Select(Function(c) Convert.ToString(c.Value)))).ToArray()
                        ' The kiosk's admin account (no name) is a user too: its row stays blank.
                        Assert.Equal({"Ann Employee In", "Bob Worker Out"}, shown.Where(Function(x) x.Trim() <> "").ToArray())
-                       NoDialogs()
+
+                       ' A click on Ann logs her in (CheckLogin by her UserSys), where the licence check refuses: the store has no key.
+                       grid.CurrentCell = grid.Rows(Array.IndexOf(shown, "Ann Employee In")).Cells(0)
+                       CallPrivate(grid, "OnClick", EventArgs.Empty)
+                       NoDialogs("expired")
+                       Assert.Single(DialogsClosed)
                    End Sub)
     End Sub
 

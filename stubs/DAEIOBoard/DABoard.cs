@@ -425,7 +425,7 @@ namespace DAEIOBoard
             => Srv.CallMany("GetAllAtOnceCustomColumns_View_Org_OrgSettings_DTFormats", "@OrganizationSys", organizationSys, "@ViewSys", viewSys);
 
         public DataSet[] GetAllAtOnceUserStatusesForGrouping_FlattenContactColumnValues_Async(int organizationSys, int? filterLocationSys, int? filterStatusSys, int? filterGroupSys,
-            int? filterStatusLocationSys, int? contactSys, int? userTypeSys, int? viewSys, string columnSearch, bool? currentValue, int timeout)
+            int? filterStatusLocationSys, int? contactSys, int? userTypeSys, int? viewSys, int? columnSearch, bool? currentValue, int timeout)
             => Srv.CallMany("GetAllAtOnceUserStatusesForGrouping_FlattenContactColumnValues", "@OrganizationSys", organizationSys, "@FilterLocationSys", filterLocationSys,
                 "@FilterStatusSys", filterStatusSys, "@FilterGroupSys", filterGroupSys, "@FilterStatusLocationSys", filterStatusLocationSys, "@ContactSys", contactSys,
                 "@UserTypeSys", userTypeSys, "@ViewSys", viewSys, "@ColumnSearch", columnSearch);
