@@ -29,7 +29,31 @@ Public Class BoardTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        EndVisitorKiosk(Sub() StatusBoardForm = Nothing)
+        EndVisitorKiosk(Sub()
+                            StatusBoardForm = Nothing
+                            HTMLStatusBoardForm = Nothing
+                        End Sub)
+    End Sub
+
+    ' The start with the status board as its first screen and an HTML board as the default view (Win32.ForceActivate
+    ' through the stand-in stubs/Win32): the page lists the people, and a click on one (the page's script calls
+    ' HandleUserClick) logs that person in, where the licence check refuses.
+    <Fact>
+    Public Sub HTMLBoardOpensAtTheStartAndShowsThePeople()
+        OnUIThread(Sub()
+                       Seed("INSERT INTO HTMLStatusBoards (HTMLStatusBoardSys, OrganizationSys, HTMLStatusBoardName, HTMLStatusBoardTypeSys, BoardLayout, AdapterLayout) VALUES (1, 1, 'Lobby', 1, '<ul>{{Items}}</ul>', '<li>{{Name}} {{Status}}</li>');" &
+                            "UPDATE Views SET BoardType = 1, HTMLStatusBoardSys = 1 WHERE ViewSys = 1")
+                       Setting("StartUpForm", "Status Board")
+                       LoadEIOBoardSettings()
+                       ShowDefaultMainScreen()
+                       Assert.True(HTMLStatusBoardForm IsNot Nothing AndAlso HTMLStatusBoardForm.Visible)
+                       Dim browser = Member(Of Control)(HTMLStatusBoardForm, "gridBrowser")
+                       Assert.True(PumpUntil(Function() Member(Of String)(browser, "content").Contains("<li>Ann Employee In</li>")), "the board does not list Ann")
+                       Assert.Contains("<li>Bob Worker Out</li>", Member(Of String)(browser, "content"))
+                       HTMLStatusBoardForm.HandleUserClick(10, "1001", 1)
+                       NoDialogs("expired")
+                       Assert.Single(DialogsClosed)
+                   End Sub)
     End Sub
 
     <Fact>

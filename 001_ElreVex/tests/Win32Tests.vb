@@ -4,7 +4,7 @@ Imports TemperatureServiceHost
 
 ''' <summary>
 ''' The jobs that go through Win32.vb's calls into user32.dll and kernel32.dll, which Mono answers from the stand-in
-''' stubs/Win32 (the dllmap in ElreVex.exe.config): bringing a window forward and the kiosk's idle time.
+''' stubs/Win32 (the dllmap in ElreVex.exe.config): the kiosk's idle time (BoardTests brings the HTML board forward).
 ''' </summary>
 Public Class Win32Tests
     Implements IDisposable
@@ -14,28 +14,12 @@ Public Class Win32Tests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        EndVisitorKiosk(Sub() HTMLStatusBoardForm = Nothing)
+        EndVisitorKiosk()
     End Sub
 
     ''' <summary>The kiosk's idle wait is five minutes at least; the tests don't wait that long.</summary>
     Private Sub NoIdleWait(target As Object)
         target.GetType().GetField("_idleWaitMS", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(target, 0)
-    End Sub
-
-    ' The start with the status board as its first screen and an HTML board as the default view.
-    <Fact>
-    Public Sub HTMLBoardOpensAtTheStart()
-        OnUIThread(Sub()
-                       Seed("INSERT INTO HTMLStatusBoards (HTMLStatusBoardSys, OrganizationSys, HTMLStatusBoardName, HTMLStatusBoardTypeSys) VALUES (1, 1, 'Lobby', 1);" &
-                            "INSERT INTO Views (ViewSys, ViewName, OrganizationSys, DisplayUsers, BoardType, HTMLStatusBoardSys) VALUES (1, 'Lobby', 1, 1, 1, 1)")
-                       Setting("StartUpForm", "Status Board")
-                       Setting("EnableStatusView", True)
-                       Setting("DefaultView", 1)
-                       LoadEIOBoardSettings()
-                       ShowDefaultMainScreen()
-                       Assert.True(HTMLStatusBoardForm IsNot Nothing AndAlso HTMLStatusBoardForm.Visible)
-                       NoDialogs()
-                   End Sub)
     End Sub
 
     ' A newer version in the Versions row, inside the idle window: the updater downloads the file that HttpURL names

@@ -408,7 +408,7 @@ namespace DAEIOBoard.BasicData
         public int SettingValueTypeSys { get => (int)SettingValueType; set => SettingValueType = (SettingValueTypes)value; }
         public CustomColumnMappedColumn MappedColumn { get; set; }
         public string MappedColumnName { get; set; }
-        public int? DataTypeFormatSys { get; set; }
+        public int DataTypeFormatSys { get; set; }
         public int? ColumnCategorySys { get; set; }
         public int? ProfileSys { get; set; }
         public int FileSys { get; set; }
@@ -440,7 +440,7 @@ namespace DAEIOBoard.BasicData
                 case SettingValueTypes.Label:
                     return false;
             }
-            return DataTypeFormatSys == null || dataTypeFormatList == null || dataTypeFormatList.Any(f => f.DataTypeFormatSys == DataTypeFormatSys);
+            return DataTypeFormatSys == 0 || dataTypeFormatList == null || dataTypeFormatList.Any(f => f.DataTypeFormatSys == DataTypeFormatSys);
         }
 
         public Item GetItem() => new Item(ColumnName, CustomColumnSys);
