@@ -67,6 +67,7 @@ Public Class EmployeeStatusTests
                             g_QuickSignInOut = False
                             g_CardSwiped = False
                             ReviewTimeRecordsForm = Nothing
+                            g_StaffAskQuestions = False
                         End Sub)
     End Sub
 
@@ -120,6 +121,30 @@ Public Class EmployeeStatusTests
                        For Each contactSys In {10, 11}
                            Assert.Equal({"1 (Kiosk Punch)", "3 Canteen (Kiosk Punch) back", "2 (Kiosk Punch)"}, History(contactSys))
                        Next
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ' Screening questions (StaffAskQuestions with a staff profile): In asks the staff free-text question; once answered
+    ' and confirmed, the status is stored with the kiosk's comment, without the SQL quotes.
+    <Fact>
+    Public Sub StaffScreeningQuestionsStoreTheStatusComment()
+        OnUIThread(Sub()
+                       Seed("INSERT INTO QuestionProfiles (QuestionProfileSys, OrganizationSys, ProfileName) VALUES (2, 1, 'Staff');" &
+                            "INSERT INTO CustomColumns (CustomColumnSys, OrganizationSys, ColumnName, SettingValueTypeSys) VALUES (2, 1, 'Report', 1);" &
+                            "INSERT INTO Questions (QuestionSys, CustomColumnSys, QuestionProfileSys, QuestionText, DisplayOrder) VALUES (2, 2, 2, 'Anything to report?', 1)")
+                       Setting("StaffAskQuestions", True)
+                       Setting("StaffQuestionProfile", 2)
+                       LoadEIOBoardSettings()
+                       g_BDStaffLoginQuestionsCache = Nothing
+                       Press("E100", "In")
+                       Assert.True(PumpUntil(Function() Showing(Of frmGuestQuestionFreeForm)() IsNot Nothing))
+                       Dim question = Showing(Of frmGuestQuestionFreeForm)()
+                       Assert.Contains("Anything to report?", Member(Of Label)(question, "lblQuestionText").Text)
+                       Member(Of TextBox)(question, "txtAnswer").Text = "All fine"
+                       CallPrivate(question, "cmdNext_Click", question, EventArgs.Empty)
+                       Confirm()
+                       Assert.Equal({"1 (Kiosk Punch)"}, History(10))
                        NoDialogs()
                    End Sub)
     End Sub

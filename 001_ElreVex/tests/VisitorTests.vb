@@ -224,7 +224,8 @@ Public Class VisitorTests
                    End Sub)
     End Sub
 
-    ''' <summary>A question screen shows its question and its keyboard (the question's text alignment must be a valid one).</summary>
+    ''' <summary>A question screen shows its question and its keyboard (the question's text alignment must be a valid one): a free-form
+    ''' question's keyboard offers letters and the number row, so that "KA-123" can be typed.</summary>
     <Fact>
     Public Sub QuestionScreenShowsTheQuestionAndItsKeyboard()
         OnUIThread(Sub()
@@ -235,6 +236,11 @@ Public Class VisitorTests
                        Dim question = Showing(Of frmGuestQuestionFreeForm)()
                        Assert.Contains("Reason for your visit?", Member(Of Label)(question, "lblQuestionText").Text)
                        Assert.True(Member(Of Panel)(question, "panelKeyBoard").Visible)
+                       Dim keys As New List(Of String)
+                       Dim keyboard = Member(Of HelperLibrary.Keyboard.KeyboardControl)(question, "keyboardControl")
+                       AddHandler keyboard.PaintKeyboardKey, Sub(s, e) keys.Add(e.KeyboardKey.Text)
+                       keyboard.Refresh()
+                       Assert.Subset(New HashSet(Of String)(keys), New HashSet(Of String)({"k", "a", "-", "1", "2", "3"}))
                    End Sub)
     End Sub
 

@@ -46,7 +46,7 @@ namespace HelperLibrary.Keyboard
             Url = Email,
             UrlKeyboard = Email,
             Calculator = NumberPad,
-            Numbers_Format_Enabled = NumberPad,
+            Numbers_Format_Enabled = Full,
             NUMERIC = Numeric,
             Numpad = Numeric,
             NumericPad = Numeric,
