@@ -1150,7 +1150,7 @@ Public Class frmLoggedIn
                 blnHadChangeToLocalCache = True
                 o.CurrentUser.StatusReturningDate = strReturningDate
                 o.CurrentUser.StatusReturningTime = strReturningTime
-                o.CurrentUser.StatusComment = Mid(strComment, 2, Len(strComment) - 2).Replace("''", "'")
+                o.CurrentUser.StatusComment = If(strComment = "NULL", "", Mid(strComment, 2, Len(strComment) - 2).Replace("''", "'"))
                 o.CurrentUser.StatusintNotificationsDisabled = intNotificationsWatch
                 o.CurrentUser.StatuslngLocationSys = lngLocationSys
                 o.CurrentUser.StatuslngAccountSys = lngAccountSys
