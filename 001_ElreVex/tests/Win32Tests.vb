@@ -1,10 +1,12 @@
 Imports System.Reflection
+Imports EioboardAppUtilityClientService
 Imports ElreVex
 Imports TemperatureServiceHost
 
 ''' <summary>
 ''' The jobs that go through Win32.vb's calls into user32.dll and kernel32.dll, which Mono answers from the stand-in
-''' stubs/Win32 (the dllmap in ElreVex.exe.config): the kiosk's idle time (BoardTests brings the HTML board forward).
+''' stubs/Win32 (the dllmap in ElreVex.exe.config): the kiosk's idle time, and a companion app that brings it forward
+''' (BoardTests brings the HTML board forward).
 ''' </summary>
 Public Class Win32Tests
     Implements IDisposable
@@ -74,6 +76,21 @@ Public Class Win32Tests
                        g_TempSensorWebSocket = Nothing
                        Assert.True(ended, "the face sync did not end")
                        Assert.Equal({"getuserlist", "deleteuser 7 13"}, scanner.SentCommands)
+                   End Sub)
+    End Sub
+
+    ' No start form chosen and the employee login over the main screen: a companion app, from a thread of its own as from
+    ' another process, asks the kiosk's host to activate "kiosk"; the kiosk's thread answers and the main screen comes forward.
+    <Fact>
+    Public Sub CompanionActivateAppBringsTheMainScreenForward()
+        OnUIThread(Sub()
+                       g_StartUpForm = ""
+                       o.LoadForm.EmployeeLogin()
+                       Dim companion As New AppUtilityServiceClientManager With {.HostName = "Kiosk"}
+                       Dim activate = Task.Run(Sub() companion.AppUtilityServiceClient.ActivateApp("kiosk"))
+                       Assert.True(PumpUntil(Function() activate.IsCompleted), "the kiosk did not answer the companion")
+                       activate.Wait()
+                       Assert.Same(MainScreenForm, FPAuthenticationHandlers.ActiveForm)
                    End Sub)
     End Sub
 

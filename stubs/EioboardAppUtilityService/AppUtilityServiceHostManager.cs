@@ -1,12 +1,14 @@
 // Stands in for the host side of the link between the kiosk and its companion apps
 // (EioboardAppUtilityService). A host opens under its name; a client of that name (from
 // EioboardAppUtilityClientService) that asks it to activate an app or sends it data reaches it,
-// and it hands what it gets to its handlers and to the clients subscribed to it. The link
-// reaches hosts opened in this process; a name with no open host is not found, as when the
-// companion app is not running.
+// and it hands what it gets to its handlers (through the synchronization context that was current
+// when it opened, where there was one, as WCF's host does) and to the clients subscribed to it.
+// The link reaches hosts opened in this process; a name with no open host is not found, as when
+// the companion app is not running.
 using System;
 using System.Collections.Generic;
 using System.ServiceModel;
+using System.Threading;
 
 [assembly: System.Runtime.CompilerServices.InternalsVisibleTo("EioboardAppUtilityClientService")]
 
@@ -38,6 +40,7 @@ namespace EioboardAppUtilityService
             new Dictionary<string, AppUtilityServiceHostManager>(StringComparer.OrdinalIgnoreCase);
 
         private readonly List<Action<ActivateAppEventArgs>> subscribers = new List<Action<ActivateAppEventArgs>>();
+        private SynchronizationContext context;
 
         public string HostName { get; set; }
 
@@ -50,6 +53,7 @@ namespace EioboardAppUtilityService
             {
                 if (openHosts.ContainsKey(HostName))
                     throw new AddressAlreadyInUseException(string.Format("A host named {0} is already open.", HostName));
+                context = SynchronizationContext.Current;
                 openHosts.Add(HostName, this);
             }
         }
@@ -93,7 +97,7 @@ namespace EioboardAppUtilityService
             var e = new ActivateAppEventArgs(appId);
             var handler = ActivateAppReceived;
             if (handler != null)
-                handler(this, e);
+                Raise(() => handler(this, e));
             Action<ActivateAppEventArgs>[] callbacks;
             lock (subscribers)
                 callbacks = subscribers.ToArray();
@@ -105,7 +109,15 @@ namespace EioboardAppUtilityService
         {
             var handler = DataReceived;
             if (handler != null)
-                handler(this, new DataReceivedEventArgs(data));
+                Raise(() => handler(this, new DataReceivedEventArgs(data)));
+        }
+
+        private void Raise(Action raise)
+        {
+            if (context != null)
+                context.Send(state => raise(), null);
+            else
+                raise();
         }
     }
 }
