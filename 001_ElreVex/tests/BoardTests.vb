@@ -65,8 +65,9 @@ Public Class BoardTests
 
                        Dim board = Member(Of StatusBoardUC)(StatusBoardForm, "ucStatusBoard")
                        Dim grid = board.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of GroupGridView)()).Single()
-                       Dim shown = grid.Rows.Cast(Of DataGridViewRow)().
+                       Dim rows = Function() grid.Rows.Cast(Of DataGridViewRow)().
                            Select(Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell)().Where(Function(c) c.OwningColumn.Visible).Select(Function(c) Convert.ToString(c.Value)))).ToArray()
+                       Dim shown = rows()
                        ' The kiosk's admin account (no name) is a user too: its row stays blank.
                        Assert.Equal({"Ann Employee In", "Bob Worker Out"}, shown.Where(Function(x) x.Trim() <> "").ToArray())
 
@@ -75,6 +76,25 @@ Public Class BoardTests
                        CallPrivate(grid, "OnClick", EventArgs.Empty)
                        NoDialogs("expired")
                        Assert.Single(DialogsClosed)
+
+                       ' With offline caching on and the store down (its file out of reach), the board's next refresh lists them from
+                       ' what its last load kept (the cache, Board), with Ann's status as the logged-in screen sets it offline; the main
+                       ' screen's connection message tells when that load was.
+                       g_EnableOfflineCaching = True
+                       IO.File.Move(DataFile, DataFile & ".away")
+                       IO.Directory.CreateDirectory(DataFile)
+                       Try
+                           daBoard.UpdateStatusInCache(10, 2, "Out", "", "", Nothing)
+                           RunWorker(Member(Of BackgroundWorker)(StatusBoardForm, "bwLoadData"))
+                           Assert.Equal({"Ann Employee Out", "Bob Worker Out"}, rows().Where(Function(x) x.Trim() <> "").ToArray())
+                           g_ConnectionInteruption = True
+                           Dim message = Member(Of Label)(MainScreenForm, "lblConnectionMessage")
+                           Assert.True(PumpUntil(Function() message.Text.Contains("Last Refresh on " & Date.Now.ToShortDateString())), message.Text)
+                       Finally
+                           g_ConnectionInteruption = False
+                           IO.Directory.Delete(DataFile)
+                           IO.File.Move(DataFile & ".away", DataFile)
+                       End Try
                    End Sub)
     End Sub
 

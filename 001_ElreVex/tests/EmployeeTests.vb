@@ -71,7 +71,7 @@ Public Class EmployeeStatusTests
     End Sub
 
     ''' <summary>Fills o.CurrentUser from eb_LoginIDCheck as CheckLogin does once its licence check passes.</summary>
-    Private Shared Sub FillCurrentUser(userID As String)
+    Friend Shared Sub FillCurrentUser(userID As String)
         Dim ds = o.DataAccess.LoadSQLFromWeb("EXEC eb_LoginIDCheck @UserID = " & o.DataAccess.DBIn(userID, False, False, False, False) & ", @UserPIN = '', @LoadContactInfo = '1', @IgnorePIN = 1, @OrganizationSys = 1")
         Dim r = ds.Tables(0).Rows(0)
         With o.CurrentUser

@@ -426,15 +426,39 @@ namespace DAEIOBoard
 
         public DataSet[] GetAllAtOnceUserStatusesForGrouping_FlattenContactColumnValues_Async(int organizationSys, int? filterLocationSys, int? filterStatusSys, int? filterGroupSys,
             int? filterStatusLocationSys, int? contactSys, int? userTypeSys, int? viewSys, int? columnSearch, bool? currentValue, int timeout)
-            => Srv.CallMany("GetAllAtOnceUserStatusesForGrouping_FlattenContactColumnValues", "@OrganizationSys", organizationSys, "@FilterLocationSys", filterLocationSys,
+            => Board(() => Srv.CallMany("GetAllAtOnceUserStatusesForGrouping_FlattenContactColumnValues", "@OrganizationSys", organizationSys, "@FilterLocationSys", filterLocationSys,
                 "@FilterStatusSys", filterStatusSys, "@FilterGroupSys", filterGroupSys, "@FilterStatusLocationSys", filterStatusLocationSys, "@ContactSys", contactSys,
-                "@UserTypeSys", userTypeSys, "@ViewSys", viewSys, "@ColumnSearch", columnSearch);
+                "@UserTypeSys", userTypeSys, "@ViewSys", viewSys, "@ColumnSearch", columnSearch));
 
         public DataSet[] GetAllAtOnceUserStatuses_FlattenContactColumnValues_Async(int organizationSys, int? filterLocationSys, int? filterStatusSys, int? filterGroupSys,
             int? filterStatusLocationSys, int? contactSys, int? userTypeSys, int? viewSys, bool? currentValue, int timeout)
-            => Srv.CallMany("GetAllAtOnceUserStatuses_FlattenContactColumnValues", "@OrganizationSys", organizationSys, "@FilterLocationSys", filterLocationSys,
+            => Board(() => Srv.CallMany("GetAllAtOnceUserStatuses_FlattenContactColumnValues", "@OrganizationSys", organizationSys, "@FilterLocationSys", filterLocationSys,
                 "@FilterStatusSys", filterStatusSys, "@FilterGroupSys", filterGroupSys, "@FilterStatusLocationSys", filterStatusLocationSys, "@ContactSys", contactSys,
-                "@UserTypeSys", userTypeSys, "@ViewSys", viewSys);
+                "@UserTypeSys", userTypeSys, "@ViewSys", viewSys));
+
+        /// <summary>A board call: what the store returns is kept in the cache as Board (its tables Table, Table1, …); while the store can't be reached, that cache answers.</summary>
+        private static DataSet[] Board(Func<DataSet[]> call)
+        {
+            DataSet[] sets;
+            try
+            {
+                sets = call();
+            }
+            catch (Exception ex) when (IsConnectionLostException(ex))
+            {
+                var cached = Cache.Load(DSName.Board);
+                if (!cached.Success) throw;
+                return Server.Split(cached.Data);
+            }
+            var board = new DataSet("NewDataSet");
+            foreach (var t in sets.Select(x => x.Tables[0].Copy()))
+            {
+                t.TableName = board.Tables.Count == 0 ? "Table" : "Table" + board.Tables.Count;
+                board.Tables.Add(t);
+            }
+            Cache.Save(DSName.Board, board);
+            return sets;
+        }
 
         public DataSet GetAllHTMLStatusBoards(int? organizationSys, int? htmlStatusBoardTypeSys)
             => Srv.Call("GetAllHTMLStatusBoards", "@OrganizationSys", organizationSys, "@HTMLStatusBoardTypeSys", htmlStatusBoardTypeSys);

@@ -43,8 +43,11 @@ namespace DAEIOBoard
                 if (c.Has("@SessionSys"))
                 {
                     sys = c.Int("@SessionSys").Value;
-                    c.Execute("UPDATE Sessions SET SessionDetails = @SessionDetails, ComputerName = @ComputerName, IPAddress = @IPAddress WHERE SessionSys = @SessionSys",
-                        "@SessionSys", sys, "@SessionDetails", c.Str("@SessionDetails"), "@ComputerName", c.Str("@ComputerName"), "@IPAddress", c.Str("@IPAddress"));
+                    if (c.Has("@SessionDetails") || c.Has("@ComputerName") || c.Has("@IPAddress"))
+                        c.Execute("UPDATE Sessions SET SessionDetails = @SessionDetails, ComputerName = @ComputerName, IPAddress = @IPAddress WHERE SessionSys = @SessionSys",
+                            "@SessionSys", sys, "@SessionDetails", c.Str("@SessionDetails"), "@ComputerName", c.Str("@ComputerName"), "@IPAddress", c.Str("@IPAddress"));
+                    else // @SessionSys alone ends the session (logoff, unlock by another user): the row keeps its details.
+                        c.Execute("UPDATE Sessions SET DateEnded = @Now WHERE SessionSys = @SessionSys", "@SessionSys", sys, "@Now", DateTime.Now);
                 }
                 else
                 {

@@ -76,9 +76,11 @@ namespace DAEIOBoard
         }
 
         /// <summary>Runs one procedure and hands each of its tables back in a DataSet of its own.</summary>
-        public DataSet[] CallMany(string procedure, params object[] nameValues)
+        public DataSet[] CallMany(string procedure, params object[] nameValues) => Split(Call(procedure, nameValues));
+
+        /// <summary>Hands each table of a DataSet back in a DataSet of its own.</summary>
+        public static DataSet[] Split(DataSet ds)
         {
-            var ds = Call(procedure, nameValues);
             return ds.Tables.Cast<DataTable>().ToList().Select(t =>
             {
                 ds.Tables.Remove(t);
