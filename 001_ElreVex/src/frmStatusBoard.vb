@@ -11,10 +11,11 @@ Public Class frmStatusBoard
 
     Private Const RefreshSeconds As Integer = 30
 
-    Private view As BDViews
+    ' The view and its columns as last loaded from the store, kept for a board opened while the store can't be reached.
+    Private Shared view As BDViews
     Private dsUserStatuses As DataSet
-    Private dsViewColumns As DataSet
-    Private customColumns As List(Of BDCustomColumns)
+    Private Shared dsViewColumns As DataSet
+    Private Shared customColumns As List(Of BDCustomColumns)
     Private m_counter As Integer = RefreshSeconds
     Private closeStatusBoardTimer As System.Threading.Timer
 
@@ -49,7 +50,7 @@ Public Class frmStatusBoard
 
     Private Sub bwLoadData_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwLoadData.DoWork
         If g_DefaultView = -1 Then Return
-        If view Is Nothing Then
+        If view Is Nothing OrElse Not g_ConnectionInteruption Then
             view = DABoard.StaticListFromDataSet(Of BDViews)(daBoard.Views_GetByViewSys(g_DefaultView)).FirstOrDefault
             dsViewColumns = daBoard.GetViewCustomColumns(, g_DefaultView)
             customColumns = DABoard.StaticListFromDataSet(Of BDCustomColumns)(daBoard.SearchCustomColumns(Nothing, , , True, , , , , g_OrganizationSys, , , , True))

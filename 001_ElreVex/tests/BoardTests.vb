@@ -63,10 +63,9 @@ Public Class BoardTests
                        Assert.True(PumpUntil(Function() StatusBoardForm IsNot Nothing AndAlso Not Member(Of BackgroundWorker)(StatusBoardForm, "bwLoadData").IsBusy))
                        Application.DoEvents()
 
-                       Dim board = Member(Of StatusBoardUC)(StatusBoardForm, "ucStatusBoard")
-                       Dim grid = board.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of GroupGridView)()).Single()
-                       Dim rows = Function() grid.Rows.Cast(Of DataGridViewRow)().
-                           Select(Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell)().Where(Function(c) c.OwningColumn.Visible).Select(Function(c) Convert.ToString(c.Value)))).ToArray()
+                       Dim gridOf = Function() Member(Of StatusBoardUC)(StatusBoardForm, "ucStatusBoard").Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of GroupGridView)()).Single()
+                       Dim grid = gridOf()
+                       Dim rows = Function() gridOf().Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell)().Where(Function(c) c.OwningColumn.Visible).Select(Function(c) Convert.ToString(c.Value)))).ToArray()
                        Dim shown = rows()
                        ' The kiosk's admin account (no name) is a user too: its row stays blank.
                        Assert.Equal({"Ann Employee In", "Bob Worker Out"}, shown.Where(Function(x) x.Trim() <> "").ToArray())
@@ -77,17 +76,20 @@ Public Class BoardTests
                        NoDialogs("expired")
                        Assert.Single(DialogsClosed)
 
-                       ' With offline caching on and the store down (its file out of reach), the board's next refresh lists them from
-                       ' what its last load kept (the cache, Board), with Ann's status as the logged-in screen sets it offline; the main
+                       ' With offline caching on and the store down (its file out of reach), the board opened again lists them from what
+                       ' its last load kept (the cache, Board), with Ann's status as the logged-in screen sets it offline; the main
                        ' screen's connection message tells when that load was.
                        g_EnableOfflineCaching = True
+                       StatusBoardForm.CloseStatusBoard()
+                       Assert.True(PumpUntil(Function() StatusBoardForm Is Nothing))
                        IO.File.Move(DataFile, DataFile & ".away")
                        IO.Directory.CreateDirectory(DataFile)
                        Try
                            daBoard.UpdateStatusInCache(10, 2, "Out", "", "", Nothing)
-                           RunWorker(Member(Of BackgroundWorker)(StatusBoardForm, "bwLoadData"))
+                           CallPrivate(MainScreenForm, "cmdStatusBoard_Click", MainScreenForm, EventArgs.Empty)
+                           Assert.True(PumpUntil(Function() StatusBoardForm IsNot Nothing AndAlso Not Member(Of BackgroundWorker)(StatusBoardForm, "bwLoadData").IsBusy))
+                           Application.DoEvents()
                            Assert.Equal({"Ann Employee Out", "Bob Worker Out"}, rows().Where(Function(x) x.Trim() <> "").ToArray())
-                           g_ConnectionInteruption = True
                            Dim message = Member(Of Label)(MainScreenForm, "lblConnectionMessage")
                            Assert.True(PumpUntil(Function() message.Text.Contains("Last Refresh on " & Date.Now.ToShortDateString())), message.Text)
                        Finally

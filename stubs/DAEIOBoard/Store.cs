@@ -31,8 +31,6 @@ namespace DAEIOBoard
                 using (var cmd = new SqliteCommand(File.ReadAllText(schema), cn))
                     cmd.ExecuteNonQuery();
             }
-            else if (Query("PRAGMA table_info(Sessions)").Select("name = 'DateEnded'").Length == 0)
-                Execute("ALTER TABLE Sessions ADD COLUMN DateEnded DATETIME NULL"); // a file made before Sessions kept the end of a session
         }
 
         public string DataFile { get; }
