@@ -59,8 +59,9 @@ Public Class BoardTests
     <Fact>
     Public Sub BoardShowsThePeopleAndAClickOnOneReachesTheirLogin()
         OnUIThread(Sub()
+                       g_EnableOfflineCaching = True
                        CallPrivate(MainScreenForm, "cmdStatusBoard_Click", MainScreenForm, EventArgs.Empty)
-                       Assert.True(PumpUntil(Function() StatusBoardForm IsNot Nothing AndAlso Not Member(Of BackgroundWorker)(StatusBoardForm, "bwLoadData").IsBusy))
+                       Assert.True(PumpUntil(Function() StatusBoardForm IsNot Nothing AndAlso Not Member(Of BackgroundWorker)(StatusBoardForm, "bwLoadData").IsBusy), "board 1")
                        Application.DoEvents()
 
                        Dim gridOf = Function() Member(Of StatusBoardUC)(StatusBoardForm, "ucStatusBoard").Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of GroupGridView)()).Single()
@@ -76,18 +77,17 @@ Public Class BoardTests
                        NoDialogs("expired")
                        Assert.Single(DialogsClosed)
 
-                       ' With offline caching on and the store down (its file out of reach), the board opened again lists them from what
-                       ' its last load kept (the cache, Board), with Ann's status as the logged-in screen sets it offline; the main
-                       ' screen's connection message tells when that load was.
-                       g_EnableOfflineCaching = True
+                       ' With offline caching on (from the start, so the main screen kept the views) and the store down (its file out of
+                       ' reach), the board opened again lists them from what its last load kept (the cache, Board), with Ann's status as
+                       ' the logged-in screen sets it offline; the main screen's connection message tells when that load was.
                        StatusBoardForm.CloseStatusBoard()
-                       Assert.True(PumpUntil(Function() StatusBoardForm Is Nothing))
+                       Assert.True(PumpUntil(Function() StatusBoardForm Is Nothing), "closed")
                        IO.File.Move(DataFile, DataFile & ".away")
                        IO.Directory.CreateDirectory(DataFile)
                        Try
                            daBoard.UpdateStatusInCache(10, 2, "Out", "", "", Nothing)
                            CallPrivate(MainScreenForm, "cmdStatusBoard_Click", MainScreenForm, EventArgs.Empty)
-                           Assert.True(PumpUntil(Function() StatusBoardForm IsNot Nothing AndAlso Not Member(Of BackgroundWorker)(StatusBoardForm, "bwLoadData").IsBusy))
+                           Assert.True(PumpUntil(Function() StatusBoardForm IsNot Nothing AndAlso Not Member(Of BackgroundWorker)(StatusBoardForm, "bwLoadData").IsBusy), "board 2")
                            Application.DoEvents()
                            Assert.Equal({"Ann Employee Out", "Bob Worker Out"}, rows().Where(Function(x) x.Trim() <> "").ToArray())
                            Dim message = Member(Of Label)(MainScreenForm, "lblConnectionMessage")
