@@ -292,10 +292,10 @@ Public Class frmBase
 
     ''' <summary>
     ''' Runs on a thread-pool thread. It re-enters itself on the UI thread through BeginInvoke, and
-    ''' it skips the close if the form was disposed during the delay.
+    ''' it skips the close if the form was disposed or closed (its handle gone) during the delay.
     ''' </summary>
     Private Sub CloseMyselfTask(ByVal StateObj As Object)
-        If (Me.IsDisposed) Then Exit Sub
+        If (Me.IsDisposed OrElse Not Me.IsHandleCreated) Then Exit Sub
         If (Me.InvokeRequired) Then
             Me.BeginInvoke(New CloseMyselfTaskInvoker(AddressOf CloseMyselfTask), StateObj)
         Else

@@ -762,6 +762,7 @@ Public Class frmGuestConfirmation
                     ' worker is still running.
                     If g_GuestSummaryEnabled Then
                         o.LoadForm.GuestSummary()
+                        CloseMyself(200)
                     Else
                         Call MainScreenForm.CheckDoorAccess(False)
                         If Not MainScreenForm.bwPrintLabel.IsBusy OrElse Not (g_LabelPrintingEnabled AndAlso (o.CurrentUser.Guest OrElse Not g_LabelPrintingNotForStaff)) Then

@@ -192,10 +192,42 @@ Public Class VisitorTests
         EndVisitorKiosk()
     End Sub
 
+    ''' <summary>
+    ''' With the summary page on (GuestSummaryEnabled, a local page) Confirm opens it as a dialog and the visitor presses Finish:
+    ''' she is logged off, the main screen comes back and no confirmation screen stays behind. The visit keeps her answer.
+    ''' </summary>
     <Fact>
     Public Sub SignInWithAnAnswerStoresItAndListsTheVisitor()
         OnUIThread(Sub()
-                       SignIn("Jane Visitor", "Board meeting")
+                       Dim page = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "summary.html")
+                       IO.File.WriteAllText(page, "<html><body>Safety rules</body></html>")
+                       Setting("GuestSummaryEnabled", True)
+                       Setting("GuestSummaryPageLocation", page)
+                       LoadEIOBoardSettings()
+                       ' Kiosk's dialog guard pauses until the visitor, reading the summary, presses Finish.
+                       Dim guard = CType(GetType(Kiosk).GetField("_dialogGuard", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Timer)
+                       Dim finished = False
+                       Using visitor As New Timer With {.Interval = 50}
+                           AddHandler visitor.Tick, Sub()
+                                                        Dim summary = Showing(Of frmGuestSummary)()
+                                                        If summary Is Nothing OrElse Not summary.Visible Then Exit Sub
+                                                        visitor.Stop()
+                                                        guard.Start()
+                                                        finished = True
+                                                        CallPrivate(summary, "cmdFinish_Click", summary, EventArgs.Empty)
+                                                    End Sub
+                           guard.Stop()
+                           visitor.Start()
+                           Try
+                               SignIn("Jane Visitor", "Board meeting")
+                           Finally
+                               guard.Start()
+                           End Try
+                       End Using
+                       Assert.True(finished, "the summary page was not shown")
+                       Assert.True(PumpUntil(Function() Not Application.OpenForms.OfType(Of frmGuestConfirmation)().Any()), "the confirmation screen stayed open")
+                       Assert.False(o.CurrentUser.LoggedIn)
+                       Assert.Same(MainScreenForm, FPAuthenticationHandlers.ActiveForm)
 
                        Dim visit = Store("SELECT GuestLogSys FROM GuestLogs WHERE SignOutTime IS NULL").Rows.Cast(Of DataRow)().Single()
                        Dim answers = daBoard.GetQuestionAnswers(1, CStr(visit("GuestLogSys"))).Tables(0)
