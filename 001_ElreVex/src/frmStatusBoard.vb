@@ -45,12 +45,13 @@ Public Class frmStatusBoard
             lblMarquee.BringToFront()
             tmrMarqueeScrolling.Enabled = True
         End If
+        If Not g_ConnectionInteruption Then view = Nothing ' loaded anew from the store while it can be reached
         If Not bwLoadData.IsBusy Then bwLoadData.RunWorkerAsync()
     End Sub
 
     Private Sub bwLoadData_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwLoadData.DoWork
         If g_DefaultView = -1 Then Return
-        If view Is Nothing OrElse Not g_ConnectionInteruption Then
+        If view Is Nothing Then
             view = DABoard.StaticListFromDataSet(Of BDViews)(daBoard.Views_GetByViewSys(g_DefaultView)).FirstOrDefault
             dsViewColumns = daBoard.GetViewCustomColumns(, g_DefaultView)
             customColumns = DABoard.StaticListFromDataSet(Of BDCustomColumns)(daBoard.SearchCustomColumns(Nothing, , , True, , , , , g_OrganizationSys, , , , True))
