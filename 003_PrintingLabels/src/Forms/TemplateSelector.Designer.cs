@@ -49,7 +49,7 @@ namespace PrintingLabels.Forms
 			this.btnShowPreview.Text = " Pre&view";
 			this.btnShowPreview.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText;
 			this.btnShowPreview.UseVisualStyleBackColor = false;
-			this.btnShowPreview.MouseClick += new System.Windows.Forms.MouseEventHandler(this.btnShowPreview_Click);
+			this.btnShowPreview.Click += new System.EventHandler(this.btnShowPreview_Click);
 			// 
 			// lbReportList
 			// 
@@ -87,7 +87,7 @@ namespace PrintingLabels.Forms
 			this.btnShowDesigner.TextAlign = System.Drawing.ContentAlignment.MiddleRight;
 			this.btnShowDesigner.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText;
 			this.btnShowDesigner.UseVisualStyleBackColor = false;
-			this.btnShowDesigner.MouseClick += new System.Windows.Forms.MouseEventHandler(this.btnShowDesigner_Click);
+			this.btnShowDesigner.Click += new System.EventHandler(this.btnShowDesigner_Click);
 			// 
 			// btnImport
 			// 
@@ -105,7 +105,7 @@ namespace PrintingLabels.Forms
 			this.btnImport.Text = "    &Import";
 			this.btnImport.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText;
 			this.btnImport.UseVisualStyleBackColor = false;
-			this.btnImport.MouseClick += new System.Windows.Forms.MouseEventHandler(this.btnImport_Click);
+			this.btnImport.Click += new System.EventHandler(this.btnImport_Click);
 			// 
 			// btnDelete
 			// 
@@ -123,7 +123,7 @@ namespace PrintingLabels.Forms
 			this.btnDelete.Text = "   Delete";
 			this.btnDelete.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText;
 			this.btnDelete.UseVisualStyleBackColor = false;
-			this.btnDelete.MouseClick += new System.Windows.Forms.MouseEventHandler(this.btnDelete_Click);
+			this.btnDelete.Click += new System.EventHandler(this.btnDelete_Click);
 			// 
 			// btnExport
 			// 
@@ -141,7 +141,7 @@ namespace PrintingLabels.Forms
 			this.btnExport.Text = "   Export";
 			this.btnExport.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText;
 			this.btnExport.UseVisualStyleBackColor = false;
-			this.btnExport.MouseClick += new System.Windows.Forms.MouseEventHandler(this.btnExport_Click);
+			this.btnExport.Click += new System.EventHandler(this.btnExport_Click);
 			// 
 			// btnCancel
 			// 
