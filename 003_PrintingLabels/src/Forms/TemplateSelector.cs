@@ -26,9 +26,10 @@ namespace PrintingLabels.Forms
 	{
 		private const string TemplateNamePlaceholder = "[Choose or Create a new Template]";
 		/// <summary>
-		/// This caches the raw layout of the template named TemplateName, after any rewrite.
+		/// This caches the raw layout of the template named ByteReportName, after any rewrite.
 		/// </summary>
 		private byte[] ByteReport = null;
+		private string ByteReportName = null;
 		const string DevExpressAssemblyName = "DevExpress.XtraReports.v21.2";
 
 		/// <summary>
@@ -156,8 +157,7 @@ namespace PrintingLabels.Forms
 		public int ContactSys { get; set; }
 		public int? GuestLogSys { get; set; } = null;
 		/// <summary>
-		/// This is static, so every TemplateSelector instance shares one current template name. The
-		/// ByteReport cache check compares against it.
+		/// This is static, so every TemplateSelector instance shares one current template name.
 		/// </summary>
 		private static string TemplateName { get; set; }
 		private DevExpress.XtraReports.UI.XtraReport Report { get; set; } = null;
@@ -186,6 +186,7 @@ namespace PrintingLabels.Forms
 			if (TemplateName != TemplateNamePlaceholder)
 			{
 				ByteReport = ReportStorage.GetData(TemplateName);
+				ByteReportName = TemplateName;
 			}
 		}
 
@@ -264,10 +265,10 @@ namespace PrintingLabels.Forms
 			try
 			{
 				Cursor = Cursors.WaitCursor;
-				// The report is reloaded whenever its DisplayName differs from the selected item,
-				// including when no report is held yet. templateSelection is used only when the
-				// names already match.
-				if (this.Report?.DisplayName != GetSelectedUrl())
+				// The report is reloaded whenever its DisplayName differs from the selected item or
+				// it has been disposed, including when no report is held yet. templateSelection is
+				// used only when the names already match.
+				if (this.Report?.DisplayName != GetSelectedUrl() || this.Report?.IsDisposed == true)
 				{
 					this.Report = this.GetSelectedReport();
 				}
@@ -310,7 +311,7 @@ namespace PrintingLabels.Forms
 				{
 					try
 					{
-						using (var asyncRep = this.GenerateReportByName(TemplateSelector.TemplateName))
+						var asyncRep = this.GenerateReportByName(TemplateSelector.TemplateName);
 						{
 							// Document creation is cancelled after 7.5 seconds. Cancellation or
 							// any other failure ends silently through the bare catch.
@@ -397,9 +398,10 @@ namespace PrintingLabels.Forms
 				// ByteReport is fetched again only when a different name is asked for or nothing
 				// is cached. Asking for the same name twice reuses the bytes, including any
 				// rewrite already applied.
-				if (TemplateName != url || ByteReport == null)
+				if (ByteReportName != url || ByteReport == null)
 				{
 					ByteReport = ReportStorage.GetData(url);
+					ByteReportName = url;
 				}
 				TemplateName = url;
 				// Encoding.Default decodes here and encodes again below. The two calls must keep
@@ -409,10 +411,10 @@ namespace PrintingLabels.Forms
 				// Layouts of 90 bytes or fewer skip the rewrite and go to FromStream unchanged.
 				if (ByteReport.Length > 90)
 				{
-					// The rewrite runs when either the current DevExpress name or the library name
-					// is absent from the text. When both are present, the bytes are loaded as
+					// The rewrite runs when the current DevExpress name is absent or the library
+					// name is present in the text. Otherwise, the bytes are loaded as
 					// stored.
-					if (testAsString?.IndexOf(DevExpressAssemblyName) < 0 || testAsString?.IndexOf("EIOBoardLibrary") < 0)
+					if (testAsString?.IndexOf(DevExpressAssemblyName) < 0 || testAsString?.IndexOf("EIOBoardLibrary") >= 0)
 					{
 						// this argument set is to handle replacing a repx saved
 						// by the LaunchTemplateDesigner that has  
@@ -445,15 +447,16 @@ namespace PrintingLabels.Forms
 			{
 				return null;
 			}
-			if (TemplateName != name || ByteReport == null)
+			if (ByteReportName != name || ByteReport == null)
 			{
 				ByteReport = ReportStorage.GetData(name);
+				ByteReportName = name;
 			}
 			TemplateName = name;
 			string testAsString = System.Text.Encoding.Default.GetString(ByteReport);
 			if (ByteReport.Length > 90)
 			{
-				if (testAsString?.IndexOf(DevExpressAssemblyName) < 0 || testAsString?.IndexOf("EIOBoardLibrary") < 0)
+				if (testAsString?.IndexOf(DevExpressAssemblyName) < 0 || testAsString?.IndexOf("EIOBoardLibrary") >= 0)
 				{
 					// this argument set is to handle replacing a repx saved
 					// by the LaunchTemplateDesigner that has  
