@@ -111,10 +111,10 @@ namespace Sytaria.IDCheck
                         Convert.ToInt32(dob.Substring(4, 2)), 
                         Convert.ToInt32(dob.Substring(6, 2)));
                     // The two-digit year is read as 20yy, so "2711" gives the year 2027 and month
-                    // 11.
+                    // 11. The day is the birth day, or the month's last day where that is earlier.
                     this.ExpirationDate= new DateTime(Convert.ToInt32("20"+expirationDate.Substring(0, 2)), 
                         Convert.ToInt32(expirationDate.Substring(2, 2)), 
-                        Convert.ToInt32(dob.Substring(6, 2)));
+                        Math.Min(Convert.ToInt32(dob.Substring(6, 2)), DateTime.DaysInMonth(Convert.ToInt32("20"+expirationDate.Substring(0, 2)), Convert.ToInt32(expirationDate.Substring(2, 2)))));
                     // Only this method sets fields. Any property it does not assign stays null.
                     retValue = true;
                 }

@@ -52,6 +52,10 @@ namespace SytariaIDCheck.Tests
 
             Assert.True(parser.ParseData(null, null, "D123456219850704280700"));
             Assert.Equal(new DateTime(1985, 7, 4), parser.DateOfBirth);
+
+            // Born on the 31st, expiring in June, a month of 30 days.
+            Assert.True(parser.ParseData(null, null, "D123456219850731280600"));
+            Assert.Equal(new DateTime(1985, 7, 31), parser.DateOfBirth);
         }
 
         [Fact]
