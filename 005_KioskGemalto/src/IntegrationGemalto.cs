@@ -216,11 +216,7 @@ namespace KioskGemalto
                     outOfBandRecord.PushEventDataEnum = (int)asyncData.PushEventDataEnum;
                 }
                 else {
-                    // An unsupported document is reported here and again just below, so both
-                    // events fire twice.
                     outOfBandRecord.PushEventData = null;
-                    OnPushSend(outOfBandRecord);
-                    OnDataSend(asyncData);
                 }
                 OnPushSend(outOfBandRecord);
                 OnDataSend(asyncData);
@@ -473,11 +469,11 @@ namespace KioskGemalto
                     Reader.EnablePlugin("PDF417", aamvaData);
                     Reader.EnablePlugin("1DBarcodes", oneD_Barcode);
                     Reader.EnablePlugin("QRCode", qrCode);
-                }
 
-                // Runs even when GetSettings failed, in which case readerSettings is only the
-                // default-initialised value.
-                Reader.UpdateSettings(readerSettings);
+                    // Runs only when GetSettings succeeded, so readerSettings holds the device's
+                    // own values.
+                    Reader.UpdateSettings(readerSettings);
+                }
             }
             catch (Exception initEx) {
                 OnDeviceMessage("Error in SetSettings()", initEx);
