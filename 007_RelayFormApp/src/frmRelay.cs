@@ -944,7 +944,8 @@ namespace RelayFormApp
                     numRelayTerminal.Visible = true;
                     lbl_Relay.Visible = true;
                     numPrtNumber.Visible = true;
-                    relayCondition.Visible = advCmd.Visible = advMode.Visible = true;
+                    relayCondition.Visible = advMode.Visible = true;
+                    advCmd.Visible = advRun.Visible = advMode.Checked;
 
                     Relay1.Visible = Relay2.Visible = Relay3.Visible = Relay4.Visible = true;
 
