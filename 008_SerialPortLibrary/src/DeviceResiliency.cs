@@ -93,19 +93,23 @@ namespace SerialPortLibrary
         private void Device_EventArrived(object sender, EventArrivedEventArgs e)
         {
             (sender as ManagementEventWatcher).Stop();
-
-            ManagementObjectSearcher searcher = new ManagementObjectSearcher
-                ("SELECT * FROM Win32_PnPEntity WHERE PNPClass = 'Ports' AND Status <> 'Error' AND Status <> 'Degraded'");
-            if (searcher != null)
+            try
             {
-                // 　シリアルポートの一覧列挙
-                if (searcher.Get().Count == 0)
-                    return;
+                ManagementObjectSearcher searcher = new ManagementObjectSearcher
+                    ("SELECT * FROM Win32_PnPEntity WHERE PNPClass = 'Ports' AND Status <> 'Error' AND Status <> 'Degraded'");
+                if (searcher != null)
+                {
+                    // 　シリアルポートの一覧列挙
+                    if (searcher.Get().Count == 0)
+                        return;
 
-                DeviceChanged?.Invoke(this, new HelperLibrary.EventArgs<bool>(true));
+                    DeviceChanged?.Invoke(this, new HelperLibrary.EventArgs<bool>(true));
+                }
             }
-
-            (sender as ManagementEventWatcher).Start();
+            finally
+            {
+                (sender as ManagementEventWatcher).Start();
+            }
         }
     }
 }
