@@ -35,11 +35,11 @@ namespace SerialPortLibrary
         public new event SerialPinChangedEventHandler PinChanged;
 
         /// <summary>
-        /// This constructor skips Init, so the events declared here never fire for objects built
-        /// with it.
+        /// Creates a port with default settings and forwards the base port events.
         /// </summary>
         public EBSerialPort() : base()
         {
+            Init();
         }
 
         public EBSerialPort(IContainer container) : base(container)
