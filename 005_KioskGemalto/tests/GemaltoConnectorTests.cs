@@ -8,7 +8,7 @@ namespace KioskGemalto.Tests
 {
     public class GemaltoConnectorTests
     {
-        // Started as the kiosk starts it (Main.4.vb, Main.5.vb), on a CR5400 (audit number 54…).
+        // Started as the kiosk starts it (Main.LoadSettings.vb, Main.LoginAndMachineInfo.vb), on a CR5400 (audit number 54…).
         private static List<ColumnMap> ReadOnConnector(DocumentOnWindow document)
         {
             Reader.ConnectScanner("5400123");
