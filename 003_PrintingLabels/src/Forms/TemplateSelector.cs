@@ -312,18 +312,16 @@ namespace PrintingLabels.Forms
 					try
 					{
 						var asyncRep = this.GenerateReportByName(TemplateSelector.TemplateName);
+						// Document creation is cancelled after 7.5 seconds. Cancellation or
+						// any other failure ends silently through the bare catch.
+						var asyncSource = new CancellationTokenSource(TimeSpan.FromMilliseconds(7500));
+						var asyncToken = asyncSource.Token;
+						if (asyncRep != null)
 						{
-							// Document creation is cancelled after 7.5 seconds. Cancellation or
-							// any other failure ends silently through the bare catch.
-							var asyncSource = new CancellationTokenSource(TimeSpan.FromMilliseconds(7500));
-							var asyncToken = asyncSource.Token;
-							if (asyncRep != null)
-							{
-								await asyncRep.CreateDocumentAsync(asyncToken);
-								this.Report = asyncRep;
-							}
-							return;
+							await asyncRep.CreateDocumentAsync(asyncToken);
+							this.Report = asyncRep;
 						}
+						return;
 					}
 					catch { return; }
 				}
