@@ -210,7 +210,7 @@ namespace SerialPortLibrary
                         // the data but adds nothing.
                         if (com.ComOption == COMM_Option.PCPRox)
                         {
-                            HelperLibrary.ArrayList<string> tempLst = (HelperLibrary.ArrayList<string>)CheckMultipleUserIDExistance(data);
+                            HelperLibrary.ArrayList<string> tempLst = CheckMultipleUserIDExistance(data);
                             foreach (string userID in tempLst)
                             {
                                 // Avoid to send empty signal to service!
