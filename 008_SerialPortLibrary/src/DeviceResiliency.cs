@@ -17,7 +17,7 @@ namespace SerialPortLibrary
 
         public event EventHandler<HelperLibrary.EventArgs<bool>> DeviceChanged;
 
-        protected virtual void OnLogMessage(HelperLibrary.EventArgs<bool> e)
+        protected virtual void OnDeviceChanged(HelperLibrary.EventArgs<bool> e)
         {
             if (DeviceChanged != null)
                 DeviceChanged(this, e);
