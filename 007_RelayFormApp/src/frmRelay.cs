@@ -51,8 +51,8 @@ namespace RelayFormApp
             // type here. Index 0 is the prompt, index 1 is checked as an IP address and sent JSON,
             // and indices 2 and up are checked as URLs and have their relay controls hidden.
             // Reordering or inserting items changes what saved devices mean.
-            string[] myArray = { "Select a Device Connection Type", "DF Robot", "ControlByWeb X-WR-1R12-1I", "ControlByWeb Quad X-410", "ControlByWeb WebRelay-Quad" };
-            cmbIOTDeviceType.Items.AddRange(myArray);
+            string[] deviceTypes = { "Select a Device Connection Type", "DF Robot", "ControlByWeb X-WR-1R12-1I", "ControlByWeb Quad X-410", "ControlByWeb WebRelay-Quad" };
+            cmbIOTDeviceType.Items.AddRange(deviceTypes);
             cmbIOTDeviceType.SelectedIndex = 0;
 
             // Index 0 is the placeholder, marked by IOTDeviceSys -1. Update treats -1 as "add
