@@ -97,11 +97,11 @@ namespace RelayFormApp
                     }
 
                     var response = await networkComm.StatusCheckAsync(activeRelay, command);
-                    RelayReturn responseToString = SetRelayModuleStatus(response);
+                    RelayReturn status = SetRelayModuleStatus(response);
 
-                    if (responseToString != null)
+                    if (status != null)
                     {
-                        if (string.IsNullOrWhiteSpace(responseToString.Resp) && (string.IsNullOrWhiteSpace(responseToString.Relay1)))
+                        if (string.IsNullOrWhiteSpace(status.Resp) && (string.IsNullOrWhiteSpace(status.Relay1)))
                         {
                             Cursor.Current = Cursors.Default;
                         }
