@@ -719,9 +719,9 @@ namespace RelayFormApp
                     }
                 }
             }
-            catch (Exception l)
+            catch (Exception ex)
             {
-                WriteLogFile.WriteLog(l.ToString());
+                WriteLogFile.WriteLog(ex.ToString());
             }
         }
 
@@ -811,9 +811,9 @@ namespace RelayFormApp
                     cmbDeviceIP.SelectedIndex = 0;
                 }
             }
-            catch (Exception h)
+            catch (Exception ex)
             {
-                WriteLogFile.WriteLog(h.ToString());
+                WriteLogFile.WriteLog(ex.ToString());
             }
         }
 
@@ -890,9 +890,9 @@ namespace RelayFormApp
                     SendKeys.Send(keyboardText);
                 }
             }
-            catch (Exception a)
+            catch (Exception ex)
             {
-                WriteLogFile.WriteLog(a.ToString());
+                WriteLogFile.WriteLog(ex.ToString());
             }
         }
 
@@ -952,9 +952,9 @@ namespace RelayFormApp
                     Relay5.Visible = Relay6.Visible = Relay7.Visible = Relay8.Visible = true;
                 }
             }
-            catch (Exception h)
+            catch (Exception ex)
             {
-                WriteLogFile.WriteLog(h.ToString());
+                WriteLogFile.WriteLog(ex.ToString());
             }
         }
     }
