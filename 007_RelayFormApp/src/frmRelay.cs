@@ -85,7 +85,7 @@ namespace RelayFormApp
                     activeRelay.IOTDeviceName = txtRelayName.Text;
                     activeRelay.IpAddress = txtRelayIPAddr.Text;
                     activeRelay.Port = numPrtNumber.Value.ToString();
-                    activeRelay.OptCredential = txtCredentials.Text.ToString();
+                    activeRelay.OptCredential = txtCredentials.Text;
                     activeRelay.DeviceTypeId = cmbIOTDeviceType.SelectedIndex.ToString();
                     string command = @"{""get"":""relayStatus""}";
 
@@ -739,7 +739,7 @@ namespace RelayFormApp
                     selectedItem.IOTDeviceName = txtRelayName.Text;
                     selectedItem.IpAddress = txtRelayIPAddr.Text;
                     selectedItem.Port = numPrtNumber.Value.ToString();
-                    selectedItem.OptCredential = txtCredentials.Text.ToString();
+                    selectedItem.OptCredential = txtCredentials.Text;
                     selectedItem.DeviceTypeId = cmbIOTDeviceType.SelectedIndex.ToString();
                 }
                 else
@@ -750,7 +750,7 @@ namespace RelayFormApp
                         IOTDeviceName = txtRelayName.Text,
                         IpAddress = txtRelayIPAddr.Text,
                         Port = numPrtNumber.Value.ToString(),
-                        OptCredential = txtCredentials.Text.ToString(),
+                        OptCredential = txtCredentials.Text,
                         DeviceTypeId = cmbIOTDeviceType.SelectedIndex.ToString(),
                         CurrentValue = true,
                         IOTRuleSys = -1
