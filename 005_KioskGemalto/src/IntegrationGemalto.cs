@@ -321,8 +321,8 @@ namespace KioskGemalto
                 }
                 return false;
             }
-            catch (Exception initEx) {
-                OnDeviceMessage("Error in Shutdown()", initEx);
+            catch (Exception ex) {
+                OnDeviceMessage("Error in Shutdown()", ex);
                 return false;
             }
         }
@@ -406,8 +406,8 @@ namespace KioskGemalto
                 // timeout.
                 return false;
             }
-            catch (Exception initEx) {
-                OnDeviceMessage("Error in RequestVisitorData()", initEx);
+            catch (Exception ex) {
+                OnDeviceMessage("Error in RequestVisitorData()", ex);
                 return false;
             }
         }
@@ -435,8 +435,8 @@ namespace KioskGemalto
                 // read.
                 return "Error";
             }
-            catch (Exception initEx) {
-                OnDeviceMessage("Error in GetSettings()", initEx);
+            catch (Exception ex) {
+                OnDeviceMessage("Error in GetSettings()", ex);
                 return "Error";
             }
         }
@@ -475,8 +475,8 @@ namespace KioskGemalto
                     Reader.UpdateSettings(readerSettings);
                 }
             }
-            catch (Exception initEx) {
-                OnDeviceMessage("Error in SetSettings()", initEx);
+            catch (Exception ex) {
+                OnDeviceMessage("Error in SetSettings()", ex);
             }
         }
 
