@@ -51,8 +51,8 @@ namespace RelayFormApp
             // type here. Index 0 is the prompt, index 1 is checked as an IP address and sent JSON,
             // and indices 2 and up are checked as URLs and have their relay controls hidden.
             // Reordering or inserting items changes what saved devices mean.
-            string[] myArray = { "Select a Device Connection Type", "DF Robot", "ControlByWeb X-WR-1R12-1I", "ControlByWeb Quad X-410", "ControlByWeb WebRelay-Quad" };
-            cmbIOTDeviceType.Items.AddRange(myArray);
+            string[] deviceTypes = { "Select a Device Connection Type", "DF Robot", "ControlByWeb X-WR-1R12-1I", "ControlByWeb Quad X-410", "ControlByWeb WebRelay-Quad" };
+            cmbIOTDeviceType.Items.AddRange(deviceTypes);
             cmbIOTDeviceType.SelectedIndex = 0;
 
             // Index 0 is the placeholder, marked by IOTDeviceSys -1. Update treats -1 as "add
@@ -85,7 +85,7 @@ namespace RelayFormApp
                     activeRelay.IOTDeviceName = txtRelayName.Text;
                     activeRelay.IpAddress = txtRelayIPAddr.Text;
                     activeRelay.Port = numPrtNumber.Value.ToString();
-                    activeRelay.OptCredential = txtCredentials.Text.ToString();
+                    activeRelay.OptCredential = txtCredentials.Text;
                     activeRelay.DeviceTypeId = cmbIOTDeviceType.SelectedIndex.ToString();
                     string command = @"{""get"":""relayStatus""}";
 
@@ -97,11 +97,11 @@ namespace RelayFormApp
                     }
 
                     var response = await networkComm.StatusCheckAsync(activeRelay, command);
-                    RelayReturn responseToString = SetRelayModuleStatus(response);
+                    RelayReturn status = SetRelayModuleStatus(response);
 
-                    if (responseToString != null)
+                    if (status != null)
                     {
-                        if (string.IsNullOrWhiteSpace(responseToString.Resp) && (string.IsNullOrWhiteSpace(responseToString.Relay1)))
+                        if (string.IsNullOrWhiteSpace(status.Resp) && (string.IsNullOrWhiteSpace(status.Relay1)))
                         {
                             Cursor.Current = Cursors.Default;
                         }
@@ -719,9 +719,9 @@ namespace RelayFormApp
                     }
                 }
             }
-            catch (Exception l)
+            catch (Exception ex)
             {
-                WriteLogFile.WriteLog(l.ToString());
+                WriteLogFile.WriteLog(ex.ToString());
             }
         }
 
@@ -739,7 +739,7 @@ namespace RelayFormApp
                     selectedItem.IOTDeviceName = txtRelayName.Text;
                     selectedItem.IpAddress = txtRelayIPAddr.Text;
                     selectedItem.Port = numPrtNumber.Value.ToString();
-                    selectedItem.OptCredential = txtCredentials.Text.ToString();
+                    selectedItem.OptCredential = txtCredentials.Text;
                     selectedItem.DeviceTypeId = cmbIOTDeviceType.SelectedIndex.ToString();
                 }
                 else
@@ -750,7 +750,7 @@ namespace RelayFormApp
                         IOTDeviceName = txtRelayName.Text,
                         IpAddress = txtRelayIPAddr.Text,
                         Port = numPrtNumber.Value.ToString(),
-                        OptCredential = txtCredentials.Text.ToString(),
+                        OptCredential = txtCredentials.Text,
                         DeviceTypeId = cmbIOTDeviceType.SelectedIndex.ToString(),
                         CurrentValue = true,
                         IOTRuleSys = -1
@@ -811,9 +811,9 @@ namespace RelayFormApp
                     cmbDeviceIP.SelectedIndex = 0;
                 }
             }
-            catch (Exception h)
+            catch (Exception ex)
             {
-                WriteLogFile.WriteLog(h.ToString());
+                WriteLogFile.WriteLog(ex.ToString());
             }
         }
 
@@ -890,9 +890,9 @@ namespace RelayFormApp
                     SendKeys.Send(keyboardText);
                 }
             }
-            catch (Exception a)
+            catch (Exception ex)
             {
-                WriteLogFile.WriteLog(a.ToString());
+                WriteLogFile.WriteLog(ex.ToString());
             }
         }
 
@@ -952,9 +952,9 @@ namespace RelayFormApp
                     Relay5.Visible = Relay6.Visible = Relay7.Visible = Relay8.Visible = true;
                 }
             }
-            catch (Exception h)
+            catch (Exception ex)
             {
-                WriteLogFile.WriteLog(h.ToString());
+                WriteLogFile.WriteLog(ex.ToString());
             }
         }
     }
