@@ -1,4 +1,0 @@
-Partial Class frmAddEditGuestQuestion
-    Inherits System.Windows.Forms.Form
-
-End Class
