@@ -66,23 +66,23 @@ Public Class EBKioskPCInstaller
     Public Overrides Sub Uninstall(ByVal savedState As System.Collections.IDictionary)
         MyBase.Uninstall(savedState)
 
-        Dim regkey As Microsoft.Win32.RegistryKey
-        Dim regkey2 As Microsoft.Win32.RegistryKey
+        Dim userRunKey As Microsoft.Win32.RegistryKey
+        Dim machineRunKey As Microsoft.Win32.RegistryKey
 
 
         Dim keyname As String = "Software\Microsoft\Windows\CurrentVersion\Run"
-        regkey2 = Registry.LocalMachine.OpenSubKey(keyname, True)
-        regkey = Registry.CurrentUser.OpenSubKey(keyname, True)
+        machineRunKey = Registry.LocalMachine.OpenSubKey(keyname, True)
+        userRunKey = Registry.CurrentUser.OpenSubKey(keyname, True)
 
         Try
             ' Both deletes share one Try, so an error on the machine key skips the current-user
             ' one.
-            If regkey2.GetValue("EIOBoardKiosk") IsNot Nothing Then        ''need to check both hklm and hkcu
-                regkey2.DeleteValue("EIOBoardKiosk")
+            If machineRunKey.GetValue("EIOBoardKiosk") IsNot Nothing Then        ''need to check both hklm and hkcu
+                machineRunKey.DeleteValue("EIOBoardKiosk")
             End If
 
-            If regkey.GetValue("EIOBoardKiosk") IsNot Nothing Then
-                regkey.DeleteValue("EIOBoardKiosk")
+            If userRunKey.GetValue("EIOBoardKiosk") IsNot Nothing Then
+                userRunKey.DeleteValue("EIOBoardKiosk")
             End If
 
         Catch ex As Exception
