@@ -12,7 +12,7 @@ Public Class BadgeTests
     Implements IDisposable
 
     Private Const Printer As String = "DYMO LabelWriter 450"
-    Private ReadOnly template As String = Path.Combine(Path.GetTempPath(), "htest2-badge-" & Guid.NewGuid().ToString("N") & ".label")
+    Private ReadOnly template As String = Path.Combine(Path.GetTempPath(), "elrevex-badge-" & Guid.NewGuid().ToString("N") & ".label")
 
     Public Sub New()
         ' A badge with one person field (a Visitor object) named VisitorName.
