@@ -18,7 +18,7 @@ Public Class StartupTests
 
                 Assert.Equal({"In", "Out"}, colAvailableStatuses.Cast(Of BDStatus).Select(Function(s) s.Status).ToArray())
                 Assert.Equal({"Main"}, colAvailableLocations.Cast(Of Location).Select(Function(l) l.LocationName).ToArray())
-                Assert.NotEqual(0, CInt(g_DeviceInfoSys))
+                Assert.NotEqual(0, g_DeviceInfoSys)
                 Assert.Empty(Anomalies()) ' the server ran every statement of the load
             End Sub)
     End Sub
