@@ -758,12 +758,12 @@ Partial Public Class frmAdmin
         ' Nothing is left out, so the array can hold fewer than three items and positions are then
         ' not fixed. With none set, the array is empty.
         Try
-            Dim airCraftList As New List(Of BDImage.IDImageExtendedProperty)(3)
-            If g_croppedIDSettings IsNot Nothing Then airCraftList.Add(g_croppedIDSettings)
-            If g_frontIDSettings IsNot Nothing Then airCraftList.Add(g_frontIDSettings)
-            If g_backIDSettings IsNot Nothing Then airCraftList.Add(g_backIDSettings)
+            Dim idImageSettings As New List(Of BDImage.IDImageExtendedProperty)(3)
+            If g_croppedIDSettings IsNot Nothing Then idImageSettings.Add(g_croppedIDSettings)
+            If g_frontIDSettings IsNot Nothing Then idImageSettings.Add(g_frontIDSettings)
+            If g_backIDSettings IsNot Nothing Then idImageSettings.Add(g_backIDSettings)
 
-            Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "DocScannerStoreImageSettings", JsonConvert.SerializeObject(airCraftList))
+            Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "DocScannerStoreImageSettings", JsonConvert.SerializeObject(idImageSettings))
         Catch ex As Exception
             Log.WriteLine(ex)
         End Try
