@@ -593,13 +593,13 @@ Public Class frmGuestBase
     ''' comes back untrimmed, and the ByRef argument is changed in place.
     ''' </summary>
     Protected Function InsertNewLine(ByRef inputString As String)
-        Dim arrIndexPriceReplace() As String = inputString.Split(New String() {"\r\n"}, StringSplitOptions.RemoveEmptyEntries)
-        If arrIndexPriceReplace.Length > 1 Then
-            For i As Integer = 0 To arrIndexPriceReplace.Length - 1
+        Dim lines() As String = inputString.Split(New String() {"\r\n"}, StringSplitOptions.RemoveEmptyEntries)
+        If lines.Length > 1 Then
+            For i As Integer = 0 To lines.Length - 1
                 If i = 0 Then
-                    inputString = arrIndexPriceReplace(i).Trim
+                    inputString = lines(i).Trim
                 Else
-                    inputString += Environment.NewLine & arrIndexPriceReplace(i).Trim
+                    inputString += Environment.NewLine & lines(i).Trim
                 End If
             Next
         End If
@@ -610,13 +610,13 @@ Public Class frmGuestBase
     ''' Same split as InsertNewLine but joins the parts with single spaces.
     ''' </summary>
     Protected Function CleanNewLines(ByRef input As String) As String
-        Dim arrIndexPriceReplace() As String = input.Split(New String() {"\r\n"}, StringSplitOptions.RemoveEmptyEntries)
-        If arrIndexPriceReplace.Length > 1 Then
-            For i As Integer = 0 To arrIndexPriceReplace.Length - 1
+        Dim lines() As String = input.Split(New String() {"\r\n"}, StringSplitOptions.RemoveEmptyEntries)
+        If lines.Length > 1 Then
+            For i As Integer = 0 To lines.Length - 1
                 If i = 0 Then
-                    input = arrIndexPriceReplace(i).Trim
+                    input = lines(i).Trim
                 Else
-                    input += " " & arrIndexPriceReplace(i).Trim
+                    input += " " & lines(i).Trim
                 End If
             Next
         End If
