@@ -109,7 +109,7 @@ Partial Module Main
                 Microsoft.Win32.Registry.SetValue(EBRegistryKey, "RemotingIPAddress", _remotingIPAddress, RegistryValueKind.String)
             End If
 
-            Return CStr(_remotingIPAddress)
+            Return _remotingIPAddress
         End Get
         Set(ByVal value As String)
             ' Reads through the getter, not the field, so the stored value is loaded (and the

@@ -62,7 +62,7 @@ Public Class User
             s = Trim(Me.FirstName.ToString & " " & Me.LastName.ToString)
             ' Only a guest with no name at all falls back to "Guest". Any other empty name stays
             ' "".
-            If Trim(s.ToString) = "" And Me.Guest = True Then
+            If Trim(s) = "" And Me.Guest = True Then
                 s = "Guest"
             End If
             Return s

@@ -95,14 +95,14 @@ Partial Public Class frmAdmin
             txtServer.Text = o.DataAccess.FormatServerAddress(txtServer.Text)
             g_strEIOBoardServer = txtServer.Text
             'Save the server address in the registry
-            Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Server", g_strEIOBoardServer.ToString())
+            Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Server", g_strEIOBoardServer)
             g_UserName = txtUserName.Text
             'Save the user name in the registry
-            Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "AdminUserName", g_UserName.ToString())
+            Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "AdminUserName", g_UserName)
             ' The global keeps the plain text, and only the registry copy is encrypted.
             g_Password = txtPassword.Text
             'Save the password in the registry
-            Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "AdminPassword", e.Encrypt(g_Password.ToString()))
+            Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "AdminPassword", e.Encrypt(g_Password))
             ' The master password comes from the global, not from a control. It is encrypted again
             ' on every save.
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "AdminMasterPassword", e.Encrypt(g_adminMasterPassword))

@@ -80,7 +80,7 @@ Public Class frmAssignID
         row("QuestionSys") = QuestionSys
         row("GuestLogSys") = 0      'Will be set when the data is actually saved.
         row("QuestionText") = QuestionText
-        row("Answer") = txtUserID.Text.ToString
+        row("Answer") = txtUserID.Text
         row("CustomColumnValueToDBType") = dbTypeAnswer
         row("IsSystem") = IsSystemQuestion
         row("CustomColumnSys") = CustomColumnSys

@@ -560,7 +560,7 @@ Public Class frmFingerPrintEnrollment
             Else
                 dispalyqlty = qlty
             End If
-            lblQualityMeter.Text = "(" + dispalyqlty.ToString + " out of 3" + ")"
+            lblQualityMeter.Text = "(" + dispalyqlty + " out of 3" + ")"
             lblQualityMeter.Visible = True
             lblQualityMeter.Refresh()
 

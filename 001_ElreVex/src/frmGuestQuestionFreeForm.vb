@@ -144,7 +144,7 @@ Public Class frmGuestQuestionFreeForm
         row("QuestionSys") = QuestionSys
         row("GuestLogSys") = 0      'Will be set when the data is actually saved.
         row("QuestionText") = QuestionText
-        row("Answer") = txtAnswer.Text.ToString
+        row("Answer") = txtAnswer.Text
         row("CustomColumnValueToDBType") = dbTypeAnswer
         row("IsSystem") = IsSystemQuestion
         row("CustomColumnSys") = CustomColumnSys

@@ -379,7 +379,7 @@ Public Class frmHTMLStatusBoard
                         objApp.LoadForm.EmployeeLogin()
                         objApp.LoadForm.GetActiveEmployeeLoginForm().blnEnterPINMode = False
                         objApp.LoadForm.GetActiveEmployeeLoginForm().blnRequestPINForExternalLogin = True
-                        objApp.LoadForm.GetActiveEmployeeLoginForm().txtUserID.Text = userId.ToString
+                        objApp.LoadForm.GetActiveEmployeeLoginForm().txtUserID.Text = userId
                         objApp.LoadForm.GetActiveEmployeeLoginForm().cmdLogin_Click(Me, EventArgs.Empty)
                     Else
                         If CheckLogin(Nothing, userSys, Nothing, False, False, False, False) Then
