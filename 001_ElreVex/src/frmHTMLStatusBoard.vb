@@ -106,7 +106,7 @@ Public Class frmHTMLStatusBoard
     Private Sub InitHTMLGrid()
         htmlGrid = Nothing
         If htmlStatusBoard IsNot Nothing Then
-            If htmlStatusBoard.HTMLStatusBoardTypeSys = 2 Then
+            If htmlStatusBoard.HTMLStatusBoardTypeSys = HTMLStatusBoardTypes.Resources Then
                 Dim resourceGrid = New ExtendableHTMLGrid
                 resourceGrid.GridAdapter = New CommonHTMLAdapter(htmlStatusBoard.AdapterLayout)
                 resourceGrid.GridAdapter.ClientSideFields.Add("ResourceSys")
@@ -141,13 +141,13 @@ Public Class frmHTMLStatusBoard
 
             If view.DisplayUsers AndAlso view.DisplayGuests Then
 
-                Dim boardDS() As DataSet = daBoard.GetAllAtOnceUserStatusesForGrouping_FlattenContactColumnValues_Async(g_OrganizationSys, view.FilterLocationSys, view.FilterStatusSys, view.FilterGroupSys, view.FilterStatusLocationSys, Nothing, 2, g_DefaultView, columnSearch, True, g_LoadAsyncTimeout)
+                Dim boardDS() As DataSet = daBoard.GetAllAtOnceUserStatusesForGrouping_FlattenContactColumnValues_Async(g_OrganizationSys, view.FilterLocationSys, view.FilterStatusSys, view.FilterGroupSys, view.FilterStatusLocationSys, Nothing, UserTypes.Guest, g_DefaultView, columnSearch, True, g_LoadAsyncTimeout)
                 If boardDS IsNot Nothing AndAlso boardDS.Count > 0 Then
                     Me.dsUserStatuses = boardDS(0)
                     Me.dsContactColumnValues = boardDS(1)
                 End If
             ElseIf view.DisplayGuests Then
-                Dim boardDS() As DataSet = daBoard.GetAllAtOnceUserStatuses_FlattenContactColumnValues_Async(g_OrganizationSys, Nothing, Nothing, Nothing, Nothing, Nothing, 2, 2, True, 15000)
+                Dim boardDS() As DataSet = daBoard.GetAllAtOnceUserStatuses_FlattenContactColumnValues_Async(g_OrganizationSys, Nothing, Nothing, Nothing, Nothing, Nothing, UserTypes.Guest, 2, True, 15000)
                 If boardDS IsNot Nothing AndAlso boardDS.Count > 0 Then
                     Me.dsUserStatuses = boardDS(0)
                     Me.dsContactColumnValues = boardDS(1)
@@ -195,7 +195,7 @@ Public Class frmHTMLStatusBoard
                 End If
             Else
                 If (g_DefaultView = -1) Then
-                    AdvMessageBox.Show("You need to have an active HTML Board set in the settings.", "Need Active Board", 1)
+                    AdvMessageBox.Show("You need to have an active HTML Board set in the settings.", "Need Active Board", AdvMessageBoxIcon.Error)
                     Me.CloseStatusBoard()
                 Else
                     If Me.dsUserStatuses IsNot Nothing Then
@@ -209,7 +209,7 @@ Public Class frmHTMLStatusBoard
     End Sub
 
     Private Function ParseGridData() As List(Of IExtendableHTMLContent)
-        If htmlStatusBoard.HTMLStatusBoardTypeSys = 2 Then
+        If htmlStatusBoard.HTMLStatusBoardTypeSys = HTMLStatusBoardTypes.Resources Then
             Return ParseGridData(dsResources, Nothing, "ResourceSys")
         Else
             Return ParseGridData(Me.dsUserStatuses, Me.dsContactColumnValues, "ContactSys")
@@ -269,7 +269,7 @@ Public Class frmHTMLStatusBoard
     End Function
 
     Private Function CreateHTMLContent(standardRow As DataRow) As IExtendableHTMLContent
-        If htmlStatusBoard.HTMLStatusBoardTypeSys = 2 Then
+        If htmlStatusBoard.HTMLStatusBoardTypeSys = HTMLStatusBoardTypes.Resources Then
             Return New CommonHTMLContent With {
                 .Id = Convert.ToInt32(standardRow("ResourceSys"))
             }
@@ -375,7 +375,7 @@ Public Class frmHTMLStatusBoard
             End If
             If connectionAlive Then
                 If userSys > 0 AndAlso Not String.IsNullOrWhiteSpace(userId) Then
-                    If g_blnPINRequiredWithStatusViewUpdate AndAlso userTypeSys <> 2 Then
+                    If g_blnPINRequiredWithStatusViewUpdate AndAlso userTypeSys <> UserTypes.Guest Then
                         objApp.LoadForm.EmployeeLogin()
                         objApp.LoadForm.GetActiveEmployeeLoginForm().blnEnterPINMode = False
                         objApp.LoadForm.GetActiveEmployeeLoginForm().blnRequestPINForExternalLogin = True

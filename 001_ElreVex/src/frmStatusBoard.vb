@@ -59,9 +59,9 @@ Public Class frmStatusBoard
         If view Is Nothing Then Return
         Dim boardDS() As DataSet
         If view.DisplayGuests AndAlso Not view.DisplayUsers Then
-            boardDS = daBoard.GetAllAtOnceUserStatuses_FlattenContactColumnValues_Async(g_OrganizationSys, Nothing, Nothing, Nothing, Nothing, Nothing, 2, 2, True, g_LoadAsyncTimeout)
+            boardDS = daBoard.GetAllAtOnceUserStatuses_FlattenContactColumnValues_Async(g_OrganizationSys, Nothing, Nothing, Nothing, Nothing, Nothing, UserTypes.Guest, 2, True, g_LoadAsyncTimeout)
         Else
-            boardDS = daBoard.GetAllAtOnceUserStatusesForGrouping_FlattenContactColumnValues_Async(g_OrganizationSys, view.FilterLocationSys, view.FilterStatusSys, view.FilterGroupSys, view.FilterStatusLocationSys, Nothing, If(view.DisplayGuests, 2, CType(Nothing, Integer?)), g_DefaultView, Nothing, True, g_LoadAsyncTimeout)
+            boardDS = daBoard.GetAllAtOnceUserStatusesForGrouping_FlattenContactColumnValues_Async(g_OrganizationSys, view.FilterLocationSys, view.FilterStatusSys, view.FilterGroupSys, view.FilterStatusLocationSys, Nothing, If(view.DisplayGuests, UserTypes.Guest, CType(Nothing, Integer?)), g_DefaultView, Nothing, True, g_LoadAsyncTimeout)
         End If
         If boardDS IsNot Nothing AndAlso boardDS.Count > 0 Then dsUserStatuses = boardDS(0)
     End Sub
@@ -76,7 +76,7 @@ Public Class frmStatusBoard
                     MainScreenForm.SetErrorMessage("This function is unavailable while offline.")
                 End If
             ElseIf g_DefaultView = -1 OrElse view Is Nothing Then
-                AdvMessageBox.Show("You need to have an active view set in the settings.", "Need Active View", 1)
+                AdvMessageBox.Show("You need to have an active view set in the settings.", "Need Active View", AdvMessageBoxIcon.Error)
                 Me.CloseStatusBoard()
                 Return
             ElseIf dsUserStatuses IsNot Nothing AndAlso dsUserStatuses.Tables.Count > 0 Then
@@ -176,7 +176,7 @@ Public Class frmStatusBoard
         Dim userId As String = ucStatusBoard.GetUserID(grid.CurrentCell)
         Dim userTypeSys As Integer? = ucStatusBoard.GetUserTypeSys(grid.CurrentCell)
         If userSys.GetValueOrDefault > 0 AndAlso Not String.IsNullOrWhiteSpace(userId) Then
-            If g_blnPINRequiredWithStatusViewUpdate AndAlso userTypeSys.GetValueOrDefault <> 2 Then
+            If g_blnPINRequiredWithStatusViewUpdate AndAlso userTypeSys.GetValueOrDefault <> UserTypes.Guest Then
                 objApp.LoadForm.EmployeeLogin()
                 objApp.LoadForm.GetActiveEmployeeLoginForm().blnEnterPINMode = False
                 objApp.LoadForm.GetActiveEmployeeLoginForm().blnRequestPINForExternalLogin = True
