@@ -108,8 +108,8 @@ Partial Public Class frmAddEditView
         txtGroupScrollInterval.Text = Convert.ToString(ViewValue("GroupScrollInterval"))
         chkHideEmptyGroups.Checked = Not Convert.ToBoolean(If(ViewValue("ShowEmptyGroups"), True))
         Select Case Convert.ToInt32(If(ViewValue("SubGroupByType"), 1))
-            Case 2 : rbtnPerPage.Checked = True
-            Case 3 : rbtnSideBySide.Checked = True
+            Case ViewGroupingTypes.PerPage : rbtnPerPage.Checked = True
+            Case ViewGroupingTypes.SideBySide : rbtnSideBySide.Checked = True
             Case Else : rbtnHeader.Checked = True
         End Select
         Dim displayGuests As Boolean = Convert.ToBoolean(If(ViewValue("DisplayGuests"), False))
@@ -124,7 +124,7 @@ Partial Public Class frmAddEditView
             rbDisplayUsers.Checked = True
         End If
         currentDisplayType = If(rbDisplayGuests.Checked, "rbDisplayGuests", "rbDisplayUsers")
-        If Convert.ToInt32(If(ViewValue("BoardType"), 0)) = 1 Then rdoHTMLBoard.Checked = True Else rdoStandardBoard.Checked = True
+        If Convert.ToInt32(If(ViewValue("BoardType"), 0)) = DAEIOBoard.BoardType.HTML Then rdoHTMLBoard.Checked = True Else rdoStandardBoard.Checked = True
         activeBoard = Convert.ToInt32(If(ViewValue("HTMLStatusBoardSys"), -1))
         LoadColumnsGridForNewView()
         LoadColumnsGridForEditView()
