@@ -1,5 +1,5 @@
 /* Stands in for the Windows DLLs user32.dll and kernel32.dll, with the entry points that the kiosk's
-   Win32 class (001_ElreVex/src/Win32.vb) declares; Mono loads it in their place through the dllmap in
+   Win32 class (ElreVex/src/Win32.vb) declares; Mono loads it in their place through the dllmap in
    ElreVex.exe.config. The key and window calls do nothing; the times are real: milliseconds since the
    machine started, and the last input of the X display (its MIT-SCREEN-SAVER extension) on that clock. */
 #include <stdint.h>

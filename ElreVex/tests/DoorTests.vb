@@ -5,7 +5,7 @@ Imports ElreVex
 Public Class DoorTests
 
     ' Door control: the main screen opens a door by switching that door's relay on a network relay board
-    ' (007 NetworkComm), found among the devices the kiosk fetches from the server by the door's settings, and
+    ' (RelayFormApp's NetworkComm), found among the devices the kiosk fetches from the server by the door's settings, and
     ' switches it off again when the door's open time is up. Two doors on one board: rule B opens door B's relay only.
     <Fact>
     Public Sub OpenDoorSwitchesItsOwnRelayOnAndOffAfterItsOpenTime()

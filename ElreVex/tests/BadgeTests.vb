@@ -5,8 +5,8 @@ Imports DYMO.Label.Framework
 
 ''' <summary>
 ''' Badge printing as a visitor's sign-in leads to it: the label template set in the kiosk's settings, its
-''' field mapped to the visitor's name column, printed by the main screen's label worker through 003's
-''' PrintingLabel on the DYMO printer the stand-in offers (appSettings DYMO.Printers / DYMO.PrintFolder).
+''' field mapped to the visitor's name column, printed by the main screen's label worker through
+''' PrintingLabels' PrintingLabel on the DYMO printer the stand-in offers (appSettings DYMO.Printers / DYMO.PrintFolder).
 ''' </summary>
 Public Class BadgeTests
     Implements IDisposable
