@@ -92,13 +92,13 @@ namespace SerialPortLibrary
         }
 
         /// <summary>
-        /// Shifts are by bit counts 3, 2 and 1, not by whole bytes, so the four inputs overlap.
-        /// Example: bytes 1,1,1,1 give 8|4|2|1 = 15.
+        /// Joins four bytes little-endian, first byte lowest, each in a whole byte of its own.
+        /// Example: bytes 39 30 00 00 (hex) give 0x3039 = 12345.
         /// </summary>
         public long CombineBytes(byte bytFirstByte, byte bytSecondByte, byte bytThirdByte,
                                byte bytForthByte)
         {
-            return bytForthByte << 3 | bytThirdByte << 2 | bytSecondByte << 1 | bytFirstByte;
+            return (uint)(bytForthByte << 24 | bytThirdByte << 16 | bytSecondByte << 8 | bytFirstByte);
         }
 
         /// <summary>

@@ -23,12 +23,12 @@ namespace SerialPortLibrary.Tests
         }
 
         [Fact]
-        public void CombineBytes_ShiftsByBitsSoTheBytesOverlap()
+        public void CombineBytes_JoinsWholeBytesFirstLowest()
         {
             var com = new DACom();
 
-            // 0x01 | 0x02<<1 | 0x03<<2 | 0x04<<3 = 1 | 4 | 12 | 32 = 45
-            Assert.Equal(45L, com.CombineBytes(0x01, 0x02, 0x03, 0x04));
+            Assert.Equal(12345L, com.CombineBytes(0x39, 0x30, 0x00, 0x00));
+            Assert.Equal(0xFF030201L, com.CombineBytes(0x01, 0x02, 0x03, 0xFF));
         }
     }
 }
