@@ -551,9 +551,10 @@ namespace Sytaria.IDCheck
 					if (track2.Length > 1)
 					{
 						DateTime? tmpDate;
-						// Substring(0, 4) throws when the field is shorter than 4 characters,
-						// which makes the whole bank parse fail.
-						if (!DateOfBirth.HasValue && this.TryParseDate(track2[1].Substring(0, 4), out tmpDate))
+						// Track 2's expiry is used only when track 1 gave none. Substring(0, 4) then
+						// throws when the field is shorter than 4 characters, which makes the whole
+						// bank parse fail.
+						if (!ExpirationDate.HasValue && this.TryParseDate(track2[1].Substring(0, 4), out tmpDate))
 							ExpirationDate = tmpDate;
 					}
 					#endregion

@@ -1,4 +1,6 @@
 using System;
+using System.Collections.Generic;
+using System.Reflection;
 using Sytaria.IDCheck;
 using Xunit;
 
@@ -7,7 +9,7 @@ namespace SytariaIDCheck.Tests
     public class SytariaIDParserTests
     {
         [Fact]
-        public void MagStripe_Tracks1And2_GiveNameBirthDateAndAddress()
+        public void MagStripe_Tracks1And2_GiveNameDatesAndAddress()
         {
             var parser = new SytariaIDParser();
 
@@ -17,6 +19,12 @@ namespace SytariaIDCheck.Tests
             Assert.Equal("123 MAIN ST", parser.Address1);
             Assert.Equal("ANYTOWN", parser.City);
             Assert.Equal("CA", parser.State);
+
+            // A bank card: track 1's expiry, with its day, stands; track 2's short one is not read.
+            Assert.True(parser.ParseData("%B4111111111111111^DOE/JOHN^251215?\r;4111111111111111=25?", "", ""));
+            var bankCard = ((List<ISytariaIDParser>)typeof(SytariaIDParser).GetField("parsed", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(parser))[0];
+            Assert.Equal(new DateTime(2025, 12, 15), bankCard.ExpirationDate);
+            Assert.Null(parser.State);
         }
 
         [Fact]
