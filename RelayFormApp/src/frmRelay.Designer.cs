@@ -393,6 +393,9 @@ namespace RelayFormApp
             resources.ApplyResources(this.txtCredentials, "txtCredentials");
             this.txtCredentials.Name = "txtCredentials";
             this.txtCredentials.Tag = "Credentials";
+            this.txtCredentials.Enter += new System.EventHandler(this.ControlEnterFocus);
+            this.txtCredentials.Enter += new System.EventHandler(this.txtCredentials_Enter);
+            this.txtCredentials.Leave += new System.EventHandler(this.txtCredentials_Leave);
             // 
             // frmRelay
             // 
