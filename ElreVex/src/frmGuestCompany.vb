@@ -160,10 +160,11 @@ Public Class frmGuestCompany
         row("GuestLogSys") = 0
         row("QuestionText") = QuestionText
 
-        ' CustomColumnOptionSys is written only for a known account. A new company leaves the
-        ' row's existing value in place.
+        ' CustomColumnOptionSys holds the known account; a new company has none.
         If Main.o.CurrentUser.GuestCompanySys > 0 Then
             row("CustomColumnOptionSys") = Main.o.CurrentUser.GuestCompanySys
+        Else
+            row("CustomColumnOptionSys") = DBNull.Value
         End If
 
         row("Answer") = Main.o.CurrentUser.GuestCompany

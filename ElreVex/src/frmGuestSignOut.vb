@@ -197,7 +197,7 @@ Public Class frmGuestSignOut
                 Dim dr As DataRow, VisitorSys As Long, lvi As ListViewItem, ii As Long = 0
                 For Each dr In ds.Tables(0).Rows
                     VisitorSys = o.DataAccess.DBOLong(dr("ContactSys"))
-                    If lsvGuests.Items.ContainsKey(CStr(VisitorSys)) Then
+                    If ItemsBackup.ContainsKey(CInt(VisitorSys)) Then
                         Continue For
                     End If
                     lvi = New ListViewItem

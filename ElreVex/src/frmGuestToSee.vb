@@ -360,7 +360,7 @@ Public Class frmGuestToSee
                     If Main.o.CurrentUser.GuestToSeeContactSys > 0 Then
                         If Me.lsvContacts.Items.Count > 1 Then
                             For i = 0 To Me.lsvContacts.Items.Count - 1
-                                If CLng(Me.lsvContacts.Items.Item(i).SubItems.Item(3).Text) = Main.o.CurrentUser.GuestToSeeContactSys Then
+                                If CLng(Me.lsvContacts.Items.Item(i).Tag) = Main.o.CurrentUser.GuestToSeeContactSys Then
                                     Me.lsvContacts.Items.Item(i).Selected = True
                                     Me.lsvContacts.EnsureVisible(i)
                                     Exit For

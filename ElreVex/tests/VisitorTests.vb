@@ -317,12 +317,12 @@ Public Class VisitorTests
                    End Sub)
     End Sub
 
-    ''' <summary>The sign-out screen with two visitors in: it must list both and stay responsive (its rows' colours are set while painting).</summary>
+    ''' <summary>The sign-out screen with two visitors in, one of them signed in twice: it must list both once, offer Next and stay responsive (its rows' colours are set while painting).</summary>
     <Fact>
     Public Sub SignOutScreenListsSeveralVisitors()
         OnUIThread(Sub()
                        Seed("INSERT INTO Users (UserSys, ContactSys, OrganizationSys, FirstName, LastName, UserTypeSys, Guest) VALUES (50, 50, 1, 'John', 'Caller', 2, 1);" &
-                            "INSERT INTO GuestLogs (OrganizationSys, ContactSys, UserSys, UserTypeSys, SignInTime) VALUES (1, 50, 50, 2, @t)", "@t", Date.Now.AddHours(-1))
+                            "INSERT INTO GuestLogs (OrganizationSys, ContactSys, UserSys, UserTypeSys, SignInTime) VALUES (1, 50, 50, 2, @t), (1, 50, 50, 2, @t)", "@t", Date.Now.AddHours(-1))
                        SignIn("Jane Visitor", "Delivery")
                        ' A frozen screen would stay so until its own timeout: 5 s here.
                        Setting("GuestQuestionTimeout", 5)
@@ -331,19 +331,22 @@ Public Class VisitorTests
                        Dim signOut = SignOutScreen()
                        Assert.True(started.ElapsedMilliseconds < 4000, "the sign-out screen froze")
                        Assert.Equal({"John Caller", "Jane Visitor"}, Listed(signOut))
+                       Assert.True(Member(Of Button)(signOut, "cmdNext").Visible)
                        NoDialogs()
                    End Sub)
     End Sub
 
     ''' <summary>
     ''' A full question profile (name, here-to-see, company, badge number, location, an option list shown as buttons, a webcam
-    ''' photo): a visitor who presses Sign In and types her name is asked each question, and the visit keeps the answers; a
+    ''' photo): a visitor who presses Sign In and types her name is asked each question (going Back once from the company), and the visit keeps the answers; a
     ''' second visitor's licence barcode puts his name in the name boxes.
     ''' </summary>
     <Fact>
     Public Sub VisitorsAreAskedTheWholeProfile()
         OnUIThread(Sub()
                        SeedFullProfile()
+                       Store("INSERT INTO Accounts (AccountSys, OrganizationSys, AccountName) VALUES (1, 1, 'Acme');" &
+                             "INSERT INTO ExtendedPropertyValues (QuestionSys, ExtendedPropertySys, Value) VALUES (3, 41, '1')") ' the here-to-see question's profile, set
                        VisitorScreen().cmdGuestSignIn.PerformClick()
 
                        Answer(Of frmGuestSignIn)(Sub(f)
@@ -356,7 +359,20 @@ Public Class VisitorTests
                                                     Assert.Superset(New HashSet(Of String)({"Host", "Other"}), New HashSet(Of String)(people.Select(Function(i) i.Text)))
                                                     Pick(people.First(Function(i) i.Text = "Host"))
                                                 End Sub)
-                       Answer(Of frmGuestCompany)(Sub(f) Member(Of TextBox)(f, "txtCompanyName").Text = "Acme")
+                       ' She finds her company in the list, goes Back (her host is still picked), then enters a new company instead.
+                       Assert.True(PumpUntil(Function() Showing(Of frmGuestCompany)() IsNot Nothing))
+                       Dim company = Showing(Of frmGuestCompany)()
+                       Member(Of TextBox)(company, "txtCompanyName").Text = "Acme"
+                       CallPrivate(company, "cmdSearch_Click", company, EventArgs.Empty)
+                       Assert.Equal("Acme", Member(Of ListView)(company, "lsvCompany").SelectedItems(0).Text)
+                       CallPrivate(company, "cmdBack_Click", company, EventArgs.Empty)
+                       Idle()
+                       Answer(Of frmGuestToSee)(Sub(f) Assert.Equal("Host", Member(Of ListView)(f, "lsvContacts").SelectedItems(0).Text))
+                       Idle()
+                       Answer(Of frmGuestCompany)(Sub(f)
+                                                      Member(Of TextBox)(f, "txtCompanyName").Text = "Newco"
+                                                      Pick(Member(Of ListView)(f, "lsvCompany").Items(0))
+                                                  End Sub)
                        Answer(Of frmAssignID)(Sub(f) Member(Of TextBox)(f, "txtUserID").Text = "B42")
                        Answer(Of frmGuestQuestionLocationList)(Sub(f)
                                                                    Dim locations = Member(Of ListView)(f, "lstOptions")
@@ -370,8 +386,8 @@ Public Class VisitorTests
                                                         End Sub)
                        Confirm()
 
-                       Dim visit = Store("SELECT g.ToSeeContactSys, g.LocationSys, u.CompanyName, u.UserID FROM GuestLogs g JOIN Users u ON u.ContactSys = g.ContactSys").Rows.Cast(Of DataRow)().Single()
-                       Assert.Equal({"10", "1", "Acme", "B42"}, visit.ItemArray.Select(Function(v) v.ToString()))
+                       Dim visit = Store("SELECT g.ToSeeContactSys, g.LocationSys, u.CompanyName, u.UserID, (SELECT CustomColumnOptionSys FROM QuestionAnswers WHERE QuestionSys = 4) FROM GuestLogs g JOIN Users u ON u.ContactSys = g.ContactSys").Rows.Cast(Of DataRow)().Single()
+                       Assert.Equal({"10", "1", "Newco", "B42", ""}, visit.ItemArray.Select(Function(v) v.ToString()))
                        Dim answers = Store("SELECT QuestionSys, Answer FROM QuestionAnswers WHERE Answer <> '' ORDER BY QuestionSys").Rows.Cast(Of DataRow)()
                        Assert.Equal({"1=Meeting", "3=Ann Host", "5=B42", "6=Main", "7=Lot A", "8=1"}, answers.Select(Function(r) r(0) & "=" & r(1)))
 

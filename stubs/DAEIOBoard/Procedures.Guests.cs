@@ -93,7 +93,7 @@ namespace DAEIOBoard
                 return null;
             });
             Register("eb_SearchMyCustomers", "@OrganizationSys @strAccountName @CompanyOnly", c => One(c.Query(
-                "SELECT AccountSys, AccountName FROM Accounts WHERE OrganizationSys = @O AND CurrentValue = 1 AND (@N IS NULL OR AccountName LIKE @N) ORDER BY AccountName",
+                "SELECT AccountSys AS CustomerAccountSys, AccountName AS CustomerAccountName FROM Accounts WHERE OrganizationSys = @O AND CurrentValue = 1 AND (@N IS NULL OR AccountName LIKE @N) ORDER BY AccountName",
                 "@O", c.Int("@OrganizationSys"), "@N", c.Str("@strAccountName"))));
         }
 
