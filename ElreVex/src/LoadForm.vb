@@ -807,10 +807,7 @@ Public Class LoadForm
                     answerRow("Answer") = DBNull.Value
                     answerRow("CustomColumnOptionSys") = DBNull.Value
                     answerRow("CustomColumnValueToDBType") = DBNull.Value
-                    ' Cleared rows get the current time as their confirmation time. skipBack in
-                    ' GuestNextButton is therefore True for them inside a skip window, and only
-                    ' the branches that also need a stored answer will ask.
-                    answerRow("DateTimeVisitorConfirmed") = DateTime.Now
+                    answerRow("DateTimeVisitorConfirmed") = DBNull.Value
                 End If
 
                 ' Only new rows are added. Rows found by the lookup above are already in the

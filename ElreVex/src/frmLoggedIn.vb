@@ -161,7 +161,7 @@ Public Class frmLoggedIn
                     tmrQuickSignInOut.Start()
                 Else
                     Dim statusText As String = ""
-                    If o.CurrentUser.PreviousStatusSys = g_lngInStatusSys Then
+                    If o.CurrentUser.PreviousStatusSys = If(o.CurrentUser.Guest, g_GuestStatusIn, g_lngInStatusSys) Then
                         'Previous status was 'In' so change this to 'Out'
                         statusText = outName
                         Me.BackColor = outColor

@@ -125,24 +125,33 @@ Public Class EmployeeStatusTests
                    End Sub)
     End Sub
 
-    ' Screening questions (StaffAskQuestions with a staff profile): In asks the staff free-text question; once answered
-    ' and confirmed, the status is stored with the kiosk's comment, without the SQL quotes.
+    ' Screening questions (StaffAskQuestions with a staff profile): In asks the staff free-text question, then the safety video
+    ' (asked again once a day: skipped while answered within 24 hours); once answered and confirmed, the status is stored
+    ' with the kiosk's comment, without the SQL quotes.
     <Fact>
     Public Sub StaffScreeningQuestionsStoreTheStatusComment()
         OnUIThread(Sub()
+                       Dim video = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "safety.mp4")
+                       IO.File.WriteAllBytes(video, {})
                        Seed("INSERT INTO QuestionProfiles (QuestionProfileSys, OrganizationSys, ProfileName) VALUES (2, 1, 'Staff');" &
-                            "INSERT INTO CustomColumns (CustomColumnSys, OrganizationSys, ColumnName, SettingValueTypeSys) VALUES (2, 1, 'Report', 1);" &
-                            "INSERT INTO Questions (QuestionSys, CustomColumnSys, QuestionProfileSys, QuestionText, DisplayOrder) VALUES (2, 2, 2, 'Anything to report?', 1)")
+                            "INSERT INTO CustomColumns (CustomColumnSys, OrganizationSys, ColumnName, SettingValueTypeSys) VALUES (2, 1, 'Report', 1), (3, 1, 'Safety video', 36);" &
+                            "INSERT INTO Questions (QuestionSys, CustomColumnSys, QuestionProfileSys, QuestionText, DefaultValue, DisplayOrder) VALUES (2, 2, 2, 'Anything to report?', NULL, 1), (3, 3, 2, 'Safety video', @v, 2)", "@v", video)
                        Setting("StaffAskQuestions", True)
                        Setting("StaffQuestionProfile", 2)
                        LoadEIOBoardSettings()
-                       g_BDStaffLoginQuestionsCache = Nothing
+                       ' The server's questions as the kiosk loads them, the video's skip window set (the stand-in's store keeps none).
+                       g_BDStaffLoginQuestionsCache = daBoard.GetQuestionsEx(1, Nothing, True, True, Nothing, Nothing, 2, Nothing, True, True)
+                       g_BDStaffLoginQuestionsCache.Last().SkipAnswered = True
+                       g_BDStaffLoginQuestionsCache.Last().HoursToSkip = 24
                        Press("E100", "In")
                        Assert.True(PumpUntil(Function() Showing(Of frmGuestQuestionFreeForm)() IsNot Nothing))
                        Dim question = Showing(Of frmGuestQuestionFreeForm)()
                        Assert.Contains("Anything to report?", Member(Of Label)(question, "lblQuestionText").Text)
                        Member(Of TextBox)(question, "txtAnswer").Text = "All fine"
                        CallPrivate(question, "cmdNext_Click", question, EventArgs.Empty)
+                       Dim videoScreen = Showing(Of frmGuestQuestionVideo)()
+                       Assert.NotNull(videoScreen)
+                       CallPrivate(videoScreen, "cmdNext_Click", videoScreen, EventArgs.Empty)
                        Confirm()
                        Assert.Equal({"1 (Kiosk Punch)"}, History(10))
                        NoDialogs()
@@ -150,15 +159,30 @@ Public Class EmployeeStatusTests
     End Sub
 
     ' Quick sign in/out: a badge login (the main screen's DoLoginSuccess) of an employee who has no status yet signs him In.
+    ' A visitor with a badge (GuestUseUserLogin, visitors' statuses of their own) swipes twice: In, then Out, and is told so.
     <Fact>
     Public Sub QuickSignInOfANewEmployeeWritesIn()
         OnUIThread(Sub()
                        SeedEmployee(12, "E300", "Alan", "Turing")
+                       Seed("INSERT INTO Statuses (StatusSys, OrganizationSys, Status, StatusTypeName, DisplayOrder) VALUES (4, 1, 'Visiting', 'In', 4), (5, 1, 'Left', 'Out', 5)")
+                       SeedEmployee(13, "V400", "Jane", "Doe")
+                       Setting("GuestUseUserLogin", True)
+                       Setting("GuestStatusIn", 4)
+                       Setting("GuestStatusOut", 5)
+                       LoadEIOBoardSettings()
                        g_QuickSignInOut = True
                        g_CardSwiped = True
                        FillCurrentUser("E300")
                        CallPrivate(MainScreenForm, "DoLoginSuccess")
                        Assert.Equal({"1 (Kiosk Punch)"}, History(12))
+                       For Each said In {"In", "Out"}
+                           g_CardSwiped = True
+                           FillCurrentUser("V400")
+                           o.CurrentUser.Guest = True
+                           CallPrivate(MainScreenForm, "DoLoginSuccess")
+                           Assert.StartsWith("Signing you " & said & ".", Member(Of Label)(LoggedInForm, "lblQuickSignInOut").Text)
+                       Next
+                       Assert.Equal({"4 (Kiosk Punch)", "5 (Kiosk Punch)"}, History(13))
                        NoDialogs()
                    End Sub)
     End Sub
