@@ -280,14 +280,14 @@ Public Class frmGuestBase
                     End If
                 End If
             End If
-            ' Order matters: an enabled auto-confirm of sign-in or sign-out, or an open cancel
-            ' form, hands the timeout to the TimeOut handler; only otherwise does this screen
+            ' Order matters: an enabled auto-confirm of sign-in or sign-out, or the cancel form
+            ' itself, hands the timeout to the TimeOut handler; only otherwise does this screen
             ' end the session itself.
             If IsSignInConfirmationForm AndAlso ((g_GuestSignInAutoConfirmEnabled AndAlso o.CurrentUser.Guest) OrElse (g_StaffSignInAutoConfirmEnabled AndAlso Not o.CurrentUser.Guest)) Then
                 RaiseEvent TimeOut()
             ElseIf IsSignOutConfirmationForm AndAlso g_GuestSignOutAutoConfirmEnabled Then
                 RaiseEvent TimeOut()
-            ElseIf Not GuestCancelSignInForm Is Nothing Then
+            ElseIf Me Is GuestCancelSignInForm Then
                 RaiseEvent TimeOut()
             Else
                 ResetLocalization()

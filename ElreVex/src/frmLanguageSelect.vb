@@ -99,8 +99,8 @@ Public Class frmLanguageSelect
         flowLanguageList.Width = requiredWidth
         flowLanguageList.Left = (Me.Width - flowLanguageList.Width) / 2
         flowLanguageList.Top = (Me.Height - flowLanguageList.Height) / 2
-        'three language case
-        If availableCount > 2 Then
+        'three language case, or no secondary language: every locale
+        If availableCount > 2 OrElse g_SecondaryLanguage <= 0 Then
             For Each localeInfo As DAEIOBoard.BasicData.BDLocale In colAvailableLocales
                 AddButton(localeInfo, btnHeight, btnWidth)
             Next
