@@ -651,7 +651,7 @@ Partial Module Main
         g_EthernetRelayDeviceSys3 = GetRegistrySettingValue("EthernetRelayDeviceSys3", 0, EBRegistryKey)
         g_DoorControlAfterStaffLogin3 = GetRegistrySettingValue("DoorControlAfterStaffLogin3", False, EBRegistryKey)
         g_DoorControlAfterStaffFail3 = GetRegistrySettingValue("DoorControlAfterStaffFail3", False, EBRegistryKey)
-        g_DoorControlAfterVisitorFail4 = GetRegistrySettingValue("DoorControlAfterVisitorFail4", False, EBRegistryKey)
+        g_DoorControlAfterVisitorFail3 = GetRegistrySettingValue("DoorControlAfterVisitorFail3", False, EBRegistryKey)
         'To trigger the Door without scanning a credential
         g_UserIntegrationID3 = GetRegistrySettingValue("UserIntegrationID3", "", EBRegistryKey)
         g_UserIntegrationDoor3 = GetRegistrySettingValue("UserIntegrationDoor3", "", EBRegistryKey)
