@@ -85,6 +85,8 @@ Partial Public Class frmMainScreen
 		Me.cmdEmployeeLogin = New System.Windows.Forms.Button()
 		Me.tmrDoorTimerCom1 = New System.Windows.Forms.Timer(Me.components)
 		Me.tmrDoorTimerCom2 = New System.Windows.Forms.Timer(Me.components)
+		Me.tmrDoorTimerCom3 = New System.Windows.Forms.Timer(Me.components)
+		Me.tmrDoorTimerCom4 = New System.Windows.Forms.Timer(Me.components)
 		Me.cmdResources = New System.Windows.Forms.Button()
 		Me.tmrShowStartupForm = New System.Windows.Forms.Timer(Me.components)
 		Me.picSytaria = New System.Windows.Forms.PictureBox()
@@ -324,10 +326,6 @@ Partial Public Class frmMainScreen
     Friend WithEvents cmdEmployeeLogin As System.Windows.Forms.Button
     Friend WithEvents tmrDoorTimerCom1 As System.Windows.Forms.Timer
     Friend WithEvents tmrDoorTimerCom2 As System.Windows.Forms.Timer
-    ''' <summary>
-    ''' InitializeComponent creates neither this timer nor the next, so both stay Nothing until
-    ''' assigned and their Tick handlers cannot fire before then.
-    ''' </summary>
     Friend WithEvents tmrDoorTimerCom3 As System.Windows.Forms.Timer
     Friend WithEvents tmrDoorTimerCom4 As System.Windows.Forms.Timer
     Friend WithEvents cmdResources As System.Windows.Forms.Button
