@@ -107,7 +107,7 @@ namespace RelayFormApp
             catch (Exception ex)
             {
                 result.Error = true;
-                result.Resp = string.Format("Relay board {0}:{1} failed: {2}", device?.IpAddress, device?.Port, ex.Message);
+                result.Resp = string.Format("Relay board {0}:{1} error: {2}", device?.IpAddress, device?.Port, ex.Message);
             }
             WriteLogFile.WriteLog(result.Resp);
             return result;
@@ -149,7 +149,7 @@ namespace RelayFormApp
             catch (Exception ex)
             {
                 result.Error = true;
-                result.Resp = string.Format("Relay board {0} failed: {1} {2}", device?.IpAddress, ex.Message, result.Resp);
+                result.Resp = string.Format("Relay board {0} error: {1} {2}", device?.IpAddress, ex.Message, result.Resp);
             }
             WriteLogFile.WriteLog(result.Resp);
             return result;
