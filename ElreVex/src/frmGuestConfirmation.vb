@@ -121,7 +121,6 @@ Public Class frmGuestConfirmation
                         End Try
                     End Using
                 End If
-                MainScreenForm.CheckDoorAccess(False)
             Else
                 ' Staff fall back to their own full name, so the required-name check below
                 ' normally stops only guests.
