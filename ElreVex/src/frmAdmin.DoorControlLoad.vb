@@ -81,10 +81,12 @@ Partial Public Class frmAdmin
             ' The devices are fetched only when the list is missing or empty. A list that is
             ' already filled is reused as it is.
             If Globals.RelayDevices Is Nothing OrElse Globals.RelayDevices.Count < 1 Then Globals.RelayDevices = daBoard.GetIOTDevices(g_OrganizationSys)
+            ' The clones of earlier calls follow their devices in the list and are dropped.
+            Globals.RelayDevices = Globals.RelayDevices.GroupBy(Function(d) d.IOTDeviceSys).Select(Function(g) g.First).ToList
 
             For Each d In Globals.RelayDevices
-                ' Every device already in the list, including clones added by earlier calls, is
-                ' reset to this rule first. Only the clones appended below carry a per-door rule.
+                ' Every device in the list is reset to this rule first. Only the clones appended
+                ' below carry a per-door rule.
                 d.IOTRuleSys = 4000000
             Next
 

@@ -71,13 +71,6 @@ Partial Public Class frmAdmin
 
             Main.g_EthernetRelayDoorCtlEnabled = chk_UsingPeripheralModule.Checked
             Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "EthernetRelayDoorCtlEnabled", Main.g_EthernetRelayDoorCtlEnabled)
-            'If Peripheral module is used.
-            If Main.g_EthernetRelayDoorCtlEnabled Then
-                ' The reload runs after EthernetRelayDoorCtlEnabled has been written, so the
-                ' values read back include the flags saved just above. It only runs when the
-                ' peripheral module is enabled.
-                LoadDoorControlSettingsFromRegistry()
-            End If
         Catch ex As Exception
             ' Errors are only logged. The caller gets no signal that the first block failed.
             Main.Log.WriteLine(ex)
@@ -345,5 +338,8 @@ Partial Public Class frmAdmin
         Catch ex As Exception
             Main.Log.WriteLine(ex)
         End Try
+
+        'If Peripheral module is used, the doors' devices are rebuilt with the endpoints saved above.
+        If Main.g_EthernetRelayDoorCtlEnabled Then LoadDoorControlSettingsFromRegistry()
     End Sub
 End Class
