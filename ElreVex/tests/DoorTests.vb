@@ -1,3 +1,4 @@
+Imports System.ComponentModel
 Imports System.Windows.Forms
 Imports DAEIOBoard.BasicData
 Imports ElreVex
@@ -35,6 +36,32 @@ Public Class DoorTests
                     Assert.True(PumpUntil(Function() board.Relays(4)), "door B's relay 5 switched on; dialogs: " & String.Join(", ", DialogsClosed))
                     Assert.False(board.Relays(2), "door A's relay 3 stays off")
                     Assert.True(PumpUntil(Function() Not board.Relays(4) AndAlso Not g_SendingDoorControl), "relay 5 switched off after door B's open time")
+
+                    ' Saved in Settings (the Door Control tab, which the admin account opens): door B moved to relay 2 of its
+                    ' device switches that relay at once; Saved again, the devices are still the two and doors A's and B's.
+                    SeedAdmin()
+                    If globalClass Is Nothing Then globalClass = New Globals
+                    Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Sytaria\EIOBoardKiosk")
+                    Dim saved = key.GetValueNames().ToDictionary(Function(n) n, Function(n) Tuple.Create(key.GetValue(n), key.GetValueKind(n)))
+                    Try
+                        Using admin As New frmAdmin
+                            admin.Show()
+                            PumpUntil(Function() Not Member(Of BackgroundWorker)(admin, "bwLoadTabSettings").IsBusy)
+                            Member(Of NumericUpDown)(admin, "numRelayPort2").Value = 2
+                            CallPrivate(admin, "SaveDoorSettings")
+
+                            f.OpenDoor(DoorAccessRule.AccessRuleB)
+
+                            Assert.True(PumpUntil(Function() board.Relays(1)), "door B's saved relay 2 switched on; dialogs: " & String.Join(", ", DialogsClosed))
+                            Assert.True(PumpUntil(Function() Not board.Relays(1) AndAlso Not g_SendingDoorControl), "relay 2 switched off after door B's open time")
+                            CallPrivate(admin, "SaveDoorSettings")
+                            Assert.Equal(4, Globals.RelayDevices.Count)
+                        End Using
+                    Finally ' the kiosk's settings as they were
+                        For Each name In key.GetValueNames().Except(saved.Keys) : key.DeleteValue(name) : Next
+                        For Each kv In saved : key.SetValue(kv.Key, kv.Value.Item1, kv.Value.Item2) : Next
+                        key.Dispose()
+                    End Try
                 End Using
             End Sub)
     End Sub
