@@ -21,7 +21,8 @@ namespace HelperLibrary
 
     /// <summary>
     /// A list entry: the text shown (Value) and the object it stands for (Tag), e.g. a name and
-    /// its id. It shows as its Value in lists and combo boxes.
+    /// its id. It shows as its Value in lists and combo boxes, and equals an entry or a text with
+    /// that Value, so a list of entries is searched by text.
     /// </summary>
     [Serializable]
     public class Item
@@ -43,6 +44,16 @@ namespace HelperLibrary
         public override string ToString()
         {
             return Value;
+        }
+
+        public override bool Equals(object obj)
+        {
+            return (obj is Item || obj is string) && Value == obj.ToString();
+        }
+
+        public override int GetHashCode()
+        {
+            return Value == null ? 0 : Value.GetHashCode();
         }
     }
 

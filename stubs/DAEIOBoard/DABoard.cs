@@ -212,8 +212,9 @@ namespace DAEIOBoard
                 if (ds.Tables.Count > 1) q.ExtendedProperties = DataMapper.ToList<BDQuestionExtendedProperty>(ds.Tables[1]).Where(p => p.QuestionSys == q.QuestionSys).ToList();
                 if (includeOptions == true && localeSys != null)
                     q.CustomColumn.CustomColumnOptions = DataMapper.ToList<BDCustomColumnOptions>(GetCustomColumnOptions(null, new[] { q.CustomColumnSys }, localeSys, true));
-                if (includeDecisions == true)
-                    q.Decisions = DataMapper.ToList<BDQuestionDecision>(GetQuestionDecisions(null, organizationSys, q.QuestionSys));
+                // Loaded whatever includeDecisions says: the question editor passes False and reads the
+                // questions' decisions (their skip logic) all the same.
+                q.Decisions = DataMapper.ToList<BDQuestionDecision>(GetQuestionDecisions(null, organizationSys, q.QuestionSys));
             }
             return questions;
         }
