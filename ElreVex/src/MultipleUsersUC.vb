@@ -279,13 +279,13 @@ Public Class MultipleUsersUC
                                         sel = selectRows(0)
                                     End If
                                     If Not sel Is Nothing Then
-                                        stausCell.Caption = (row.Value("Status") = sel("Status"))
+                                        stausCell.Caption = Convert.ToString(sel("Status"))
                                         row.Value("StatusSys") = sel("StatusSys")
                                     End If
                                 End If
 
                                 selectRows = Nothing
-                                selectRows = dtStatuses.Select("StatusSys='" & row.Value("StatusSys") & "'")
+                                selectRows = If(IsDBNull(row.Value("StatusSys")), New DataRow() {}, dtStatuses.Select("StatusSys='" & row.Value("StatusSys") & "'"))
                                 Dim statusRow As DataRow = Nothing
                                 If Not selectRows Is Nothing And selectRows.Length > 0 Then
                                     statusRow = selectRows(0)
