@@ -173,11 +173,17 @@ Partial Public Class frmAddEditGuestQuestion
         chkShow.Enabled = True
         chkRequired.Enabled = True
         chkAutoPopulate.Enabled = True
-        chkSkipAnswered.Enabled = True
+        chkSkipAnswered.Enabled = chkAutoPopulate.Checked
 
         chkHideOnPrereg.Enabled = True
 
         chkRequireOnPrereg.Enabled = True
+        chkShowToFirstPreReg.Enabled = True
+        chkRenewAnswerAfter.Enabled = True
+        intDaysToSkip.Enabled = True
+        intHoursToSkip.Enabled = True
+        lblDays.Enabled = True
+        lblHrs.Enabled = True
         chkAutoProceed.Visible = True
         ' Translations and decisions need a saved question, so they stay off for a new one.
         btnOpenManageTranslations.Enabled = CurrentQuestionSys IsNot Nothing
