@@ -283,7 +283,7 @@ Public Class frmAddEditBackground
                     lblNotAvailable.Visible = False
                     PictureBoxBackground.Visible = True
                     filename = fileDialog.FileName
-                    btnBrowse.Enabled = True
+                    cmdNoImage.Enabled = True
                     txtOpacity.Enabled = True
                     If Not newImage1 Is Nothing Then
                         ' Images still held by BackgroundOption are never disposed here, so Cancel
