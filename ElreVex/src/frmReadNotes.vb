@@ -12,8 +12,8 @@ Public Class frmReadNotes
     Private streamToPrint As StreamReader
 
     ''' <summary>
-    ''' Runs on every activation, including a return from the note window, and each time puts the
-    ''' unread caption back on lblNowShowing, which paging then reads as the mode.
+    ''' Runs on every activation, including a return from the note window. lblNowShowing, which
+    ''' paging reads as the mode, is set in Load and by All and Unread, not here.
     ''' </summary>
     Private Sub frmReadNotes_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Try
@@ -26,7 +26,6 @@ Public Class frmReadNotes
             ApplySettings(ButtonMessages.Unread, cmdUnread, True)
             ApplySettings(ButtonMessages.Details, cmdDetails, True)
             ApplySettings(ButtonMessages.Delete, cmdDelete, True)
-            ApplySettings(LabelMessages.ShowingUnreadNotes, lblNowShowing, True)
 
         Catch ex As Exception
             Log.WriteLine(ex)
@@ -42,6 +41,7 @@ Public Class frmReadNotes
 
             ApplySettings(LabelMessages.Displaying, lblDisplaying, True)
             ApplySettings(LabelMessages.CounterLabel, lblCounter, False)
+            ApplySettings(LabelMessages.ShowingUnreadNotes, lblNowShowing, True)
 
             ' Only the three visible columns are scaled; the hidden columns stay at width 0.
             lstNotes.Columns(0).Width = lstNotes.Columns(0).Width * g_ScreenWidthRatio
