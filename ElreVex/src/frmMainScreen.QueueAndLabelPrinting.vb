@@ -208,7 +208,7 @@ Partial Public Class frmMainScreen
                                 'OFFLINE LOAD DATA FROM CACHE
                                 If g_EnableOfflineCaching Then
                                     Dim fail As Boolean = True
-                                    Dim ds As DataSet = LoadFromCache(DAEIOBoard.DSName.UserInfo)
+                                    Dim ds As DataSet = LoadFromCache(DAEIOBoard.DSName.OrganizationUsers)
                                     'go through user info cached and find the user we are looking for
                                     If (Not ds Is Nothing AndAlso ds.Tables.Count > 0) Then
                                         Dim column As String = "UserId"
@@ -220,7 +220,7 @@ Partial Public Class frmMainScreen
                                         For i As Integer = 0 To ds.Tables(0).Rows.Count - 1
                                             ' The first matching row wins, and the status lookup
                                             ' below also takes the first row for that UserSys.
-                                            If (ds.Tables(0).Rows(i)(column) = strValue) Then
+                                            If (ds.Tables(0).Rows(i)(column).ToString = strValue) Then
                                                 'NOTE: we are checking the Userid against the UserId String. o.CurrentUser.UserSys is a number. ContactSys can get confused and pull the wrong cache information
                                                 o.CurrentUser.ContactSys = CLng(ds.Tables(0).Rows(i)("ContactSys"))
                                                 o.CurrentUser.UserSys = CLng(ds.Tables(0).Rows(i)("UserSys"))
