@@ -155,4 +155,111 @@ Public Class AdminTests
         Assert.Contains(text, Member(Of ListView)(admin, list).Items.Cast(Of ListViewItem)().SelectMany(Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(x) x.Text)))
     End Sub
 
+    ''' <summary>
+    ''' The question editor: a Yes/No question's stored "Yes -> Parking?" is shown by its Decisions dialog and kept by its
+    ''' Save; Skip Answered follows Auto Populate; a First Name field's locked boxes come back with another field.
+    ''' </summary>
+    <Fact>
+    Public Sub QuestionEditorKeepsDecisionsAndFollowsAutoPopulateAndFieldType()
+        OnUIThread(Sub()
+                       Seed("INSERT INTO CustomColumns (CustomColumnSys, OrganizationSys, ColumnName, SettingValueTypeSys, MappedColumn, ProfileSys) VALUES (2, 1, 'Badge', 9, 0, 1), (3, 1, 'Parking', 1, 0, 1);" &
+                            "INSERT INTO CustomColumns (CustomColumnSys, OrganizationSys, ColumnName, SettingValueTypeSys, MappedColumn, ProfileSys, ColumnCategorySys) VALUES (4, 1, 'First', 1, 3, 1, 2), (5, 1, 'Visit', 1, 0, 1, 2);" &
+                            "INSERT INTO Questions (QuestionSys, CustomColumnSys, QuestionProfileSys, QuestionText, DisplayOrder) VALUES (2, 2, 1, 'Badge?', 2), (3, 3, 1, 'Parking?', 3);" &
+                            "INSERT INTO QuestionDecisions (QuestionSys, OptionSys, NextQuestionSys) VALUES (2, -2, 3)")
+                       Dim admin = OpenAdmin()
+                       admin.SelectTabPage(frmAdmin.AdminTabPages.GuestQuestions)
+                       PumpUntil(Function() Not Member(Of BackgroundWorker)(admin, "bwLoadTabSettings").IsBusy)
+                       Member(Of ListView)(admin, "lstGuestQuestions").Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Badge?").Selected = True
+                       Press(admin, "btnEditQuestion")
+                       Dim question = AddEditGuestQuestion
+                       PumpUntil(Function() Not Member(Of BackgroundWorker)(question, "bwLoadQuestion").IsBusy)
+                       Application.DoEvents()
+                       Press(question, "btnDecisions")
+                       Dim decisions = Member(Of DataGridView)(AddEditGuestQuestionDecision, "dgvDecisions")
+                       Assert.Equal("Parking?", decisions.Rows.Cast(Of DataGridViewRow)().Single(Function(r) r.Cells(0).Value = "Yes").Cells(1).Value)
+                       Press(AddEditGuestQuestionDecision, "btnSave")
+                       Assert.Equal({"-2 3"}, Store("SELECT OptionSys, NextQuestionSys FROM QuestionDecisions WHERE NextQuestionSys > 0").Rows.Cast(Of DataRow)().Select(Function(r) r(0) & " " & r(1)))
+
+                       Dim autoPopulate = Member(Of YesNoToggle)(question, "chkAutoPopulate")
+                       For Each click In {1, 2}
+                           CallPrivate(autoPopulate, "On_Click", autoPopulate, EventArgs.Empty)
+                           Assert.Equal(autoPopulate.Checked, Member(Of YesNoToggle)(question, "chkSkipAnswered").Enabled)
+                       Next
+                       Press(question, "cmdCancel")
+
+                       Press(admin, "btnNewQuestion", frmAdmin.AdminTabPages.GuestQuestions)
+                       question = AddEditGuestQuestion
+                       PumpUntil(Function() Not Member(Of BackgroundWorker)(question, "bwLoadQuestion").IsBusy)
+                       Dim fields = Member(Of HelperLibrary.AdvComboBox)(question, "cmbCustomFields")
+                       Dim locked = {"chkShowToFirstPreReg", "chkRenewAnswerAfter", "intDaysToSkip", "intHoursToSkip", "lblDays", "lblHrs"}
+                       fields.SelectedItemName = "First"
+                       Assert.All(locked, Sub(name) Assert.False(Member(Of Object)(question, name).Enabled, name))
+                       fields.SelectedItemName = "Visit"
+                       Assert.All(locked, Sub(name) Assert.True(Member(Of Object)(question, name).Enabled, name))
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The guest sign-in alert's custom list shows each person's status, one with none among them, and ticks the saved
+    ''' people; the background editor's No Image is offered once Browse has put a picture in an empty slot.
+    ''' </summary>
+    <Fact>
+    Public Sub AlertListAndBackgroundEditorOfferWhatIsThere()
+        OnUIThread(Sub()
+                       SeedEmployee(10, "E10", "Ann", "Host")
+                       SeedEmployee(11, "E11", "Bob", "Other")
+                       Seed("INSERT INTO StatusHistory (StatusHistorySys, ContactSys, StatusSys, DateUpdated) VALUES (1, 10, 1, @d); UPDATE Users SET StatusHistorySys = 1 WHERE UserSys = 10; UPDATE Statuses SET ColorCode = '00C000'", "@d", Date.Now)
+                       Using alertList As New frmGuestSignInAlertList(New List(Of Integer) From {11})
+                           alertList.Show()
+                           Dim users = Member(Of MultipleUsersUC)(alertList, "MultipleUsersUC1")
+                           PumpUntil(Function() users.IsInitialized AndAlso Not users.IsBusy AndAlso alertList.ContactToSeeList.Count > 0, 3000)
+                           Dim people = Member(Of HelperLibrary.TreeList.TreeListView)(users, "tlvUsers").Nodes.Cast(Of HelperLibrary.TreeList.Node)().Single(Function(n) n.Id = 0).Nodes.Cast(Of HelperLibrary.TreeList.Node)()
+                           Assert.Equal({"Host Ann In", "Other Bob "}, people.Select(Function(n) String.Join(" ", Member(Of HelperLibrary.TreeList.Cell())(n, "Cells").Select(Function(c) c.Caption))))
+                           Assert.Equal({11}, alertList.ContactToSeeList)
+                       End Using
+
+                       Dim picture = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "background.png")
+                       Using image As New Drawing.Bitmap(32, 24)
+                           image.Save(picture, Drawing.Imaging.ImageFormat.Png)
+                       End Using
+                       Dim slot As New DataTable
+                       slot.Columns.AddRange({New DataColumn("Image", GetType(Object)), New DataColumn("OriginalImage", GetType(Object)), New DataColumn("Opacity", GetType(Integer)), New DataColumn("UseDefaultLogo", GetType(Boolean))})
+                       Using editor As New frmAddEditBackground(GlobalMessages.Backgrounds.None, "Main") With {.BackgroundOption = slot.Rows.Add(Nothing, Nothing, 100, False)}
+                           editor.Show()
+                           Dim noImage = Member(Of Button)(editor, "cmdNoImage")
+                           Assert.False(noImage.Enabled)
+                           Browse(Member(Of Button)(editor, "btnBrowse"), picture)
+                           Assert.True(noImage.Enabled)
+                       End Using
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ''' <summary>Presses a Browse button and answers its file dialog as a user does: types the file's path and presses Open (Kiosk's
+    ''' guard, which closes any dialog, waits meanwhile).</summary>
+    Private Sub Browse(button As Button, path As String)
+        Dim guard = CType(GetType(Kiosk).GetProperty("dialogGuard", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Timer)
+        Dim answer As New Timer With {.Interval = 10}
+        AddHandler answer.Tick, Sub()
+                                    Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
+                                    If dialog Is Nothing Then Return
+                                    answer.Dispose()
+                                    Dim boxes = Descendants(dialog)
+                                    boxes.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                                    boxes.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                End Sub
+        guard.Stop()
+        Try
+            answer.Start()
+            button.PerformClick()
+        Finally
+            guard.Start()
+        End Try
+    End Sub
+
+    Private Function Descendants(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
+
 End Class

@@ -189,4 +189,52 @@ Public Class EmployeeStatusTests
                    End Sub)
     End Sub
 
+    ' Notes: after Details in the All view the screen comes back (Activated) still showing all, and Next page goes on
+    ' through all the notes.
+    <Fact>
+    Public Sub NotesNextPageAfterDetailsStaysInTheAllView()
+        OnUIThread(Sub()
+                       For i = 1 To 9
+                           Seed("INSERT INTO Notes (ContactSys, EnteredBySys, NoteText, DateEntered, DateRead) VALUES (10, 11, @t, @d, @d)", "@t", "Note " & i, "@d", Date.Now.AddMinutes(-i))
+                       Next
+                       LogIn("E100")
+                       CallPrivate(LoggedInForm, "cmdUnreadNotes_Click", LoggedInForm, EventArgs.Empty)
+                       Dim notes = ReadNotesForm
+                       Dim list = Member(Of ListView)(notes, "lstNotes")
+                       Member(Of Button)(notes, "cmdAll").PerformClick()
+                       list.Items(0).Selected = True
+                       Member(Of Button)(notes, "cmdDetails").PerformClick()
+                       NoteForm.CloseForm()
+                       CallPrivate(notes, "frmReadNotes_Activated", notes, EventArgs.Empty)
+                       Member(Of Button)(notes, "cmdNextPage").PerformClick()
+                       Assert.Equal({"Note 9"}, list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(2).Text))
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ' A badge read with the store down: with offline caching on, the main screen kept the organisation's users when it
+    ' was last shown (eb_GetOrganizationUsers), and the badge logs its employee in from that cache.
+    <Fact>
+    Public Sub BadgeWithTheStoreDownLogsInFromTheOfflineCache()
+        OnUIThread(Sub()
+                       g_EnableOfflineCaching = True
+                       g_blnDisableKeypadLogin = False
+                       Dim screen = MainScreenForm
+                       GetType(frmMainScreen).GetField("timeOfLastCacheCheck", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(screen, Date.MinValue)
+                       CallPrivate(screen, "frmMainScreen_Activated", screen, EventArgs.Empty)
+                       IO.File.Move(DataFile, DataFile & ".away")
+                       IO.Directory.CreateDirectory(DataFile)
+                       Try
+                           screen.UserIdQueue.Enqueue(New UserIdQueueItem With {.UserId = "E200", .PortName = "COM3", .ComOption = 3})
+                           Assert.True(PumpUntil(Function() LoggedInForm IsNot Nothing), Member(Of Label)(screen, "lblErrorMessage").Text)
+                           Assert.Equal(11, CInt(o.CurrentUser.UserSys))
+                       Finally
+                           g_ConnectionInteruption = False
+                           IO.Directory.Delete(DataFile)
+                           IO.File.Move(DataFile & ".away", DataFile)
+                       End Try
+                       NoDialogs("EmployeeStatusLookup") ' the status name it looks up offline: nothing in the kiosk keeps that cache
+                   End Sub)
+    End Sub
+
 End Class
