@@ -31,7 +31,7 @@ Public Class AutoUpdater
           If split.Length = 2 AndAlso
              Integer.TryParse(split(0), hour) AndAlso
              Integer.TryParse(split(1), minute) Then
-            If hour >= 0 AndAlso hour <= 12 AndAlso minute >= 0 AndAlso minute <= 59 Then
+            If hour >= 0 AndAlso hour <= 23 AndAlso minute >= 0 AndAlso minute <= 59 Then
               _idleWindowStart = Value
             End If
           End If
