@@ -479,7 +479,7 @@ Partial Public Class frmAdmin
 
     End Sub
 
-    Private Sub txtTempServicePort_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub txtTempServicePort_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles txtTempServicePort.MouseClick
         Try
             ' Only one on-screen keyboard is opened at a time. A click while one exists does
             ' nothing.
