@@ -119,7 +119,6 @@ Partial Public Class frmAdmin
         cmdTest_Click(Nothing, EventArgs.Empty)
 
         If testLoginBeforeSaveSuccess Then
-            LoadViewsTabForServerChange()
             ' Returning False here leaves tabAdmin disabled, but cmdSave_Click re-enables it in
             ' its Finally block.
             If g_OrganizationSys = 0 Then
@@ -133,6 +132,7 @@ Partial Public Class frmAdmin
                     Return False
                 End If
             End If
+            LoadViewsTabForServerChange()
             ' The web service URL is applied only after the settings have been saved successfully.
             o.DataAccess.SetWebServiceURL()
             adminChanged = False
