@@ -475,7 +475,7 @@ Partial Module Main
 
         'Guest Multiple Matches on Unique Vistors
         g_ShowHereToSeeAfterSearch = GetRegistrySettingValue("ShowUsersHereToSeeAfterSearch", False, EBRegistryKey)
-        g_HereToSeeMinSearchChars = GetRegistrySettingValue("MinSearchChars", 3, EBRegistryKey)
+        g_HereToSeeMinSearchChars = GetRegistrySettingValue("HereToSeeMinSearchChars", 3, EBRegistryKey)
         g_ShowSignOutAfterSearch = GetRegistrySettingValue("ShowUsersSignOutAfterSearch", False, EBRegistryKey)
         g_SignOutMinSearchChars = GetRegistrySettingValue("SignOutMinSearchChars", 3, EBRegistryKey)
 
