@@ -441,16 +441,16 @@ Partial Module Main
           Registry.SetValue(EBRegistryKey, "LabelPrintingTemplatePath", g_LabelPrintingTemplatePath)
         End If
 
-        ' AndAlso binds tighter than OrElse. Any ".label" path gets the suffix. A ".dymo" path
-        ' gets it only when the printer name contains "DYMO" and does not already carry " (DYMO
-        ' Native)". This runs after the migration above, so a migrated template is checked with
+        ' AndAlso binds tighter than OrElse. A ".label" path gets the suffix when the printer name
+        ' does not already carry " (DYMO Native)"; a ".dymo" path only when it also contains
+        ' "DYMO". This runs after the migration above, so a migrated template is checked with
         ' its new ".dymo" extension or as an empty path.
-        If g_LabelPrintingTemplatePath.EndsWith(".label") OrElse
+        If (g_LabelPrintingTemplatePath.EndsWith(".label") AndAlso Not g_LabelPrintingPrinterName.Contains(" (DYMO Native)")) OrElse
           (g_LabelPrintingTemplatePath.EndsWith(".dymo") AndAlso g_LabelPrintingPrinterName.Contains("DYMO") AndAlso Not g_LabelPrintingPrinterName.Contains(" (DYMO Native)")) Then
           ' dymo native label? then auto add (Dymo Native) to printer registration setting that will be used for this
           g_LabelPrintingPrinterName &= " (DYMO Native)"
-          ' The suffixed name is saved. For ".dymo" templates, the Contains check above keeps the
-          ' suffix from being added again on the next start.
+          ' The suffixed name is saved. The Contains checks above keep the suffix from being added
+          ' again on the next start.
           Registry.SetValue(EBRegistryKey, "LabelPrintingPrinterName", g_LabelPrintingPrinterName)
         End If
 
