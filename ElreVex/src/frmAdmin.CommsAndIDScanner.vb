@@ -273,6 +273,17 @@ Partial Public Class frmAdmin
         cboPorts2.Text = IIf(g_Com2Port = "", placeholder, g_Com2Port)
         cboPorts3.Text = IIf(g_Com3Port = "", placeholder, g_Com3Port)
         cboPorts4.Text = IIf(g_Com4Port = "", placeholder, g_Com4Port)
+
+        ' The other settings SaveCommsSettings writes
+        chkAllowKeypadLogin.Checked = Not g_blnDisableKeypadLogin
+        chkQuickSignInOut.Checked = g_QuickSignInOut
+        nudQuickMessageDelay.Value = Math.Max(nudQuickMessageDelay.Minimum, Math.Min(nudQuickMessageDelay.Maximum, g_QuickMessageDelay / 1000))
+        chkReaderDebugMode.Checked = g_blnReaderDebugMode
+        chkSerialStripLeadingDigit.Checked = g_SerialStripLeadingDigit
+        chkAssAuthToUnrecognizedCard.Checked = g_AssignAuthenticationToCard
+        chkClearBadge.Checked = g_AllowClearBasge
+        chkSendComToMuster.Checked = g_ForwardComDataToMustering
+        commsSettingsLoaded = True
     End Sub
 
     ''' <summary>
