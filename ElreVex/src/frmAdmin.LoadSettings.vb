@@ -139,11 +139,21 @@ Partial Public Class frmAdmin
             txtWatchlistEmail.Text = g_WatchlistEmail
             txtAnonymousVisitorName.Text = g_strAnonymousVisitorName
             txtAsyncTimeout.Text = (g_LoadAsyncTimeout \ 1000).ToString
+            txtOfflineCacheCheck.Text = (g_CheckConnectionInterval \ 1000).ToString
+            txtIdleWaitPeriod.Text = g_IdleWaitPeriod.ToString
+            dtpIdleWindowStart.Value = Date.Parse(g_IdleWindowStart)
+            dtpIdleWindowEnd.Value = Date.Parse(g_IdleWindowEnd)
             txtRoomViewRefreshInterval.Text = g_RoomViewRefreshInterval.ToString
             txtResourceScheduleDays.Text = g_ResourceScheduleDays.ToString
             numGuestQuestionTimeout.Value = Math.Max(numGuestQuestionTimeout.Minimum, Math.Min(numGuestQuestionTimeout.Maximum, g_GuestQuestionTimeout))
             numGuestConfirmTimeout.Value = Math.Max(numGuestConfirmTimeout.Minimum, Math.Min(numGuestConfirmTimeout.Maximum, g_GuestConfirmTimeout))
             numGuestCancelTimeout.Value = Math.Max(numGuestCancelTimeout.Minimum, Math.Min(numGuestCancelTimeout.Maximum, g_GuestCancelTimeout))
+            nudHereToSeeMinSearchChars.Value = Math.Max(nudHereToSeeMinSearchChars.Minimum, Math.Min(nudHereToSeeMinSearchChars.Maximum, g_HereToSeeMinSearchChars))
+            nudSignOutMinSearchChars.Value = Math.Max(nudSignOutMinSearchChars.Minimum, Math.Min(nudSignOutMinSearchChars.Maximum, g_SignOutMinSearchChars))
+            numNumberOfPics.Value = Math.Max(numNumberOfPics.Minimum, Math.Min(numNumberOfPics.Maximum, g_WebcamNumberOfAutoPics))
+            numTimeBetweenPics.Value = Math.Max(numTimeBetweenPics.Minimum, Math.Min(numTimeBetweenPics.Maximum, g_WebcamIntervalOfAutoPics))
+            nudInitialLabelCount.Value = Math.Max(nudInitialLabelCount.Minimum, Math.Min(nudInitialLabelCount.Maximum, g_LabelAlertsInitialLabelCount))
+            nudLowLabelWarning.Value = Math.Max(nudLowLabelWarning.Minimum, Math.Min(nudLowLabelWarning.Maximum, g_LabelAlertsLowLabelWarning))
             rbtnGuestUniqueVisitorNameAndDOB.Checked = g_GuestUniqueVisitorFilter = UniqueVisitorFilters.NameAndDOB
             rbtnGuestUniqueVisitorNameAndCompany.Checked = g_GuestUniqueVisitorFilter = UniqueVisitorFilters.NameAndCompany
             rbtnGuestUniqueVisitorNameAndPhone.Checked = g_GuestUniqueVisitorFilter = UniqueVisitorFilters.NameAndPhone
@@ -160,8 +170,8 @@ Partial Public Class frmAdmin
     End Sub
 
     ''' <summary>
-    ''' Fills the lists SaveSettings reads the visitor defaults, languages, printer, unlock key and
-    ''' meeting room from, and selects the kiosk's current choices.
+    ''' Fills the lists SaveSettings reads the visitor defaults, languages, printer, ID scanner, unlock
+    ''' key and meeting room from, and selects the kiosk's current choices.
     ''' </summary>
     Private Sub LoadListSettings()
         cmbUserTypes.FillWithEnum(Of UserTypes)(g_GuestUserTypeOption)
@@ -207,6 +217,13 @@ Partial Public Class frmAdmin
             cmbPrinter.Items.Add(printer)
         Next
         If g_LabelPrintingPrinterName <> "" AndAlso cmbPrinter.Items.Contains(g_LabelPrintingPrinterName) Then cmbPrinter.SelectedItem = g_LabelPrintingPrinterName
+        blnTabLabelPrintingLoaded = True
+        cmbIdCardScannerColor.FillWithEnum(Of TwainDotNet.ColourSetting)(g_IDCardScannerColorSetting)
+        cmbIdCardScannerDpi.SelectedItem = g_IDCardScannerDpi.ToString
+        If g_IDCardScannerSourceName <> "" Then
+            cmbIDCardScannerSource.Items.Add(g_IDCardScannerSourceName)
+            cmbIDCardScannerSource.SelectedItem = g_IDCardScannerSourceName
+        End If
         cmbScreenLockingUnlockSeqKey.Items.Clear()
         For key As Integer = Asc("A") To Asc("Z")
             cmbScreenLockingUnlockSeqKey.Items.Add(Chr(key).ToString)
