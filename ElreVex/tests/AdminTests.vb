@@ -71,6 +71,50 @@ Public Class AdminTests
                    End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Save and start again: what is set on the screen is stored under the names the kiosk reads, and a Save with nothing
+    ''' changed keeps it all. Fails on a setting that the screen saves but never loads, a section that never saves, a value
+    ''' read back under another name or changed at the start, and an idle window start after noon.
+    ''' </summary>
+    <Fact>
+    Public Sub SaveAndStartAgainKeepsTheSettings()
+        OnUIThread(Sub()
+                       Seed("INSERT INTO Views (ViewSys, ViewName, OrganizationSys) VALUES (1, 'Lobby', 1), (2, 'Desk', 1)")
+                       Registry.SetValue(EBRegistryKey, "DefaultView", 2)
+                       Registry.SetValue(EBRegistryKey, "IDCardScannerSourceName", "Scanner A") ' chosen before from the scanner's sources
+                       LoadEIOBoardSettings()
+                       Dim admin = OpenAdmin()
+                       Member(Of TextBox)(admin, "txtOfflineCacheCheck").Text = "20"
+                       Member(Of YesNoToggle)(admin, "chkEnablePrinting").Checked = True
+                       Member(Of ComboBox)(admin, "cmbPrinter").SelectedItem = "DYMO LabelWriter 450 (DYMO Native)"
+                       Member(Of TextBox)(admin, "txtTemplatePath").Text = "badge.label"
+                       Member(Of NumericUpDown)(admin, "nudInitialLabelCount").Value = 100
+                       Member(Of NumericUpDown)(admin, "nudLowLabelWarning").Value = 20
+                       Member(Of NumericUpDown)(admin, "nudQuickMessageDelay").Value = 3
+                       Member(Of NumericUpDown)(admin, "nudHereToSeeMinSearchChars").Value = 5
+                       Member(Of NumericUpDown)(admin, "nudSignOutMinSearchChars").Value = 4
+                       Member(Of NumericUpDown)(admin, "numNumberOfPics").Value = 2
+                       Member(Of NumericUpDown)(admin, "numTimeBetweenPics").Value = 3
+                       Member(Of TextBox)(admin, "txtIdleWaitPeriod").Text = "30"
+                       Member(Of DateTimePicker)(admin, "dtpIdleWindowStart").Value = Date.Today.AddHours(13)
+                       Member(Of DateTimePicker)(admin, "dtpIdleWindowEnd").Value = Date.Today.AddHours(15)
+                       admin.SelectTabPage(frmAdmin.AdminTabPages.Views)
+                       Member(Of ListView)(admin, "lstViews").Items.Cast(Of ListViewItem)().Single(Function(i) i.Tag.ToString = "1").Checked = True
+                       For Each round In {"set", "unchanged"}
+                           CallPrivate(admin, "cmdSave_Click", admin, EventArgs.Empty)
+                           Assert.Equal("13:00-15:00", MainScreenForm.IdleUpdater.IdleWindowStart & "-" & MainScreenForm.IdleUpdater.IdleWindowEnd)
+                           LoadEIOBoardSettings() ' the next start
+                           Assert.Equal(round & ": 20000|True|DYMO LabelWriter 450 (DYMO Native)|badge.label|100|20|3000|False|True|5|4|2|3|30|13:00|15:00|Scanner A|GreyScale|300|1",
+                                        round & ": " & String.Join("|", g_CheckConnectionInterval, g_LabelPrintingEnabled, g_LabelPrintingPrinterName, g_LabelPrintingTemplatePath,
+                                            g_LabelAlertsInitialLabelCount, g_LabelAlertsLowLabelWarning, g_QuickMessageDelay, g_blnDisableKeypadLogin, g_AllowClearBasge,
+                                            g_HereToSeeMinSearchChars, g_SignOutMinSearchChars, g_WebcamNumberOfAutoPics, g_WebcamIntervalOfAutoPics, g_IdleWaitPeriod,
+                                            g_IdleWindowStart, g_IdleWindowEnd, g_IDCardScannerSourceName, g_IDCardScannerColorSetting, g_IDCardScannerDpi, g_DefaultView))
+                           admin = OpenAdmin()
+                       Next
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
     ''' <summary>New on each admin list (view, status button, returning button, question profile, question): the row is stored and
     ''' listed at once. Fails on a New button left disabled.</summary>
     <Fact>
