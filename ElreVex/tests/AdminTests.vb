@@ -10,15 +10,9 @@ Imports Microsoft.Win32
 Public Class AdminTests
     Implements IDisposable
 
-    Private Const KeyPath As String = "Software\Sytaria\EIOBoardKiosk"
-    Private ReadOnly savedValues As New Dictionary(Of String, Tuple(Of Object, RegistryValueKind))
+    Private ReadOnly savedValues As Dictionary(Of String, Tuple(Of Object, RegistryValueKind)) = SaveKioskKey()
 
     Public Sub New()
-        Using key = Registry.CurrentUser.CreateSubKey(KeyPath)
-            For Each name In key.GetValueNames()
-                savedValues(name) = Tuple.Create(key.GetValue(name), key.GetValueKind(name))
-            Next
-        End Using
         OnUIThread(AddressOf StartVisitorKiosk)
     End Sub
 
@@ -26,14 +20,7 @@ Public Class AdminTests
         Try
             EndVisitorKiosk(Sub() AdminForm = Nothing)
         Finally
-            Using key = Registry.CurrentUser.CreateSubKey(KeyPath)
-                For Each name In key.GetValueNames().Where(Function(n) Not savedValues.ContainsKey(n))
-                    key.DeleteValue(name, False)
-                Next
-                For Each kv In savedValues
-                    key.SetValue(kv.Key, kv.Value.Item1, kv.Value.Item2)
-                Next
-            End Using
+            PutBackKioskKey(savedValues)
         End Try
     End Sub
 

@@ -41,8 +41,7 @@ Public Class DoorTests
                     ' device switches that relay at once; Saved again, the devices are still the two and doors A's and B's.
                     SeedAdmin()
                     If globalClass Is Nothing Then globalClass = New Globals
-                    Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Sytaria\EIOBoardKiosk")
-                    Dim saved = key.GetValueNames().ToDictionary(Function(n) n, Function(n) Tuple.Create(key.GetValue(n), key.GetValueKind(n)))
+                    Dim saved = SaveKioskKey()
                     Try
                         Using admin As New frmAdmin
                             admin.Show()
@@ -58,9 +57,7 @@ Public Class DoorTests
                             Assert.Equal(4, Globals.RelayDevices.Count)
                         End Using
                     Finally ' the kiosk's settings as they were
-                        For Each name In key.GetValueNames().Except(saved.Keys) : key.DeleteValue(name) : Next
-                        For Each kv In saved : key.SetValue(kv.Key, kv.Value.Item1, kv.Value.Item2) : Next
-                        key.Dispose()
+                        PutBackKioskKey(saved)
                     End Try
                 End Using
             End Sub)

@@ -171,4 +171,23 @@ Public Module Kiosk
         Assert.True(done, "the worker did not complete")
     End Sub
 
+    ''' <summary>The kiosk's registry key as it is now, every value with its kind, for PutBackKioskKey.</summary>
+    Public Function SaveKioskKey() As Dictionary(Of String, Tuple(Of Object, Microsoft.Win32.RegistryValueKind))
+        Using key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Sytaria\EIOBoardKiosk")
+            Return key.GetValueNames().ToDictionary(Function(n) n, Function(n) Tuple.Create(key.GetValue(n), key.GetValueKind(n)))
+        End Using
+    End Function
+
+    ''' <summary>Puts the kiosk's registry key back as SaveKioskKey found it: values added since are deleted.</summary>
+    Public Sub PutBackKioskKey(saved As Dictionary(Of String, Tuple(Of Object, Microsoft.Win32.RegistryValueKind)))
+        Using key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Sytaria\EIOBoardKiosk")
+            For Each name In key.GetValueNames().Except(saved.Keys)
+                key.DeleteValue(name, False)
+            Next
+            For Each kv In saved
+                key.SetValue(kv.Key, kv.Value.Item1, kv.Value.Item2)
+            Next
+        End Using
+    End Sub
+
 End Module
