@@ -82,21 +82,15 @@ Public Class BoardTests
                        ' the logged-in screen sets it offline; the main screen's connection message tells when that load was.
                        StatusBoardForm.CloseStatusBoard()
                        Assert.True(PumpUntil(Function() StatusBoardForm Is Nothing), "closed")
-                       IO.File.Move(DataFile, DataFile & ".away")
-                       IO.Directory.CreateDirectory(DataFile)
-                       Try
-                           daBoard.UpdateStatusInCache(10, 2, "Out", "", "", Nothing)
-                           CallPrivate(MainScreenForm, "cmdStatusBoard_Click", MainScreenForm, EventArgs.Empty)
-                           Assert.True(PumpUntil(Function() StatusBoardForm IsNot Nothing AndAlso Not Member(Of BackgroundWorker)(StatusBoardForm, "bwLoadData").IsBusy), "board 2")
-                           Application.DoEvents()
-                           Assert.Equal({"Ann Employee Out", "Bob Worker Out"}, rows().Where(Function(x) x.Trim() <> "").ToArray())
-                           Dim message = Member(Of Label)(MainScreenForm, "lblConnectionMessage")
-                           Assert.True(PumpUntil(Function() message.Text.Contains("Last Refresh on " & Date.Now.ToShortDateString())), message.Text)
-                       Finally
-                           g_ConnectionInteruption = False
-                           IO.Directory.Delete(DataFile)
-                           IO.File.Move(DataFile & ".away", DataFile)
-                       End Try
+                       WithStoreDown(Sub()
+                                         daBoard.UpdateStatusInCache(10, 2, "Out", "", "", Nothing)
+                                         CallPrivate(MainScreenForm, "cmdStatusBoard_Click", MainScreenForm, EventArgs.Empty)
+                                         Assert.True(PumpUntil(Function() StatusBoardForm IsNot Nothing AndAlso Not Member(Of BackgroundWorker)(StatusBoardForm, "bwLoadData").IsBusy), "board 2")
+                                         Application.DoEvents()
+                                         Assert.Equal({"Ann Employee Out", "Bob Worker Out"}, rows().Where(Function(x) x.Trim() <> "").ToArray())
+                                         Dim message = Member(Of Label)(MainScreenForm, "lblConnectionMessage")
+                                         Assert.True(PumpUntil(Function() message.Text.Contains("Last Refresh on " & Date.Now.ToShortDateString())), message.Text)
+                                     End Sub)
                    End Sub)
     End Sub
 

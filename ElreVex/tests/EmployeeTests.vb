@@ -246,17 +246,11 @@ Public Class EmployeeStatusTests
                        Dim screen = MainScreenForm
                        GetType(frmMainScreen).GetField("timeOfLastCacheCheck", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(screen, Date.MinValue)
                        CallPrivate(screen, "frmMainScreen_Activated", screen, EventArgs.Empty)
-                       IO.File.Move(DataFile, DataFile & ".away")
-                       IO.Directory.CreateDirectory(DataFile)
-                       Try
-                           screen.UserIdQueue.Enqueue(New UserIdQueueItem With {.UserId = "E200", .PortName = "COM3", .ComOption = 3})
-                           Assert.True(PumpUntil(Function() LoggedInForm IsNot Nothing), Member(Of Label)(screen, "lblErrorMessage").Text)
-                           Assert.Equal(11, CInt(o.CurrentUser.UserSys))
-                       Finally
-                           g_ConnectionInteruption = False
-                           IO.Directory.Delete(DataFile)
-                           IO.File.Move(DataFile & ".away", DataFile)
-                       End Try
+                       WithStoreDown(Sub()
+                                         screen.UserIdQueue.Enqueue(New UserIdQueueItem With {.UserId = "E200", .PortName = "COM3", .ComOption = 3})
+                                         Assert.True(PumpUntil(Function() LoggedInForm IsNot Nothing), Member(Of Label)(screen, "lblErrorMessage").Text)
+                                         Assert.Equal(11, CInt(o.CurrentUser.UserSys))
+                                     End Sub)
                        NoDialogs("EmployeeStatusLookup") ' the status name it looks up offline: nothing in the kiosk keeps that cache
                    End Sub)
     End Sub

@@ -190,4 +190,21 @@ Public Module Kiosk
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Runs steps with the store down (its data file out of reach, a folder in its place), then puts the store back. A worker
+    ''' of the kiosk that tries the store the moment the folder is gone makes an empty one there: the store replaces it.
+    ''' </summary>
+    Public Sub WithStoreDown(steps As Action)
+        File.Move(DataFile, DataFile & ".away")
+        Directory.CreateDirectory(DataFile)
+        Try
+            steps()
+        Finally
+            g_ConnectionInteruption = False
+            Directory.Delete(DataFile)
+            File.Open(DataFile, FileMode.OpenOrCreate).Dispose()
+            File.Replace(DataFile & ".away", DataFile, Nothing)
+        End Try
+    End Sub
+
 End Module
