@@ -292,7 +292,7 @@ Public Class MultipleUsersUC
                                 End If
 
                                 If Not statusRow Is Nothing Then
-                                    stausCell.CellFormat.BackColor = ExtendedGraphics.ParseColor(statusRow("ColorCode"), Color.White)
+                                    stausCell.CellFormat.BackColor = ExtendedGraphics.ParseColor(Main.o.DataAccess.DBOStr(statusRow("ColorCode")), Color.White)
 
                                     ' When the status colour equals the text colour in R, G and B,
                                     ' the text is inverted so it stays readable. Example: red text

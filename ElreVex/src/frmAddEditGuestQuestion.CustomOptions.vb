@@ -136,11 +136,6 @@ Partial Public Class frmAddEditGuestQuestion
             Main.AddEditGuestQuestionDecision.Questions = Questions
             Main.AddEditGuestQuestionDecision.CurrentQuestion = CurrentQuestion
             Main.AddEditGuestQuestionDecision.Show()
-            ' Show does not block, so the questions are reloaded as soon as the decisions form
-            ' opens, not after it closes.
-            Questions = Main.daBoard.GetQuestionsEx(g_OrganizationSys, , True, , , , CurrentQuestionProfileSys, 1, True, False)
-            ' CurrentQuestion becomes Nothing if its id is not in the reloaded list.
-            CurrentQuestion = Questions.FirstOrDefault(Function(x) x.QuestionSys = CurrentQuestionSys)
         Catch ex As Exception
             AdvMessageBox.Show(New Exception("Errors occurred, see Details", ex))
         End Try

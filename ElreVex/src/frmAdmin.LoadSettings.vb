@@ -241,6 +241,7 @@ Partial Public Class frmAdmin
             Next
             btnRefreshTemplates_Click(Nothing, EventArgs.Empty)
         End If
+        If cmbPrintTemplates.SelectedIndex < 0 Then txtTemplatePath.Text = g_LabelPrintingTemplatePath
     End Sub
 
     Private Sub bwLoadTabSettings_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwLoadTabSettings.DoWork
@@ -360,9 +361,7 @@ Partial Public Class frmAdmin
 
     Private Sub chkEnablePrinting_CheckedChanged(sender As Object, e As EventArgs) Handles chkEnablePrinting.CheckedChanged, chkPrintPreview.CheckedChanged
         chkPrintPreview.Enabled = chkEnablePrinting.Checked
-        lblPrintPreview.Enabled = chkEnablePrinting.Checked
         chkClosePrintPreview.Enabled = chkEnablePrinting.Checked AndAlso chkPrintPreview.Checked
-        lblClosePrintPreview.Enabled = chkClosePrintPreview.Enabled
         adminChanged = True
     End Sub
 

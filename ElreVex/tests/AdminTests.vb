@@ -188,7 +188,8 @@ Public Class AdminTests
 
     ''' <summary>
     ''' The question editor: a Yes/No question's stored "Yes -> Parking?" is shown by its Decisions dialog and kept by its
-    ''' Save; Skip Answered follows Auto Populate; a First Name field's locked boxes come back with another field.
+    ''' Save, and a change saved there is shown when the dialog is opened again; Skip Answered follows Auto Populate; a First
+    ''' Name field's locked boxes come back with another field.
     ''' </summary>
     <Fact>
     Public Sub QuestionEditorKeepsDecisionsAndFollowsAutoPopulateAndFieldType()
@@ -205,11 +206,17 @@ Public Class AdminTests
                        Dim question = AddEditGuestQuestion
                        PumpUntil(Function() Not Member(Of BackgroundWorker)(question, "bwLoadQuestion").IsBusy)
                        Application.DoEvents()
+                       Dim yes = Function() Member(Of DataGridView)(AddEditGuestQuestionDecision, "dgvDecisions").Rows.Cast(Of DataGridViewRow)().Single(Function(r) r.Cells(0).Value = "Yes").Cells(1)
                        Press(question, "btnDecisions")
-                       Dim decisions = Member(Of DataGridView)(AddEditGuestQuestionDecision, "dgvDecisions")
-                       Assert.Equal("Parking?", decisions.Rows.Cast(Of DataGridViewRow)().Single(Function(r) r.Cells(0).Value = "Yes").Cells(1).Value)
+                       Assert.Equal("Parking?", yes().Value)
                        Press(AddEditGuestQuestionDecision, "btnSave")
                        Assert.Equal({"-2 3"}, Store("SELECT OptionSys, NextQuestionSys FROM QuestionDecisions WHERE NextQuestionSys > 0").Rows.Cast(Of DataRow)().Select(Function(r) r(0) & " " & r(1)))
+                       Press(question, "btnDecisions")
+                       yes().Value = "<Cancel SignIn>"
+                       Press(AddEditGuestQuestionDecision, "btnSave")
+                       Press(question, "btnDecisions")
+                       Assert.Equal("<Cancel SignIn>", yes().Value)
+                       Press(AddEditGuestQuestionDecision, "btnCancel")
 
                        Dim autoPopulate = Member(Of YesNoToggle)(question, "chkAutoPopulate")
                        For Each click In {1, 2}
