@@ -752,7 +752,7 @@ Friend NotInheritable Class Globals
             ' The devices go into Items and not DataSource, so IndexOf below finds the same
             ' instance that SelectByDeviceSys returned.
             If lstRelayDevices IsNot Nothing AndAlso lstRelayDevices.Count > 0 Then
-                ComboBox.Items.AddRange(lstRelayDevices.ToArray())
+                ComboBox.Items.AddRange(lstRelayDevices.GroupBy(Function(d) d.IOTDeviceSys).Select(Function(g) g.First).ToArray())
                 Dim devSelect = BDIOTDevice.SelectByDeviceSys(lstRelayDevices, ItemToSelectDeviceSys)
                 If devSelect IsNot Nothing Then
                     i = ComboBox.Items.IndexOf(devSelect)

@@ -404,13 +404,6 @@ Partial Public Class frmAdmin
 
             Try
                 If g_EthernetRelayDoorCtlEnabled Then
-                    ' A stored endpoint of 0 or less is shown as 1, so the stored value 0 displays
-                    ' as port 1.
-                    numRelayPort.Value = Math.Max(g_EthernetRelayEndpoint, 1)
-                    numRelayPort2.Value = Math.Max(g_EthernetRelayEndpoint2, 1)
-                    numRelayPort3.Value = Math.Max(g_EthernetRelayEndpoint3, 1)
-                    numRelayPort4.Value = Math.Max(g_EthernetRelayEndpoint4, 1)
-
                     ' This check is repeated because the one above is skipped when the
                     ' integrations were already cached.
                     If g_adminUser Is Nothing OrElse g_adminUser.UserSys <= 1 Then
@@ -430,6 +423,14 @@ Partial Public Class frmAdmin
                 globalClass.FilliotDevicesCombo(Me.cbRelayDevice2, numRelayPort2, g_EthernetRelayDeviceSys2, True, Globals.RelayDevices)
                 globalClass.FilliotDevicesCombo(Me.cbRelayDevice3, numRelayPort3, g_EthernetRelayDeviceSys3, True, Globals.RelayDevices)
                 globalClass.FilliotDevicesCombo(Me.cbRelayDevice4, numRelayPort4, g_EthernetRelayDeviceSys4, True, Globals.RelayDevices)
+                If g_EthernetRelayDoorCtlEnabled Then
+                    ' A stored endpoint of 0 or less is shown as 1, so the stored value 0 displays
+                    ' as port 1. Set after the combos, whose fill puts the device's own terminal there.
+                    numRelayPort.Value = Math.Max(g_EthernetRelayEndpoint, 1)
+                    numRelayPort2.Value = Math.Max(g_EthernetRelayEndpoint2, 1)
+                    numRelayPort3.Value = Math.Max(g_EthernetRelayEndpoint3, 1)
+                    numRelayPort4.Value = Math.Max(g_EthernetRelayEndpoint4, 1)
+                End If
                 tabDoorControl.Refresh()
                 ' This is set only when every step up to here succeeded.
                 doorSettingsLoaded = True

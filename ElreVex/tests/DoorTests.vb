@@ -38,7 +38,8 @@ Public Class DoorTests
                     Assert.True(PumpUntil(Function() Not board.Relays(4) AndAlso Not g_SendingDoorControl), "relay 5 switched off after door B's open time")
 
                     ' Saved in Settings (the Door Control tab, which the admin account opens): door B moved to relay 2 of its
-                    ' device switches that relay at once; Saved again, the devices are still the two and doors A's and B's.
+                    ' device switches that relay at once; Saved again, the devices are still the two and doors A's and B's; opened
+                    ' again, each device is listed once and door B keeps relay 2.
                     SeedAdmin()
                     If globalClass Is Nothing Then globalClass = New Globals
                     Dim saved = SaveKioskKey()
@@ -55,6 +56,16 @@ Public Class DoorTests
                             Assert.True(PumpUntil(Function() Not board.Relays(1) AndAlso Not g_SendingDoorControl), "relay 2 switched off after door B's open time")
                             CallPrivate(admin, "SaveDoorSettings")
                             Assert.Equal(4, Globals.RelayDevices.Count)
+                        End Using
+                        Using admin As New frmAdmin
+                            admin.Show()
+                            PumpUntil(Function() Not Member(Of BackgroundWorker)(admin, "bwLoadTabSettings").IsBusy)
+                            CallPrivate(admin, "LoadDoorSettings") ' as its Load does, which stops before it without the kiosk's main screen
+                            Assert.Equal(3, Member(Of ComboBox)(admin, "cbRelayDevice2").Items.Count)
+                            CallPrivate(admin, "SaveDoorSettings")
+                            f.OpenDoor(DoorAccessRule.AccessRuleB)
+                            Assert.True(PumpUntil(Function() board.Relays(1)), "door B's relay 2 switched on after Settings was saved again")
+                            PumpUntil(Function() Not board.Relays(1) AndAlso Not g_SendingDoorControl)
                         End Using
                     Finally ' the kiosk's settings as they were
                         PutBackKioskKey(saved)
