@@ -92,6 +92,7 @@ Partial Public Class frmMainScreen
                     ' A missing or table-less result keeps the previous cache.
                     If dsCache IsNot Nothing AndAlso dsCache.Tables.Count > 0 Then
                         SaveToCache(DSName.OrganizationUsers, dsCache)
+                        SaveToCache(DSName.EmployeeStatusLookup, dsCache)
                     End If
                 End If
             End If
@@ -142,7 +143,10 @@ Partial Public Class frmMainScreen
 
                 UserIdQueue = New Queue(Of UserIdQueueItem)
                 ' Started before settings load. Elapsed runs every 200 ms on a thread-pool thread,
-                ' so the handler cannot touch controls directly.
+                ' so the handler cannot touch controls directly: it invokes through lblErrorMessage,
+                ' which stays hidden. Mono runs Invoke on a control without a handle on the calling
+                ' thread, so the label's handle is made here, on the UI thread.
+                Dim labelHandle As IntPtr = lblErrorMessage.Handle
                 tmrQueueCheck = New Timers.Timer(200)
                 AddHandler tmrQueueCheck.Elapsed, AddressOf tmrQueueCheck_Tick
                 tmrQueueCheck.Start()

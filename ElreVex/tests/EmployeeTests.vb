@@ -236,22 +236,31 @@ Public Class EmployeeStatusTests
                    End Sub)
     End Sub
 
-    ' A badge read with the store down: with offline caching on, the main screen kept the organisation's users when it
-    ' was last shown (eb_GetOrganizationUsers), and the badge logs its employee in from that cache.
+    ' A badge read with the store down: with offline caching on, the main screen kept the organisation's users and their
+    ' status when it was last shown (eb_GetOrganizationUsers), and a badge logs its employee in from that cache, showing
+    ' the status. After their log-offs an unknown badge leaves the main screen with its message, no login form over it.
     <Fact>
     Public Sub BadgeWithTheStoreDownLogsInFromTheOfflineCache()
         OnUIThread(Sub()
                        g_EnableOfflineCaching = True
                        g_blnDisableKeypadLogin = False
+                       Press("E200", "In")
                        Dim screen = MainScreenForm
                        GetType(frmMainScreen).GetField("timeOfLastCacheCheck", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(screen, Date.MinValue)
                        CallPrivate(screen, "frmMainScreen_Activated", screen, EventArgs.Empty)
                        WithStoreDown(Sub()
-                                         screen.UserIdQueue.Enqueue(New UserIdQueueItem With {.UserId = "E200", .PortName = "COM3", .ComOption = 3})
-                                         Assert.True(PumpUntil(Function() LoggedInForm IsNot Nothing), Member(Of Label)(screen, "lblErrorMessage").Text)
-                                         Assert.Equal(11, CInt(o.CurrentUser.UserSys))
+                                         For Each badge In {("E100", 10, ""), ("E200", 11, "In")}
+                                             screen.UserIdQueue.Enqueue(New UserIdQueueItem With {.UserId = badge.Item1, .PortName = "COM3", .ComOption = 3})
+                                             Assert.True(PumpUntil(Function() LoggedInForm IsNot Nothing), Member(Of Label)(screen, "lblErrorMessage").Text)
+                                             Assert.Equal(badge.Item2, CInt(o.CurrentUser.UserSys))
+                                             Assert.Equal(badge.Item3, Member(Of Label)(LoggedInForm, "lblCurrentStatus").Text)
+                                             Member(Of Button)(LoggedInForm, "cmdLogoff").PerformClick()
+                                         Next
+                                         screen.UserIdQueue.Enqueue(New UserIdQueueItem With {.UserId = "Z999", .PortName = "COM3", .ComOption = 3})
+                                         Assert.True(PumpUntil(Function() Member(Of Label)(screen, "lblErrorMessage").Text = "User not found in offline cache."))
+                                         Assert.True(PumpUntil(Function() Not Application.OpenForms.OfType(Of frmEmployeeLogin)().Any(Function(f) f.Visible)))
                                      End Sub)
-                       NoDialogs("EmployeeStatusLookup") ' the status name it looks up offline: nothing in the kiosk keeps that cache
+                       NoDialogs()
                    End Sub)
     End Sub
 

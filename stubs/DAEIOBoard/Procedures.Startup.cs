@@ -174,10 +174,11 @@ namespace DAEIOBoard
                 "@ContactSys", c.Int("@ContactSys"), "@OrganizationSys", c.Int("@OrganizationSys"), "@StartDateTime", c.Date("@StartDateTime"), "@EndDateTime", c.Date("@EndDateTime"))));
 
             Register("eb_GetOrganizationUsers", "@OrganizationSys", c => One(c.Query(
-                @"SELECT u.UserSys, u.ContactSys, u.FirstName, u.LastName, u.UserID, u.UserPIN, u.UserTypeSys,
+                @"SELECT u.UserSys, u.ContactSys, u.FirstName, u.LastName, u.UserID, u.UserPIN, u.UserTypeSys, coalesce(s.Status, '') AS Status,
                          trim(coalesce(u.LastName, '') || ', ' || coalesce(u.FirstName, '')) AS CustomName,
                          (SELECT COUNT(*) FROM Users x WHERE x.OrganizationSys = u.OrganizationSys AND x.CurrentValue = 1) AS UserCount
-                  FROM Users u WHERE u.OrganizationSys = @OrganizationSys AND u.CurrentValue = 1 ORDER BY u.LastName, u.FirstName",
+                  FROM Users u LEFT JOIN StatusHistory h ON h.StatusHistorySys = u.StatusHistorySys LEFT JOIN Statuses s ON s.StatusSys = h.StatusSys
+                  WHERE u.OrganizationSys = @OrganizationSys AND u.CurrentValue = 1 ORDER BY u.LastName, u.FirstName",
                 "@OrganizationSys", c.Int("@OrganizationSys"))));
 
             Register("eb_GetOrganizationGroups", "@OrganizationSys", c => One(c.Query(
