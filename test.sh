@@ -20,12 +20,21 @@ fi
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 results=$(mktemp -d)
 tests=$(dotnet sln ElreVex.sln list | grep -E '/tests/.*\.(cs|vb)proj$' | tr '\\' '/')
-# One X server for all test assemblies.
-xvfb-run -a -s "-screen 0 1280x1024x24" bash -c '
+# One X server for all test assemblies; -noreset keeps it up between them (a connection made while it resets is dropped).
+xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" bash -c '
 runner=$1; results=$2; shift 2
 for proj in "$@"; do
   name=$(basename "${proj%.*}")
-  mono "$runner" "$(dirname "$proj")/bin/Release/net48/$name.dll" -noshadow -nologo -xml "$results/$name.xml"
+  for try in 1 2; do
+    # Each assembly has ten minutes: Mono can hang at its end.
+    timeout 600 mono "$runner" "$(dirname "$proj")/bin/Release/net48/$name.dll" -noshadow -nologo -xml "$results/$name.xml"
+    rc=$?
+    [ $rc = 124 ] && echo "$name did not end within ten minutes: stopped"
+    # Mono'"'"'s System.Drawing (libgdiplus) can crash natively (a Font finalized while text is laid out): an assembly
+    # whose process died of a signal before writing its results runs once more. A failed test is not run again.
+    [ $try = 1 ] && [ $rc -gt 128 ] && [ ! -f "$results/$name.xml" ] || break
+    echo "$name died of signal $((rc - 128)) before writing its results: running it once more"
+  done
 done' run "$runner" "$results" $tests
 # A test assembly that wrote no results counts as one failure.
 missing=$(( $(echo $tests | wc -w) - $(ls "$results"/*.xml 2>/dev/null | wc -l) ))

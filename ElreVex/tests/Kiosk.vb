@@ -27,6 +27,8 @@ Public Module Kiosk
         ' A modal dialog would hang the run: one that shows anyway is closed and recorded (tests assert there is none).
         DialogsClosed.Clear()
         If dialogGuard Is Nothing Then dialogGuard = New Timer With {.Interval = 100, .Enabled = True}
+        If Directory.Exists(DataFile) Then Directory.Delete(DataFile) ' left with the store away by a run that died within WithStoreDown
+        File.Delete(DataFile & ".away")
         If File.Exists(DataFile) Then File.Delete(DataFile)
         daBoard.ClearCache(DAEIOBoard.DSName.All) ' the offline cache beside the kiosk
         g_strEIOBoardServer = "http://127.0.0.1/"
@@ -63,6 +65,7 @@ Public Module Kiosk
 
     Private uiThread As Threading.Thread
     Private uiControl As Control
+    Private ReadOnly uiLoop As New ApplicationContext()
 
     ''' <summary>
     ''' Runs a test's steps on one thread of its own that keeps a message loop, as the kiosk's one UI thread does: its
@@ -75,11 +78,16 @@ Public Module Kiosk
                                                 uiControl = New Control()
                                                 uiControl.CreateControl()
                                                 ready.Set()
-                                                Application.Run()
+                                                Application.Run(uiLoop)
                                             End Sub) With {.IsBackground = True}
             uiThread.SetApartmentState(Threading.ApartmentState.STA)
             uiThread.Start()
             ready.WaitOne()
+            ' The thread ends with the tests: Mono's AppDomain.Unload can wait for ever on a thread still in Application.Run.
+            AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
+                                                                 uiControl.BeginInvoke(New MethodInvoker(AddressOf uiLoop.ExitThread))
+                                                                 uiThread.Join(10000)
+                                                             End Sub
         End If
         Dim failure As Exception = Nothing
         Dim result = uiControl.BeginInvoke(New MethodInvoker(Sub()
