@@ -26,14 +26,14 @@ runner=$1; results=$2; shift 2
 for proj in "$@"; do
   name=$(basename "${proj%.*}")
   for try in 1 2; do
-    # Each assembly has ten minutes: Mono can hang at its end.
     timeout 600 mono "$runner" "$(dirname "$proj")/bin/Release/net48/$name.dll" -noshadow -nologo -xml "$results/$name.xml"
     rc=$?
-    [ $rc = 124 ] && echo "$name did not end within ten minutes: stopped"
-    # Mono'"'"'s System.Drawing (libgdiplus) can crash natively (a Font finalized while text is laid out): an assembly
-    # whose process died of a signal before writing its results runs once more. A failed test is not run again.
-    [ $try = 1 ] && [ $rc -gt 128 ] && [ ! -f "$results/$name.xml" ] || break
-    echo "$name died of signal $((rc - 128)) before writing its results: running it once more"
+    # Mono'"'"'s System.Drawing (libgdiplus) can crash natively (a Font finalized while text is laid out), and Mono can hang
+    # as it unloads the tests (its timer thread, aborted within a sort, calls Environment.Exit): an assembly whose process
+    # died of a signal or was stopped after ten minutes, before writing its results, runs once more. A failed test does not.
+    [ $rc = 124 ] && why="was stopped after ten minutes" || why="died of signal $((rc - 128))"
+    [ $try = 1 ] && [ $rc -gt 128 -o $rc = 124 ] && [ ! -f "$results/$name.xml" ] || break
+    echo "$name $why before writing its results: running it once more"
   done
 done' run "$runner" "$results" $tests
 # A test assembly that wrote no results counts as one failure.
