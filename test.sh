@@ -20,12 +20,21 @@ fi
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 results=$(mktemp -d)
 tests=$(dotnet sln ElreVex.sln list | grep -E '/tests/.*\.(cs|vb)proj$' | tr '\\' '/')
-# One X server for all test assemblies.
-xvfb-run -a -s "-screen 0 1280x1024x24" bash -c '
+# One X server for all test assemblies; -noreset keeps it up between them (a connection made while it resets is dropped).
+xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" bash -c '
 runner=$1; results=$2; shift 2
 for proj in "$@"; do
   name=$(basename "${proj%.*}")
-  mono "$runner" "$(dirname "$proj")/bin/Release/net48/$name.dll" -noshadow -nologo -xml "$results/$name.xml"
+  for try in 1 2; do
+    timeout 600 mono "$runner" "$(dirname "$proj")/bin/Release/net48/$name.dll" -noshadow -nologo -xml "$results/$name.xml"
+    rc=$?
+    # Mono'"'"'s System.Drawing (libgdiplus) can crash natively (a Font finalized while text is laid out), and Mono can hang
+    # as it unloads the tests (its timer thread, aborted within a sort, calls Environment.Exit): an assembly whose process
+    # died of a signal or was stopped after ten minutes, before writing its results, runs once more. A failed test does not.
+    [ $rc = 124 ] && why="was stopped after ten minutes" || why="died of signal $((rc - 128))"
+    [ $try = 1 ] && [ $rc -gt 128 -o $rc = 124 ] && [ ! -f "$results/$name.xml" ] || break
+    echo "$name $why before writing its results: running it once more"
+  done
 done' run "$runner" "$results" $tests
 # A test assembly that wrote no results counts as one failure.
 missing=$(( $(echo $tests | wc -w) - $(ls "$results"/*.xml 2>/dev/null | wc -l) ))
