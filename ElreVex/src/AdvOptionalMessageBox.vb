@@ -58,6 +58,7 @@ Public Class AdvOptionalMessageBox
     End Function
 
     Public Sub Init(ByVal Ex As Exception, ByVal Title As String, ByVal Icon As AdvMessageBoxIcon)
+        Me.tbMessage.Text = Ex.Message
         If Icon = AdvMessageBoxIcon.Error_Icon Then
             Me.Title = "Error"
         ElseIf Icon = AdvMessageBoxIcon.Information Then
@@ -94,7 +95,7 @@ Public Class AdvOptionalMessageBox
 
     Public Overloads Shared Function ShowDialog(ByVal Message As String, ByVal Title As String, ByVal Icon As AdvMessageBoxIcon) As DialogResult
         Try
-            Dim msg As New AdvOptionalMessageBox()
+            Using msg As New AdvOptionalMessageBox()
             If Icon = AdvMessageBoxIcon.Error_Icon Then
                 msg.Init(Message, "Error", Icon)
             ElseIf Icon = AdvMessageBoxIcon.Information Then
@@ -107,6 +108,7 @@ Public Class AdvOptionalMessageBox
                 msg.Init(Message, Title, Icon)
             End If
             Return msg.ShowDialog()
+            End Using
         Catch ex As Exception
             ' This path has no Return, so the caller gets DialogResult.None.
             Try
@@ -134,6 +136,7 @@ Public Class AdvOptionalMessageBox
             ' it uses a plain MessageBox with the title chosen by Init.
             Try
                 msg.ShowDialog()
+                msg.Dispose()
             Catch
                 Try
                     msg.Show()
