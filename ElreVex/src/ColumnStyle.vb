@@ -82,7 +82,7 @@ Public Class ColumnStyle
                 Dim columnColor As Color = _
                     ExtendedGraphics.ParseColor( _
                         DirectCast(Source.List(RowNum), DataRowView).Row(colorColumnName).ToString, _
-                        Color.White)
+                        Color.Empty)
 
                 ' An empty colour keeps the grid's own back brush.
                 If Not columnColor.IsEmpty Then
