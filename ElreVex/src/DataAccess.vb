@@ -93,6 +93,7 @@ Public Class DataAccess
             Log.WriteLine("Error in ExecuteSQLFromWeb_Async. strSQL: ")
             Log.WriteLine(strSQL)
             Log.WriteLine(Environment.StackTrace)
+            Log.WriteLine(ex)
 
 
             Return False
