@@ -78,21 +78,6 @@ Public Enum ViewGroupByTypes
     StatusLocation = 3
 End Enum
 
-Public Enum EmployeeLoginScreens
-    EmployeeLoginScreen = 0
-    UnlockScreen = 1
-    ResourceScheduling = 2
-End Enum
-
-''' <summary>
-''' Default is 0, which is the value of an unset field.
-''' </summary>
-Public Enum EmployeeLoginModes
-    [Default] = 0
-    UserIDAndPIN = 1
-    UsernameAndPassword = 2
-End Enum
-
 ''' <summary>
 ''' Callbacks for service start, stop and status changes. The state arrives as text.
 ''' </summary>
