@@ -227,7 +227,10 @@ Public Class FaceSyncDialog
     ''' the chain never stalls.
     ''' </summary>
     Private Sub OnUserDataReceived(sender As Object, e As FaceDataEventArgs)
-        If IsDisposed Then Return
+        If IsDisposed Then
+            RemoveHandler g_TempSensorWebSocket.UserInfoRequestSent, userInfoRequestSentHandler
+            Return
+        End If
         If InvokeRequired Then
             BeginInvoke(New OnUserDataReceivedInvoker(AddressOf OnUserDataReceived), sender, e)
             Return
@@ -258,9 +261,13 @@ Public Class FaceSyncDialog
                         Dim x As String = String.Format("BioId_{0}{1}", e.UserId, g_strGuestPictureFileExtension)
                         'Add Image to Database
                         Dim resp As DataSet = daBoard.AddImage(x, g_strSignatureFileExtension, userSys, contactSys, False, Nothing, False)
-                        Dim imageSys As Integer = CInt(resp.Tables(0).Rows(0).Item("ImageSys"))
-                        'Upload Image to Cloud
-                        daBoard.UploadPicture(CInt(g_OrganizationSys), e.Image, x, False)
+                        If resp IsNot Nothing AndAlso resp.Tables.Count > 0 AndAlso resp.Tables(0).Rows.Count > 0 Then
+                            Dim imageSys As Integer = CInt(resp.Tables(0).Rows(0).Item("ImageSys"))
+                            'Upload Image to Cloud
+                            daBoard.UploadPicture(CInt(g_OrganizationSys), e.Image, x, False)
+                        Else
+                            FaceScannerLog.WriteLine($"No image record was created for BioID: {e.UserId}, ContactSys: {contactSys}")
+                        End If
                     End If
                 End If
             End If
@@ -299,6 +306,11 @@ Public Class FaceSyncDialog
         CancellFaceSync()
     End Sub
 
+    Private Sub FaceSyncDialog_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' A dialog closed while device replies are pending lets go of the socket event.
+        If g_TempSensorWebSocket IsNot Nothing AndAlso userInfoRequestSentHandler IsNot Nothing Then RemoveHandler g_TempSensorWebSocket.UserInfoRequestSent, userInfoRequestSentHandler
+    End Sub
+
     Private Sub bwGetUserList_DoWork(sender As Object, e As DoWorkEventArgs) Handles bwGetUserList.DoWork
         ' Subscribe before sending the request, so a fast reply is not missed.
         AddHandler g_TempSensorWebSocket.UserListRequestSent, AddressOf ScannerDataReceived
@@ -308,10 +320,15 @@ Public Class FaceSyncDialog
         Do Until dataReceivedFromScanner OrElse (Environment.TickCount - t1 >= 60000)
         Loop
         If (Environment.TickCount - t1 >= 60000) Then
+            RemoveHandler g_TempSensorWebSocket.UserListRequestSent, AddressOf ScannerDataReceived
             faceSyncError = "Did not receive info from the scanner. Operation timed out."
             wasErrorDuringFaceSync = True
             FaceScannerLog.WriteLine("Did not receive info from the scanner. Operation timed out.")
         End If
+    End Sub
+
+    Private Sub bwGetUserList_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bwGetUserList.RunWorkerCompleted
+        If Not dataReceivedFromScanner Then FaceSyncComplete()
     End Sub
     Private Sub bwGetBiometrics_DoWork(sender As Object, e As DoWorkEventArgs) Handles bwGetBiometrics.DoWork
         FaceScannerLog.WriteLine($"Requesting Biometric data for org: {g_OrganizationSys}")
@@ -323,6 +340,13 @@ Public Class FaceSyncDialog
     End Sub
 
     Private Sub bwGetBiometrics_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bwGetBiometrics.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            wasErrorDuringFaceSync = True
+            faceSyncError = e.Error.Message
+            FaceScannerLog.WriteLine(e.Error)
+            FaceSyncComplete()
+            Return
+        End If
         bwFaceSync.RunWorkerAsync(faceData)
     End Sub
 
