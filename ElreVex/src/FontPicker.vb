@@ -88,7 +88,7 @@ Public Class FontPicker
             ' select/focus the item that matches the text
             Dim itemMatching As ListViewItem = lstFontFamily.FindItemWithText(txtFontFamily.Text)
             ' EBO 44291 - ensure a font is highlighted
-            If itemMatching IsNot Nothing Then
+            If itemMatching IsNot Nothing AndAlso itemMatching.Text.ToLower = txtFontFamily.Text.ToLower Then
                 itemMatching.Selected = True
                 lstFontFamily.FocusedItem = itemMatching
                 itemMatching.EnsureVisible()
