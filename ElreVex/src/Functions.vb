@@ -21,7 +21,9 @@ Public Class Functions
             dayNum = Mid(strLongDate, firstComma + 2, 3)
             ' Takes the text between the space after the second word and the second comma, e.g.
             ' "5".
-            dayName = Mid(strLongDate, dayEnd + 1, secondComma - dayEnd - 1)
+            If secondComma > dayEnd Then
+                dayName = Mid(strLongDate, dayEnd + 1, secondComma - dayEnd - 1)
+            End If
         End If
         strDateString = nameOfMonth & " " & dayNum & " " & dayName
 
