@@ -33,7 +33,7 @@ Partial Public Class GlobalMessages
         If (locale IsNot Nothing) Then
             ' The unlocalized label text is the fallback both when the locale key does not exist
             ' and when it lacks this value.
-            Return Convert.ToString(Registry.GetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk\Localization\" & locale.localeIdentifier(), "Label" & msg.ToString, GetRegistryText(msg)))
+            Return Convert.ToString(If(Registry.GetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk\Localization\" & locale.localeIdentifier(), "Label" & msg.ToString, GetRegistryText(msg)), GetRegistryText(msg)))
         End If
         Return GetRegistryText(msg)
     End Function
@@ -432,7 +432,7 @@ Partial Public Class GlobalMessages
         If (locale Is Nothing) Then
             Return GetRegistryText(msg)
         End If
-        Return Convert.ToString(Registry.GetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk\Localization\" & locale.localeIdentifier(), "Button" & msg.ToString, GetRegistryText(msg)))
+        Return Convert.ToString(If(Registry.GetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk\Localization\" & locale.localeIdentifier(), "Button" & msg.ToString, GetRegistryText(msg)), GetRegistryText(msg)))
     End Function
     Public Shared Sub SetLocalizedRegistryText(ByVal msg As ButtonMessages, ByVal value As String, ByVal locale As BasicData.BDLocale)
         If (locale Is Nothing) Then
