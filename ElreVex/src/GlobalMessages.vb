@@ -638,12 +638,13 @@ Partial Public Class GlobalMessages
     Public Shared Function GetLocalizedRegistryText(ByVal msg As PromptMessages, locale As BDLocale) As String
         If locale Is Nothing Then Return GetRegistryText(msg)
         ' Registry.GetValue returns Nothing, not the default, when the subkey itself is missing.
-        ' So if there is no Localization key for this locale, Convert.ToString turns that into an
-        ' empty string and the neutral text is not used. The neutral fallback applies only when
-        ' the locale subkey exists but has no value with this name. A value that is stored but
+        ' So if there is no Localization key for this locale, the neutral text is used instead.
+        ' The neutral fallback also applies when the locale subkey exists but has no value with
+        ' this name. A value that is stored but
         ' empty also comes back as an empty string. The neutral text is read from the registry on
         ' every call, even when the localized value exists.
-        Return Convert.ToString(Registry.GetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk\Localization\" & locale.localeIdentifier(), "Prompt" & msg.ToString, GetRegistryText(msg)))
+        Dim neutralText As String = GetRegistryText(msg)
+        Return Convert.ToString(If(Registry.GetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk\Localization\" & locale.localeIdentifier(), "Prompt" & msg.ToString, neutralText), neutralText))
     End Function
 
 End Class
