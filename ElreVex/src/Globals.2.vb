@@ -512,7 +512,7 @@ Public Const ErrorSavingRegistryValues As String = "The EIOBoard Kiosk must be r
             Dim SQL As String
 
             ' only plain values may be placed into the statement
-            If GuestsOnly IsNot Nothing AndAlso Not GuestsOnly.All(AddressOf Char.IsLetterOrDigit) Then GuestsOnly = "NULL"
+            If String.IsNullOrEmpty(GuestsOnly) OrElse Not GuestsOnly.All(AddressOf Char.IsLetterOrDigit) Then GuestsOnly = "NULL"
             ' Columns are fetched from the web on every call. Nothing is cached.
             SQL = String.Format("EXEC eb_Columns_GetList @GuestsOnly = {0}", GuestsOnly)
             dsColumns = o.DataAccess.LoadSQLFromWeb(SQL)
@@ -548,7 +548,7 @@ Public Const ErrorSavingRegistryValues As String = "The EIOBoard Kiosk must be r
             ' list. A list that is passed in is used in its given order.
             If customColumnsList Is Nothing Then
                 customColumnsList = DAEIOBoard.DABoard.StaticListFromDataSet(Of DAEIOBoard.BasicData.BDCustomColumns)(daBoard.SearchCustomColumns(Nothing, Nothing, Nothing, True, Nothing, Nothing, Nothing, Nothing, CInt(g_OrganizationSys), Nothing, Nothing, Nothing, True, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing))
-                customColumnsList.Sort(New DAEIOBoard.BasicData.BDCustomColumns.NameComparer())
+                If customColumnsList IsNot Nothing Then customColumnsList.Sort(New DAEIOBoard.BasicData.BDCustomColumns.NameComparer())
             End If
             If dataTypeFormatList Is Nothing Then
                 dataTypeFormatList = DAEIOBoard.DABoard.StaticListFromDataSet(Of DAEIOBoard.BasicData.BDDataTypeFormats)(daBoard.GetDataTypeFormats(Nothing))
@@ -584,8 +584,9 @@ Public Const ErrorSavingRegistryValues As String = "The EIOBoard Kiosk must be r
 
     Public Shared Function SetLocalTime(ByRef time As DateTime) As Boolean
 
-        ' Only the time of day is set, taken from ServerTime. The date is not changed.
-        Microsoft.VisualBasic.DateAndTime.TimeOfDay = CDate(ServerTime.Hour.ToString() & ":" & ServerTime.Minute.ToString() & ":" & ServerTime.Second.ToString())
+        ' Only the time of day is set, taken from the time passed in. The date is not changed.
+        Microsoft.VisualBasic.DateAndTime.TimeOfDay = CDate(time.Hour.ToString() & ":" & time.Minute.ToString() & ":" & time.Second.ToString())
+        Return True
     End Function
 
     ''' <summary>
@@ -614,7 +615,7 @@ Public Const ErrorSavingRegistryValues As String = "The EIOBoard Kiosk must be r
         Dim imageDetails As System.Drawing.Image
         ' Extensions are tried in this order, and the first file that exists and loads is
         ' returned. A file that fails to load is skipped, and the next extension is tried.
-        Dim imageExtension As String() = New String() {".gif", ".bmp", ".jpg", ".png", ".ico", ".jpge"}
+        Dim imageExtension As String() = New String() {".gif", ".bmp", ".jpg", ".png", ".ico", ".jpeg"}
 
         For Each i As String In imageExtension
             searchDetails = System.IO.Path.Combine(finfo.DirectoryName, (logoName & i))
@@ -650,7 +651,7 @@ Public Const ErrorSavingRegistryValues As String = "The EIOBoard Kiosk must be r
             Try
                 Dim memStream As New System.IO.MemoryStream()
                 Try
-                    Using filestream As New System.IO.BinaryReader(System.IO.File.Open(filename, System.IO.FileMode.Open))
+                    Using filestream As New System.IO.BinaryReader(System.IO.File.Open(filename, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite))
                         ' File lengths beyond Integer range make CInt throw. That is caught below
                         ' and Nothing is returned.
                         memStream.Write(filestream.ReadBytes(CInt(filestream.BaseStream.Length)), 0, CInt(filestream.BaseStream.Length))
