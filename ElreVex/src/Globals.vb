@@ -577,7 +577,7 @@ Friend NotInheritable Class Globals
 
             objStatus = Nothing
 
-            If colAvailableStatuses.Count = 0 Then LoadAvailableStatuses(Nothing)
+            If colAvailableStatuses.Count = 0 Then LoadAvailableStatuses(dsStatuses)
 
             For i = 1 To colAvailableStatuses.Count
 
@@ -666,7 +666,7 @@ Friend NotInheritable Class Globals
             ' Only a list fetched here is sorted by name. A list passed in keeps its own order.
             If customColumnsList Is Nothing Then
                 customColumnsList = DAEIOBoard.DABoard.StaticListFromDataSet(Of BDCustomColumns)(daBoard.SearchCustomColumns(Nothing, Nothing, Nothing, True, Nothing, Nothing, Nothing, Nothing, CInt(g_OrganizationSys), Nothing, Nothing, Nothing, True, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing))
-                customColumnsList.Sort(New BDCustomColumns.NameComparer())
+                If customColumnsList IsNot Nothing Then customColumnsList.Sort(New BDCustomColumns.NameComparer())
             End If
             If dataTypeFormatList Is Nothing Then
                 dataTypeFormatList = DAEIOBoard.DABoard.StaticListFromDataSet(Of BDDataTypeFormats)(daBoard.GetDataTypeFormats(Nothing))
@@ -770,10 +770,11 @@ Friend NotInheritable Class Globals
             ' IndexOf returns -1 when the device is not in the list. Both that case and no match
             ' at all select the first item.
             ComboBox.SelectedIndex = Math.Max(i, 0)
-            ComboBox.EndUpdate()
 
         Catch ex As Exception
             Log.WriteLine(ex)
+        Finally
+            ComboBox.EndUpdate()
         End Try
     End Sub
 
@@ -875,7 +876,8 @@ Friend NotInheritable Class Globals
         ' Assigning TimeOfDay sets the system clock's time of day and leaves the date unchanged.
         ' The process needs the right to change system time, or the assignment throws. A time of
         ' 9:05:03 is sent as "9:5:3", which still parses.
-        TimeOfDay = ServerTime.Hour.ToString() & ":" & ServerTime.Minute.ToString() & ":" & ServerTime.Second.ToString()
+        TimeOfDay = time.Hour.ToString() & ":" & time.Minute.ToString() & ":" & time.Second.ToString()
+        Return True
     End Function
 
 #End Region
@@ -906,7 +908,7 @@ Friend NotInheritable Class Globals
         Dim executingAssemblyFileInfo As New FileInfo(Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase.Replace("file:///", String.Empty))
         ' Extensions are tried in this order and the first file that loads wins, so logo.gif beats
         ' logo.png.
-        For Each imgExt As String In {".gif", ".bmp", ".jpg", ".png", ".ico", ".jpge"}
+        For Each imgExt As String In {".gif", ".bmp", ".jpg", ".png", ".ico", ".jpeg"}
             Dim strFilePath As String = Path.Combine(executingAssemblyFileInfo.DirectoryName, logoName & imgExt)
             If File.Exists(strFilePath) Then
                 Dim img As Image = LoadImage(strFilePath)
@@ -949,7 +951,7 @@ Friend NotInheritable Class Globals
             ' reference.
             Dim stream As MemoryStream = New MemoryStream()
             Try
-                Using fs As BinaryReader = New BinaryReader(File.Open(filename, FileMode.Open))
+                Using fs As BinaryReader = New BinaryReader(File.Open(filename, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
                     ' Length is a Long and is narrowed to Integer here. A file over 2 GB throws an
                     ' OverflowException, which the outer Catch logs before returning Nothing.
                     stream.Write(fs.ReadBytes(fs.BaseStream.Length), 0, fs.BaseStream.Length)
