@@ -13,9 +13,11 @@ Public Class ImageProcessor
         Dim retBmap As Bitmap
         Try
             retBmap = New Bitmap(ToWidth, toHeight)
-            Graphics.FromImage(retBmap).DrawImage(original, New Rectangle(0, 0, retBmap.Width, retBmap.Height),
+            Using g As Graphics = Graphics.FromImage(retBmap)
+                g.DrawImage(original, New Rectangle(0, 0, retBmap.Width, retBmap.Height),
                         New Rectangle(0, 0, original.Width, original.Height),
                         GraphicsUnit.Pixel)
+            End Using
             Return retBmap
         Catch ex As Exception
             Main.Log.WriteLine(ex)
@@ -48,14 +50,14 @@ Public Class ImageProcessor
 
             'Manipulate the bitmap, such as changing the
             Dim j As Integer
-            ' i steps through channel bytes; j = i / 3 is the pixel number, e.g. bytes 6 to 8 take
-            ' original(2).
-            For i = 0 To rgbValues.Length - 3 Step 3
-                j = i / 3
+            ' j steps through pixels; i is the first channel byte of pixel j within its
+            ' stride-padded row.
+            For j = 0 To bmp.Width * bmp.Height - 1
+                i = (j \ bmp.Width) * bmpData.Stride + (j Mod bmp.Width) * 3
                 rgbValues(i) = original(j)
                 rgbValues(i + 1) = original(j)
                 rgbValues(i + 2) = original(j)
-            Next i
+            Next j
 
             'Copy the RGB values back to the bitmap
             Marshal.Copy(rgbValues, 0, ptr, numBytes)
@@ -109,10 +111,10 @@ Public Class ImageProcessor
             Dim j As Integer
             ' Only the first channel byte of each pixel is kept, the blue one in 24bpp memory
             ' order. For example, bytes 9 to 11 give original(3).
-            For i = 0 To rgbValues.Length - 3 Step 3
-                j = i / 3
+            For j = 0 To width * height - 1
+                i = (j \ width) * bmpData.Stride + (j Mod width) * 3
                 original(j) = rgbValues(i)
-            Next i
+            Next j
 
             'Copy the RGB values back to the bitmap
             Marshal.Copy(rgbValues, 0, ptr, numBytes)
