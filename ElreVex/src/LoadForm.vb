@@ -924,14 +924,14 @@ Public Class LoadForm
                                 End If
                             Case SettingValueTypes.Picture
                                 If BDExtendedPropertyValueEx.GetValue(Of GuestPictureExistsOptions)(q.ExtendedProperties, ExtendedProperties.UploadImageFace, GuestPictureExistsOptions.LoadIfOnFile) = GuestPictureExistsOptions.SkipIfOnFile AndAlso q.AutoPopulate AndAlso o.CurrentUser.GuestImages.ContainsKey(q.QuestionSys) AndAlso o.CurrentUser.GuestImages(q.QuestionSys).ImageSys Then
-                                    GuestNextButton()
+                                    GuestBackButton()
                                 Else
                                     Try
                                         o.LoadForm.GuestQuestionFaceEnrollment(q)
                                     Catch ex As Exception
                                         Log.WriteLine(ex)
 
-                                        GuestNextButton()
+                                        GuestBackButton()
                                     End Try
                                 End If
                             Case SettingValueTypes.Webcam
@@ -947,7 +947,7 @@ Public Class LoadForm
                                     End Try
                                 End If
                             Case SettingValueTypes.DocumentViewer
-                                If BDExtendedPropertyValueEx.GetValue(Of FileAcceptedOptions)(q.ExtendedProperties, ExtendedProperties.VisitorPicture, FileAcceptedOptions.RequireEachTime) = 0 AndAlso GuestAnswerRow IsNot Nothing AndAlso GuestAnswerRow("Answer") <> "" AndAlso GuestAnswerRow("CustomColumnValueToDBType") = "" Then
+                                If BDExtendedPropertyValueEx.GetValue(Of FileAcceptedOptions)(q.ExtendedProperties, ExtendedProperties.AttachmentPath, FileAcceptedOptions.RequireEachTime) = 0 AndAlso GuestAnswerRow IsNot Nothing AndAlso GuestAnswerRow("Answer") <> "" AndAlso GuestAnswerRow("CustomColumnValueToDBType") = "" Then
                                     GuestBackButton()
                                 Else
                                     o.LoadForm.GuestDocumentViewer(q)
@@ -2978,7 +2978,7 @@ Public Class LoadForm
 
         Try
             ' Any earlier webcam form is closed before a new one opens, so only one is open at a
-            ' time. Failures are only logged.
+            ' time. Failures are logged and passed on to the caller.
             If GuestPictureWebcamForm IsNot Nothing Then
                 GuestPictureWebcamForm.Close()
                 GuestPictureWebcamForm = Nothing
@@ -2990,6 +2990,7 @@ Public Class LoadForm
             GuestPictureWebcamForm.Show()
         Catch ex As Exception
             Log.WriteLine(ex)
+            Throw
         End Try
     End Sub
 
