@@ -72,7 +72,7 @@ Partial Friend Module Main
 		Set(ByVal value As Integer)
 			' The registry is only written when the port actually changes, so setting the same
 			' value again has no side effect.
-			If Not _remotingTCPPort = value Then
+			If _remotingTCPPort Is Nothing OrElse Not Convert.ToInt32(_remotingTCPPort) = value Then
 				_remotingTCPPort = value
 				Registry.SetValue(EBRegistryKey, "RemotingTCPPort", value, RegistryValueKind.DWord)
 			End If
