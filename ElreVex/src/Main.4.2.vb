@@ -32,7 +32,7 @@ Partial Module Main
                 End If
             Else
                 If g_EnableOfflineCaching Then
-                    dsLocations = LoadFromCache(DSName.OrganizationLocations)
+                    SaveToCache(DSName.OrganizationLocations, dsLocations)
                 End If
             End If
 
@@ -477,7 +477,7 @@ Partial Module Main
         o.CurrentUser.UnreadNotesChecked = False
 
 
-        If g_GuestQuestionAnswers IsNot Nothing AndAlso g_GuestQuestionAnswers.Rows.Count > 1 Then
+        If g_GuestQuestionAnswers IsNot Nothing AndAlso g_GuestQuestionAnswers.Rows.Count > 0 Then
             g_GuestQuestionAnswers.Rows.Clear()
         End If
 
