@@ -403,12 +403,14 @@ Partial Module Main
                 o.LoadForm.GuestLogin(currentForm)
             ElseIf g_StartUpForm.ToLower() = "status board" AndAlso g_EnableStatusView AndAlso Not isStatusBoardForm Then
                 Dim ds As DataSet = Nothing
+                Dim mainScreenLoaded As Boolean = False
                 Try
                     If Not net_check Then
                         If g_EnableOfflineCaching Then
                             ds = LoadFromCache(DSName.Views)
                         Else
                             o.LoadForm.MainScreen(False, currentForm)
+                            mainScreenLoaded = True
                         End If
                     Else
                         ds = daBoard.Views_GetByViewSys_Async(g_DefaultView, 15000)
@@ -422,7 +424,7 @@ Partial Module Main
                         log.WriteLine(String.Format("[{0}]Connection error: Failed NetCheck in Main ShowDefaultMainScreen.", DateTime.Now.ToString()))
                     End If
                 End Try
-                If Not ds Is Nothing Then
+                If Not ds Is Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
                     ' BoardType 1 is the HTML board, which needs the server. Other board types can
                     ' be shown from cached view data.
                     If CInt(ds.Tables(0).Rows(0)("BoardType")) = 1 Then
@@ -440,6 +442,8 @@ Partial Module Main
                 Else
                     If net_check Then
                         MainScreenForm.SetErrorMessage("The views haven't been configured yet, please check the application settings first")
+                        o.LoadForm.MainScreen(False, currentForm)
+                    ElseIf Not mainScreenLoaded Then
                         o.LoadForm.MainScreen(False, currentForm)
                     End If
                 End If
