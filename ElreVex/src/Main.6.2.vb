@@ -112,7 +112,7 @@ Partial Module Main
         ' Written after the insert attempt whatever its outcome, so the conversion is not tried
         ' again on a later start.
         Registry.SetValue(EBRegistryKey, "GuestHereToSeeProfileHasBeenConverted", True)
-        If GuestHereToSeeProfileToReturn >= 0 Then
+        If GuestHereToSeeProfileToReturn > 0 Then
             g_GuestHereToSeeProfileSys = GuestHereToSeeProfileToReturn
             Registry.SetValue(EBRegistryKey, "GuestHereToSeeProfileSys", g_GuestHereToSeeProfileSys)
             Try
