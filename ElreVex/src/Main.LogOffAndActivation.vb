@@ -541,7 +541,7 @@ Partial Module Main
       CurrentUser.CurrentUser.EmployeeDetail.Dispose()
     End If
     CurrentUser.CurrentUser.UnreadNotesChecked = False
-    If g_GuestQuestionAnswers IsNot Nothing AndAlso g_GuestQuestionAnswers.Rows.Count > 1 Then
+    If g_GuestQuestionAnswers IsNot Nothing AndAlso g_GuestQuestionAnswers.Rows.Count > 0 Then
       g_GuestQuestionAnswers.Rows.Clear()
     End If
     g_GuestHereToSeeList = Nothing
