@@ -97,18 +97,19 @@ Partial Module Main
         Dim strBarCode As String = ""
         Dim strTemp As String = ""
         Dim lngCounter As Long
-        ' Reads only the bytes already queued when called. Bytes arriving later wait for the next
-        ' call.
-        For lngCounter = 0 To mscData.BytesToRead - 1
+        Dim lngBytesRead As Long = Math.Min(mscData.BytesToRead, abyteTemporary.Length)
+        ' Reads only the bytes already queued when called, up to the buffer size. Bytes arriving
+        ' later wait for the next call.
+        For lngCounter = 0 To lngBytesRead - 1
             abyteTemporary(lngCounter) = mscData.ReadByte
         Next
         For lngCounter = LBound(abyteTemporary) To UBound(abyteTemporary)
             strTemp = strTemp & " " & Conversion.Hex(abyteTemporary(lngCounter))
         Next
 
-        If UBound(abyteTemporary) >= 36 Then
-            ' The barcode is the 32-bit value at offsets 12 to 15. UBound is fixed at 100, so the
-            ' test above always passes and these offsets are read whatever the length.
+        If lngBytesRead >= 16 Then
+            ' The barcode is the 32-bit value at offsets 12 to 15, read only when those bytes
+            ' arrived.
             strBarCode = CombineBytes(abyteTemporary(12), abyteTemporary(13), abyteTemporary(14), abyteTemporary(15))
             Dim lngThirdSection As Long = CombineBytes(abyteTemporary(16), abyteTemporary(17), abyteTemporary(18), abyteTemporary(19))
             Dim lngSerialCounter As Long = CombineBytes(abyteTemporary(20), abyteTemporary(21), abyteTemporary(22), abyteTemporary(23))
@@ -486,6 +487,7 @@ Partial Module Main
                 o.LoadForm.GuestLogin(Nothing)
             ElseIf g_StartUpForm.ToLower = "status board" AndAlso g_EnableStatusView AndAlso Not isStatusBoardForm Then
                 Dim _ds As DataSet = Nothing
+                Dim mainScreenLoaded As Boolean = False
                 Try
                     ' Offline without caching shows the main screen and leaves _ds Nothing, so
                     ' nothing more opens below.
@@ -494,6 +496,7 @@ Partial Module Main
                             _ds = LoadFromCache(DSName.DefaultStatusBoard)
                         Else
                             o.LoadForm.MainScreen(False, Nothing)
+                            mainScreenLoaded = True
                         End If
                     Else 'has connection
                         _ds = daBoard.Views_GetByViewSys_Async(g_DefaultView, 15000)
@@ -509,7 +512,7 @@ Partial Module Main
                         Log.WriteLine("[" & Date.Now.ToString & "]" & "Connection error: Failed NetCheck in Main ShowDefaultMainScreen.")
                     End If
                 End Try
-                If _ds IsNot Nothing Then
+                If _ds IsNot Nothing AndAlso _ds.Tables.Count > 0 AndAlso _ds.Tables(0).Rows.Count > 0 Then
                     ' Only the first row's BoardType is used. An HTML board needs a connection,
                     ' while other board types open even from cached data.
                     If CType(_ds.Tables(0).Rows(0).Item("BoardType"), Integer) = DAEIOBoard.BoardType.HTML Then
@@ -527,6 +530,8 @@ Partial Module Main
                     End If
                 ElseIf hasConnection Then
                     MainScreenForm.SetErrorMessage("The views haven't been configured yet, please check the application settings first")
+                    o.LoadForm.MainScreen(False, Nothing)
+                ElseIf Not mainScreenLoaded Then
                     o.LoadForm.MainScreen(False, Nothing)
                 End If
             ElseIf g_StartUpForm.ToLower = "resource availability" AndAlso g_MeetingRoomDisplayEnabled AndAlso Not isMeetingRoom Then
