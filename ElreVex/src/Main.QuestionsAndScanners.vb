@@ -216,9 +216,16 @@ Partial Module Main
 
             Log.WriteLineIf(g_EnableLog, "Web Socket Server Host Initialized")
 
+            Dim collecting As Boolean = tempCollectionTimer IsNot Nothing AndAlso tempCollectionTimer.Enabled
+            If tempCollectionTimer IsNot Nothing Then
+                tempCollectionTimer.Stop()
+                RemoveHandler tempCollectionTimer.Elapsed, AddressOf tempCollectionTimer_Elapsed
+                tempCollectionTimer.Dispose()
+            End If
             tempCollectionTimer = New Timers.Timer(100)
             tempCollectionTimer.AutoReset = True
             AddHandler tempCollectionTimer.Elapsed, AddressOf tempCollectionTimer_Elapsed
+            If collecting Then tempCollectionTimer.Start()
         Catch ex As Exception
             StopTempSensorServiceWebSocket()
             Log.WriteLine(ex)
@@ -422,7 +429,9 @@ Partial Module Main
                         queuedItem.ComOption = ComPortHelper.ComPortOptions.FaceScannerLogin
 
                         FaceScannerLog.WriteLine("Processing Face Scanner Event")
-                        MainScreenForm.UserIdQueue.Enqueue(queuedItem)
+                        SyncLock MainScreenForm.UserIdQueue
+                            MainScreenForm.UserIdQueue.Enqueue(queuedItem)
+                        End SyncLock
                     End If
                 End If
             End If
@@ -506,7 +515,7 @@ Partial Module Main
             If Main.g_enableCR5400SendImage AndAlso Not String.IsNullOrWhiteSpace(docScanData.Data.ImageData) Then 'CR5400, avoid log of image empty
 
                 'concatted Base Image Unique Filename for this iteration of scanning
-                concattedImageFilename = docScanData.Data.GovernmentID.Substring(0, Math.Min(docScanData.Data.GovernmentID.Length - 1, 20)).Replace(" ", "-") + "_exp_" + docScanData.Data.ExpiryDate.ToShortDateString.Replace("/", "-")
+                concattedImageFilename = docScanData.Data.GovernmentID.Substring(0, Math.Min(docScanData.Data.GovernmentID.Length, 20)).Replace(" ", "-") + "_exp_" + docScanData.Data.ExpiryDate.ToShortDateString.Replace("/", "-")
 
                 'get Cropped image, should be capped already by the imageData parser
                 If Not String.IsNullOrWhiteSpace(docScanData.Data.CroppedImageData) Then 'avoid log of image empty
