@@ -107,6 +107,7 @@ Partial Module Main
 					If (key = g_ImageFilenameCroppedID) AndAlso (g_croppedIDSettings.StoreImage) Then
 						If myInfo.ContactSys < 1 Then
 							Log.WriteLine("[Async Doc Scanner Argument Exception]: Current user logged out mid processing")
+							Continue For
 						End If
 						If preImage IsNot Nothing Then
 							' The existing image is kept and the new one dropped when its ImageSys
@@ -143,6 +144,7 @@ Partial Module Main
 					ElseIf (key = g_ImageFilenameID) AndAlso (g_frontIDSettings.StoreImage) Then
 						If myInfo.ContactSys < 1 Then
 							Log.WriteLine("[Async Doc Scanner Argument Exception]: Current user logged out mid processing")
+							Continue For
 
 						End If
 						If preImage IsNot Nothing Then
@@ -171,6 +173,7 @@ Partial Module Main
 					ElseIf (key = g_BackImageFilenameID) AndAlso (g_backIDSettings.StoreImage) Then
 						If myInfo.ContactSys < 1 Then
 							Log.WriteLine("[Async Doc Scanner Argument Exception]: Current user logged out mid processing")
+							Continue For
 						End If
 						If preImage IsNot Nothing Then
 							' Same keep-or-replace rule as the cropped slot.
@@ -272,13 +275,21 @@ Partial Module Main
 			g_TempServiceClient = New HttpClient
 
 			Log.WriteLineIf(g_EnableLog, "Temp Sensor Server Host Initialized")
-			' 100 ms interval; the timer is not started here.
+			' 100 ms interval. A previous timer is released; the new one is started here only
+			' when the previous one was still collecting a burst.
+			Dim collecting As Boolean = tempCollectionTimer IsNot Nothing AndAlso tempCollectionTimer.Enabled
+			If tempCollectionTimer IsNot Nothing Then
+				tempCollectionTimer.Stop()
+				RemoveHandler tempCollectionTimer.Elapsed, AddressOf tempCollectionTimer_Elapsed
+				tempCollectionTimer.Dispose()
+			End If
 			tempCollectionTimer = New Timers.Timer(100)
 			tempCollectionTimer.AutoReset = True
 			AddHandler tempCollectionTimer.Elapsed, AddressOf tempCollectionTimer_Elapsed
+			If collecting Then tempCollectionTimer.Start()
 		Catch ex As Exception
 			' Abort drops the host without a graceful close.
-			g_TempSensorServiceHost.Abort()
+			g_TempSensorServiceHost?.Abort()
 
 			Log.WriteLine(ex)
 
