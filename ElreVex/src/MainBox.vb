@@ -37,7 +37,7 @@ Partial Module Main
         '2. create a profile with all the current info
         '2b. create only 1 profile
 
-        Dim intResError As Integer = 0
+        Dim intResError As Integer = -1
         Dim strProfileName As String = "Converted Profile"
         Dim intOrgSys As Integer = g_OrganizationSys
         ' Both options default to 1 when the registry has no value. The status setting defaults to
