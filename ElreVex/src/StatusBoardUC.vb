@@ -491,8 +491,10 @@ Public Class StatusBoardUC
                     ' throw, and the error is only logged, leaving every timer stopped.
                     If currentGridCount > 0 Then
                         ''Hide other grids
-                        tableLayoutPanelMain.ColumnStyles(m_groupIndex).SizeType = SizeType.Absolute
-                        tableLayoutPanelMain.ColumnStyles(m_groupIndex).Width = 0
+                        If m_groupIndex < tableLayoutPanelMain.ColumnStyles.Count Then
+                            tableLayoutPanelMain.ColumnStyles(m_groupIndex).SizeType = SizeType.Absolute
+                            tableLayoutPanelMain.ColumnStyles(m_groupIndex).Width = 0
+                        End If
                         tableLayoutPanelMain.ColumnStyles(0).SizeType = SizeType.Percent
                         tableLayoutPanelMain.ColumnStyles(0).Width = 100
                         m_groupIndex = 0
@@ -651,10 +653,9 @@ Public Class StatusBoardUC
         view.Sort = m_groupByField
         Dim distinctValues As DataTable = view.ToTable(True, m_groupByField)
 
-        ' With only one distinct value, the panel layout is left as it is and a single grid is
-        ' filled. With no rows, the fill loop does nothing and existing grids keep their previous
-        ' data.
-        If distinctValues.Rows.Count > 1 Then
+        ' With at most one distinct value and at most one grid, the panel layout is left as it is
+        ' and a single grid is filled. With no rows, the first grid is bound to the empty table.
+        If distinctValues.Rows.Count > 1 OrElse currentGridCount > 1 Then
             If currentGridCount = 0 Then
                 ' The first time through, the designer's row and column styles are replaced by one
                 ' row that takes 100% of the height.
@@ -664,7 +665,7 @@ Public Class StatusBoardUC
                 tableLayoutPanelMain.RowStyles.Add(New RowStyle(SizeType.Percent, 100))
             End If
 
-            tableLayoutPanelMain.ColumnCount = distinctValues.Rows.Count
+            tableLayoutPanelMain.ColumnCount = Math.Max(distinctValues.Rows.Count, 1)
             If distinctValues.Rows.Count > currentGridCount Then
                 If m_groupType = GroupingType.GroupColumnRepeat Then
                     For i As Integer = 0 To (distinctValues.Rows.Count - currentGridCount - 1)
@@ -678,7 +679,7 @@ Public Class StatusBoardUC
                     ' the rest are collapsed to zero width.
                     For i As Integer = 0 To (distinctValues.Rows.Count - currentGridCount - 1)
                         ''Hide other grids
-                        If m_groupIndex = i Then
+                        If m_groupIndex = currentGridCount + i Then
                             tableLayoutPanelMain.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(SizeType.Percent, 100))
                         Else
                             tableLayoutPanelMain.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(SizeType.Absolute, 0))
@@ -693,7 +694,7 @@ Public Class StatusBoardUC
             End If
 
             ''Remove extra controls
-            While distinctValues.Rows.Count < currentGridCount
+            While Math.Max(distinctValues.Rows.Count, 1) < currentGridCount
                 ' Extra grids are removed from the end together with their column style. Disposing
                 ' a control also removes it from the panel.
                 tableLayoutPanelMain.ColumnStyles.RemoveAt(currentGridCount - 1)
@@ -735,6 +736,9 @@ FillGrids:
             End If
 
         Next
+        If distinctValues.Rows.Count = 0 AndAlso m_groupgrids.Count > 0 Then
+            FillGroupGrid(m_groupgrids(0), dt)
+        End If
     End Sub
 
     ''' <summary>
