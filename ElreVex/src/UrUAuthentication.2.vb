@@ -54,8 +54,10 @@ Public Class UrUAuthentication
 
             ' The same raw image bytes go either to the web service for identify or to
             ' SampleCaptured for enroll.
-            Dim bitmap As Bitmap = ConvertSampleToBitmap(Sample)
-            Dim rawImage As Byte() = ImageProcessor.GetBytesFromImage(bitmap)
+            Dim rawImage As Byte()
+            Using bitmap As Bitmap = ConvertSampleToBitmap(Sample)
+                rawImage = ImageProcessor.GetBytesFromImage(bitmap)
+            End Using
 
             ' Login has been requested
             If doIdentify = True Then
