@@ -47,6 +47,7 @@ Public Class UrUAuthentication
 
             Dim bitmap As System.Drawing.Bitmap = ConvertSampleToBitmap(Sample)
             Dim ImageBytes() As Byte = ImageProcessor.GetBytesFromImage(bitmap)
+            If bitmap IsNot Nothing Then bitmap.Dispose()
 
             If identifyLogin Then
                 Try
