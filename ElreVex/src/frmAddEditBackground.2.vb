@@ -117,8 +117,16 @@ Public Class frmAddEditBackground
                         ' The preview is always rebuilt from the unmodified original in Tag, so
                         ' repeated opacity changes never compound. For example, 50 then 80 gives
                         ' 80, not 40.
+                        Dim oldTagImage As System.Drawing.Image = TryCast(PictureBoxBackground.Tag, System.Drawing.Image)
+                        Dim oldPBImage As System.Drawing.Image = PictureBoxBackground.Image
                         PictureBoxBackground.Tag = BackgroundOriginalImageObject
                         PictureBoxBackground.Image = GlobalMessages.GenerateImageWithOpacity(BackgroundOriginalImageObject, BackgroundOpacity, PictureBoxBackground.Width, PictureBoxBackground.Height, ResizeImageModes.Zoom)
+                        If oldPBImage IsNot Nothing AndAlso (BackgroundImageObject Is Nothing OrElse oldPBImage.GetHashCode() <> BackgroundImageObject.GetHashCode()) Then
+                            oldPBImage.Dispose()
+                        End If
+                        If oldTagImage IsNot Nothing AndAlso (BackgroundOriginalImageObject Is Nothing OrElse oldTagImage.GetHashCode() <> BackgroundOriginalImageObject.GetHashCode()) Then
+                            oldTagImage.Dispose()
+                        End If
                         txtOpacity.Text = BackgroundOpacity.ToString
                         txtOpacity.Enabled = True
                         lblNotAvailable.Visible = False
@@ -200,6 +208,16 @@ Public Class frmAddEditBackground
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         Try
             DialogResult = System.Windows.Forms.DialogResult.Cancel
+            Dim oldTagImage As System.Drawing.Image = TryCast(PictureBoxBackground.Tag, System.Drawing.Image)
+            Dim oldPBImage As System.Drawing.Image = PictureBoxBackground.Image
+            PictureBoxBackground.Tag = Nothing
+            PictureBoxBackground.Image = Nothing
+            If oldPBImage IsNot Nothing AndAlso (BackgroundImageObject Is Nothing OrElse oldPBImage.GetHashCode() <> BackgroundImageObject.GetHashCode()) Then
+                oldPBImage.Dispose()
+            End If
+            If oldTagImage IsNot Nothing AndAlso (BackgroundOriginalImageObject Is Nothing OrElse oldTagImage.GetHashCode() <> BackgroundOriginalImageObject.GetHashCode()) Then
+                oldTagImage.Dispose()
+            End If
         Catch ex As Exception
             Main.Log.WriteLine(ex)
         End Try
