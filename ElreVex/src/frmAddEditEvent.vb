@@ -190,7 +190,7 @@ Public Class frmAddEditEvent
         Try
             Me.lblError.Text = String.Empty
 
-            Dim titleForm As New frmEventTitle With {
+            Using titleForm As New frmEventTitle With {
                 .SelectedResource = Me.SelectedResource,
                 .SelectedEvent = Me.SelectedEvent
             }
@@ -218,6 +218,7 @@ Public Class frmAddEditEvent
                         Me.btnEventDescription.Text = IIf(titleForm.EventFieldValue = "", Me.m_DescriptionDefaultText, titleForm.EventFieldValue)
                 End Select
             End If
+            End Using
         Catch ex As Exception
             Main.Log.WriteLine(ex)
         End Try
@@ -228,7 +229,7 @@ Public Class frmAddEditEvent
             Me.lblError.Text = String.Empty
 
             Me.m_selectedButton = Buttons.EventDuration
-            Dim _frmEventDuration As New frmEventDuration With {
+            Using _frmEventDuration As New frmEventDuration With {
                 .SelectedResource = Me.SelectedResource,
                 .SelectedEvent = Me.SelectedEvent
             }
@@ -239,6 +240,7 @@ Public Class frmAddEditEvent
                     Me.btnEventDuration.Text = String.Format("{0} {1} - {2} {3}", Me.SelectedEvent.StartDateTime.ToShortDateString(), Me.SelectedEvent.StartDateTime.ToShortTimeString(), Me.SelectedEvent.EndDateTime.ToShortDateString(), Me.SelectedEvent.EndDateTime.ToShortTimeString())
                 End If
             End If
+            End Using
         Catch ex As Exception
             Main.Log.WriteLine(ex)
         End Try
@@ -248,7 +250,7 @@ Public Class frmAddEditEvent
         Try
             Me.lblError.Text = String.Empty
             Me.m_selectedButton = Buttons.EventPeople
-            Dim _frmEventPeople As New frmEventPeople With {
+            Using _frmEventPeople As New frmEventPeople With {
                 .SelectedResource = Me.SelectedResource,
                 .SelectedEvent = Me.SelectedEvent
             }
@@ -282,6 +284,7 @@ Public Class frmAddEditEvent
                     Me.btnEventPeople.Text = Me.m_PeopleDefaultText
                 End If
             End If
+            End Using
         Catch ex As Exception
             Main.Log.WriteLine(ex)
         End Try
