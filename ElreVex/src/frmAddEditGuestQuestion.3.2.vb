@@ -130,7 +130,7 @@ Partial Public Class frmAddEditGuestQuestion
             ' The option list may hold an item whose Tag is not a BDCustomColumnOptions, and such
             ' an item cannot be edited. AndAlso stops SelectedIndices(0) from being read when
             ' nothing is selected.
-            btnCustomOptionEdit.Enabled = lstOptions.SelectedIndices.Count > 0 AndAlso DirectCast(lstOptions.Items.Item(lstOptions.SelectedIndices(0)).Tag, BasicData.BDCustomColumnOptions) IsNot Nothing
+            btnCustomOptionEdit.Enabled = lstOptions.SelectedIndices.Count > 0 AndAlso TryCast(lstOptions.Items.Item(lstOptions.SelectedIndices(0)).Tag, BasicData.BDCustomColumnOptions) IsNot Nothing
             btnCustomOptionDelete.Enabled = btnCustomOptionEdit.Enabled
             ' Up is disabled on the first row and Down on the last. Both depend on the short
             ' circuit above for the empty selection.
