@@ -69,13 +69,15 @@ Partial Public Class frmAddEditGuestQuestion
             ' RunWorkerCompleted as e.Error.
             Task.WaitAll(tasks.ToArray)
 
-            CustomColumns = (From x In CustomColumns
+            If CurrentQuestion IsNot Nothing Then
+                CustomColumns = (From x In CustomColumns
                              Where x.FileSys > 0 AndAlso
                                ((CurrentQuestion.AllowHTML AndAlso x.ColumnCategorySys = eColumnCategorySys_Text) OrElse
                                 (CurrentQuestion.AllowRichText AndAlso x.ColumnCategorySys = eColumnCategorySys_FilePDF) OrElse
                                 (CurrentQuestion.QuestionRenderTypeSys = eQuestionRenderTypeSys_GuestAgreement AndAlso x.ColumnCategorySys = eColumnCategorySys_FilePDF)
                                )).
                              ToList
+            End If
 
 
         End If
