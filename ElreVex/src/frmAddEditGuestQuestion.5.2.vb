@@ -22,6 +22,9 @@ Partial Public Class frmAddEditGuestQuestion
         Dim column As BDCustomColumns = CurrentCustomColumn
         lblDefaultValue.Text = "Default Value:"
         If column IsNot Nothing Then
+            For Each ctl As Control In pnlDefaultValue.Controls.OfType(Of Control)().Where(Function(c) TypeOf c Is RadioButton OrElse TypeOf c Is DateTimePicker OrElse c Is txtDefaultValue).ToList()
+                ctl.Dispose()
+            Next
             pnlDefaultValue.Controls.Clear()
             Select Case column.SettingValueType
                 Case DAEIOBoard.SettingValueTypes.Boolean
@@ -247,10 +250,9 @@ Partial Public Class frmAddEditGuestQuestion
                 ofdFileUpload.Filter = "All Files|*.*"
             End If
             If ofdFileUpload.ShowDialog = Windows.Forms.DialogResult.OK Then
-                ' defaultValue holds the full local path, not the stored file name.
-                defaultValue = ofdFileUpload.FileName
-
                 If column.SettingValueType = DAEIOBoard.SettingValueTypes.Video Then
+                    ' defaultValue holds the full local path, not the stored file name.
+                    defaultValue = ofdFileUpload.FileName
                     txtVideoLocation.Text = ofdFileUpload.FileName
                 Else
                     fileData = LoadFile(ofdFileUpload.FileName)
@@ -264,6 +266,8 @@ Partial Public Class frmAddEditGuestQuestion
                         column.FileSys = 0
                     End If
 
+                    ' defaultValue holds the full local path, not the stored file name.
+                    defaultValue = ofdFileUpload.FileName
                     ' Clearing File makes the background load fetch the new file from the server
                     ' rather than showing the old one.
                     column.File = Nothing 'to reload 
@@ -398,6 +402,7 @@ Partial Public Class frmAddEditGuestQuestion
                 lvi = New ListViewItem
                 UpdateHereToSeeProfileListViewItem(lvi, guestHereToSeeProfile)
                 lvi.Tag = Main.AddEditGuestContactToSeeOptions.HereToSeeProfile
+                HereToSeeProfiles.Add(Main.AddEditGuestContactToSeeOptions.HereToSeeProfile)
                 lstHereToSeeProfiles.Items.Add(lvi)
             Else
                 UpdateHereToSeeProfileListViewItem(lvi, guestHereToSeeProfile)
