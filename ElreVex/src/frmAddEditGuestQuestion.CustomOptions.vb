@@ -392,7 +392,11 @@ Partial Public Class frmAddEditGuestQuestion
         Dim customColumn As BDCustomColumns = Me.CurrentCustomColumn
         lblDefaultValue.Text = "Default Value:"
         If customColumn IsNot Nothing Then
+            Dim oldEditors As List(Of Control) = pnlDefaultValue.Controls.Cast(Of Control)().Where(Function(c) TypeOf c Is RadioButton OrElse TypeOf c Is DateTimePicker OrElse c Is txtDefaultValue).ToList()
             pnlDefaultValue.Controls.Clear()
+            For Each oldEditor As Control In oldEditors
+                oldEditor.Dispose()
+            Next
 
             Select Case customColumn.SettingValueType
                 Case SettingValueTypes.Boolean
