@@ -67,7 +67,8 @@ Partial Public Class frmAddEditGuestQuestion
     ''' <summary>
     ''' A video is only referenced by its local path in txtVideoLocation, with no size check or
     ''' upload. A document or web page is read, limited to 1 MB and stored through daBoard right
-    ''' away, before the form is saved. defaultValue takes the full local path in both cases.
+    ''' away, before the form is saved. defaultValue takes the full local path in both cases, for a
+    ''' document only once it is stored.
     ''' </summary>
     Private Sub btnFileUpload_Click(sender As Object, e As EventArgs) Handles btnWebPageViewerUpload.Click, btnAgreementUpload.Click, btnVideoBrowse.Click
         Dim lcBytes() As Byte = Nothing
@@ -95,8 +96,8 @@ Partial Public Class frmAddEditGuestQuestion
             End If
 
             If ofdFileUpload.ShowDialog() = DialogResult.OK Then
-                defaultValue = ofdFileUpload.FileName()
                 If lcCustomColumn.SettingValueType = ENSettingValueType.SVT_GuestVideo Then
+                    defaultValue = ofdFileUpload.FileName()
                     txtVideoLocation.Text = ofdFileUpload.FileName
                 Else
                     lcBytes = LoadFile(ofdFileUpload.FileName)
@@ -113,6 +114,7 @@ Partial Public Class frmAddEditGuestQuestion
                     Else
                         lcCustomColumn.FileSys = 0
                     End If
+                    defaultValue = ofdFileUpload.FileName()
                     ' Dropping File means the download handler exits until File is set again, so
                     ' bytes from an earlier upload are never saved by mistake.
                     lcCustomColumn.File = Nothing
@@ -269,6 +271,7 @@ Partial Public Class frmAddEditGuestQuestion
                 lvi = New ListViewItem()
                 UpdateHereToSeeProfileListViewItem(lvi, guestHereToSeeProfile)
                 lvi.Tag = Main.AddEditGuestContactToSeeOptions.HereToSeeProfile
+                HereToSeeProfiles.Add(Main.AddEditGuestContactToSeeOptions.HereToSeeProfile)
                 lstHereToSeeProfiles.Items.Add(lvi)
             Else
                 UpdateHereToSeeProfileListViewItem(lvi, guestHereToSeeProfile)
@@ -458,6 +461,7 @@ Partial Public Class frmAddEditGuestQuestion
         ' views.
         myNewBackgroundBrush = New SolidBrush(Color.FromArgb(8, 65, 120))
         e.Graphics.FillRectangle(myNewBackgroundBrush, e.Bounds)
+        CType(myNewBackgroundBrush, IDisposable).Dispose()
         e.Graphics.DrawString(e.Header.Text, e.Font,
             Brushes.White,
             e.Bounds)
@@ -467,6 +471,7 @@ Partial Public Class frmAddEditGuestQuestion
         Dim myNewBackgroundBrush As Object
         myNewBackgroundBrush = New SolidBrush(Color.FromArgb(8, 65, 120))
         e.Graphics.FillRectangle(myNewBackgroundBrush, e.Bounds)
+        CType(myNewBackgroundBrush, IDisposable).Dispose()
         e.Graphics.DrawString(e.Header.Text, e.Font,
             Brushes.White,
             e.Bounds)
