@@ -1145,7 +1145,7 @@ Partial Class frmAddEditGuestQuestion
         'btnVideoClear
         '
         Me.btnVideoClear.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(28, Byte), Integer), CType(CType(23, Byte), Integer))
-        Me.btnVideoClear.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnVideoClear.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnVideoClear.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.btnVideoClear.FlatAppearance.BorderSize = 0
         Me.btnVideoClear.FlatStyle = System.Windows.Forms.FlatStyle.Flat
