@@ -108,7 +108,10 @@ Public Class frmAddEditGuestQuestionDecision
                 If Me.CurrentQuestion.NextQuestionSys IsNot Nothing Then
                     nextQuestionSys = Me.CurrentQuestion.NextQuestionSys
                     If Me.CurrentQuestion.NextQuestionSys > 0 Then
-                        nextQuestionText = (From q In Me.Questions Where q.QuestionSys = Me.CurrentQuestion.NextQuestionSys).SingleOrDefault.QuestionText
+                        Dim targetQuestion As BDQuestion = (From q In Me.Questions Where q.QuestionSys = Me.CurrentQuestion.NextQuestionSys).SingleOrDefault
+                        If targetQuestion IsNot Nothing AndAlso getNextQuestionSys(targetQuestion.QuestionText) = targetQuestion.QuestionSys.ToString Then
+                            nextQuestionText = targetQuestion.QuestionText
+                        End If
                     End If
                 End If
         End Select
