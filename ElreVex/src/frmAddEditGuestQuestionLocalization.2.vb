@@ -15,6 +15,7 @@ Public Class frmAddEditGuestQuestionLocalization
     Private Sub frmAddEditGuestQuestionLocalization_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             lblError.Text = ""
+            If Not CurrentQuestion Is Nothing Then blnCanUseOptionsCaption = (Not CurrentQuestion.OptionsCaption Is Nothing)
             LoadLocalizations()
             globalClass.ResizeFormControls(Me, 16)
             ' This runs after LoadLocalizations, so it overrides any enabled state the selection
@@ -222,12 +223,15 @@ Public Class frmAddEditGuestQuestionLocalization
                 If CurrentQuestion.QuestionSys > 0 Then
                     Dim qData As DataSet = daBoard.GetQuestionLocalization(CurrentQuestion.QuestionSys, CurrentQuestion.CustomColumn.OrganizationSys, g_ActiveLocalization.LocaleSys)
 
-                    If Not qData Is Nothing AndAlso qData.Tables.Count > 0 Then
+                    If Not qData Is Nothing AndAlso qData.Tables.Count > 0 AndAlso qData.Tables(0).Rows.Count > 0 Then
                         txtLocalizedQuestion.Text = CStr(qData.Tables(0).Rows(0).Item("LocalizedQuestionText"))
 
                         If blnCanUseOptionsCaption Then
                             txtLocalizedCaption.Text = CStr(qData.Tables(0).Rows(0).Item("LocalizedOptionsCaption"))
                         End If
+                    Else
+                        txtLocalizedQuestion.Text = ""
+                        txtLocalizedCaption.Text = ""
                     End If
                 End If
 
