@@ -24,6 +24,7 @@ Public Class frmAddEditGuestQuestionLocalization
     Private Sub frmAddEditGuestQuestionLocalization_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             lblError.Text = ""
+            If CurrentQuestion IsNot Nothing Then blnCanUseOptionsCaption = (CurrentQuestion.OptionsCaption IsNot Nothing)
             LoadLocalizations()
             globalClass.SetControlsTransparent(Me)
             globalClass.ResizeFormControls(Me, 16.0F)
@@ -224,10 +225,12 @@ Public Class frmAddEditGuestQuestionLocalization
                 'Get values
                 If CurrentQuestion.QuestionSys > 0 Then
                     Dim ds As DataSet = daBoard.GetQuestionLocalization(CurrentQuestion.QuestionSys, CurrentQuestion.CustomColumn.OrganizationSys, g_ActiveLocalization.LocaleSys)
-                    If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
-                        txtLocalizedQuestion.Text = CType(ds.Tables(0).Rows(0).Item("LocalizedQuestionText"), String)
+                    txtLocalizedQuestion.Text = ""
+                    txtLocalizedCaption.Text = ""
+                    If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
+                        txtLocalizedQuestion.Text = Convert.ToString(ds.Tables(0).Rows(0).Item("LocalizedQuestionText"))
                         If blnCanUseOptionsCaption Then
-                            txtLocalizedCaption.Text = CType(ds.Tables(0).Rows(0).Item("LocalizedOptionsCaption"), String)
+                            txtLocalizedCaption.Text = Convert.ToString(ds.Tables(0).Rows(0).Item("LocalizedOptionsCaption"))
                         End If
                     End If
                 End If
