@@ -143,8 +143,9 @@ Public Class frmAddEditGuestQuestionOption
             Else
                 txtLocalizedName.Enabled = True
                 If CurrentCustomColumnOption.CustomColumnOptionSys > 0 Then
+                    txtLocalizedName.Text = ""
                     Dim dsQuestion = daBoard.GetCustomColumnOptionLocalization(CurrentCustomColumnOption.CustomColumnOptionSys, CurrentCustomColumnOption.OrganizationSys, g_ActiveLocalization.LocaleSys)
-                    If dsQuestion IsNot Nothing AndAlso dsQuestion.Tables.Count > 0 Then
+                    If dsQuestion IsNot Nothing AndAlso dsQuestion.Tables.Count > 0 AndAlso dsQuestion.Tables(0).Rows.Count > 0 AndAlso Not IsDBNull(dsQuestion.Tables(0).Rows(0)("LocalizedOptionName")) Then
                         ' Only the first returned row's translation is shown.
                         txtLocalizedName.Text = CStr(dsQuestion.Tables(0).Rows(0)("LocalizedOptionName"))
                     End If
