@@ -164,10 +164,10 @@ Public Class frmAddEditGuestQuestionOption
             Else
                 txtLocalizedName.Enabled = True
                 If Me.CurrentCustomColumnOption.CustomColumnOptionSys > 0 Then
+                    txtLocalizedName.Clear()
                     Dim ds = Main.daBoard.GetCustomColumnOptionLocalization(Me.CurrentCustomColumnOption.CustomColumnOptionSys, Me.CurrentCustomColumnOption.OrganizationSys, g_ActiveLocalization.LocaleSys)
-                    If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
-                        ' If the first table has no rows, this line throws. The exception is
-                        ' logged and the box keeps its previous text.
+                    If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
+                        ' If the first table has no rows, the box stays empty.
                         txtLocalizedName.Text = ds.Tables(0).Rows(0)("LocalizedOptionName")
                     End If
                 End If
