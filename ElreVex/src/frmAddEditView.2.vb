@@ -12,6 +12,7 @@ Partial Public Class frmAddEditView
         Try
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
             If Not checks() Then
+                Me.Cursor = System.Windows.Forms.Cursors.Default
                 Return
             End If
 
@@ -26,6 +27,7 @@ Partial Public Class frmAddEditView
 
             If bHaveVisibleColumn = False Then
                 RelayFormApp.AdvMessageBox.Show(GlobalMessages.GetText(GlobalMessages.PromptMessages.CannotSaveWithoutColumns), "Error", HelperLibrary.AdvMessageBoxIcon.Exclamation)
+                Me.Cursor = System.Windows.Forms.Cursors.Default
                 Return
             End If
 
@@ -151,12 +153,14 @@ Partial Public Class frmAddEditView
                             ' The stored data-layer error is cleared once shown, so a later save
                             ' does not report it again.
                             Main.o.DataAccess.exFromLoadSQL = Nothing
+                            Me.Cursor = System.Windows.Forms.Cursors.Default
                             Return
                         End If
                     End If
                     ' This also covers an empty result when the data layer recorded no exception.
                     If dsView Is Nothing OrElse dsView.Tables.Count = 0 Then
                         RelayFormApp.AdvMessageBox.Show(New Exception("Failed to save view data"))
+                        Me.Cursor = System.Windows.Forms.Cursors.Default
                         Return
                     End If
                 Else
@@ -396,6 +400,11 @@ Partial Public Class frmAddEditView
         Else
             ' Grouping off saves a null group scroll interval.
             groupScrollInterval = New Nullable(Of Integer)
+        End If
+
+        If rdoHTMLBoard.Checked AndAlso lstHTMLBoards.CheckedItems.Count = 0 Then
+            RelayFormApp.AdvMessageBox.Show("Please select an HTML board.", "Error", HelperLibrary.AdvMessageBoxIcon.Exclamation)
+            Return False
         End If
 
         Return True
