@@ -68,7 +68,7 @@ Partial Public Class frmAddEditView
                                     If Not rows Is Nothing And rows.Length > 0 Then
 
                                         If rows(0).Table.Columns.Contains("CustomDisplayName") Then
-                                            customName = rows(0).Item("CustomDisplayName")
+                                            customName = rows(0).Item("CustomDisplayName").ToString()
                                         End If
                                         If rows(0).Table.Columns.Contains("BackColor") Then
                                             ' A DBNull colour leaves the empty string, which the
@@ -126,7 +126,7 @@ Partial Public Class frmAddEditView
                                     If Not rows Is Nothing And rows.Length > 0 Then
 
                                         If rows(0).Table.Columns.Contains("CustomDisplayName") Then
-                                            customName = rows(0).Item("CustomDisplayName")
+                                            customName = rows(0).Item("CustomDisplayName").ToString()
                                         End If
                                         If rows(0).Table.Columns.Contains("BackColor") Then
                                             If Not IsDBNull(rows(0).Item("BackColor")) Then
@@ -218,6 +218,7 @@ Partial Public Class frmAddEditView
         End Try
     End Sub
     Private Sub dgvGroupByHeaders_CellClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+        If e.ColumnIndex < 0 Then Exit Sub
         If dgvGroupByHeaders.Columns(e.ColumnIndex).Name = "Back Color" OrElse dgvGroupByHeaders.Columns(e.ColumnIndex).Name = "Fore Color" Then
             Try
                 Dim cpf As ColorPicker = New ColorPicker()
@@ -330,8 +331,8 @@ Partial Public Class frmAddEditView
 
             If dgv.Columns(e.ColumnIndex).Name = "Custom" Then
                 Try
-                    ' Only one keyboard may be open at a time. KeyboardForm is cleared after an OK
-                    ' result so the next click can open a new one.
+                    ' Only one keyboard may be open at a time. KeyboardForm is cleared when the
+                    ' dialog closes so the next click can open a new one.
                     If KeyboardForm Is Nothing Then
                         KeyboardForm = New frmKeyBoard
                         KeyboardForm.UseStyle = False
@@ -339,8 +340,8 @@ Partial Public Class frmAddEditView
 
                         If KeyboardForm.ShowDialog = Windows.Forms.DialogResult.OK Then
                             dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = KeyboardForm.KeyboardResults
-                            KeyboardForm = Nothing
                         End If
+                        KeyboardForm = Nothing
                     End If
                 Catch ex As Exception
                     Log.WriteLine(ex)
