@@ -196,7 +196,7 @@ Partial Public Class frmAddEditView
 
         customColumnsList = DABoard.StaticListFromDataSet(Of BDCustomColumns)(Main.daBoard.SearchCustomColumns(, , , True, , , , , Main.g_OrganizationSys, , , , True))
         dataTypeFormatList = DABoard.StaticListFromDataSet(Of BDDataTypeFormats)(Main.daBoard.GetDataTypeFormats(Nothing))
-        customColumnsList.Sort(New BasicData.BDCustomColumns.NameComparer)
+        If customColumnsList IsNot Nothing Then customColumnsList.Sort(New BasicData.BDCustomColumns.NameComparer)
         If Not customColumnsList Is Nothing Then
             ' Iterate backwards so RemoveAt does not shift entries that have not been checked yet.
             For i As Integer = customColumnsList.Count - 1 To 0 Step -1
