@@ -61,7 +61,7 @@ Partial Public Class frmAddEditView
                                     ' entity, and only the first match is read.
                                     drs = dsViewGroupByHeaders.Tables(0).Select("ViewSys='" & Me.ViewId & "'" & " AND ViewGroupByTypeSys = " & Integer.Parse(CStr(cobGroupBy.SelectedItemTag)) & " AND EntitySys='" & loc.LocationSys & "'")
                                     If drs IsNot Nothing And drs.Length > 0 Then
-                                        If drs(0).Table.Columns.Contains("CustomDisplayName") Then sCaption = CStr(drs(0)("CustomDisplayName"))
+                                        If drs(0).Table.Columns.Contains("CustomDisplayName") Then sCaption = Convert.ToString(drs(0)("CustomDisplayName"))
                                         If drs(0).Table.Columns.Contains("BackColor") Then
                                             ' A null colour stays an empty string, which
                                             ' dgvGroupByHeaders_CellFormatting paints with the
@@ -108,7 +108,7 @@ Partial Public Class frmAddEditView
                                 If dsViewGroupByHeaders IsNot Nothing Then
                                     drs = dsViewGroupByHeaders.Tables(0).Select("ViewSys='" & Me.ViewId & "'" & " AND ViewGroupByTypeSys = 2" & " AND EntitySys='" & gr.GroupSys & "'")
                                     If drs IsNot Nothing And drs.Length > 0 Then
-                                        If drs(0).Table.Columns.Contains("CustomDisplayName") Then sCaption = CStr(drs(0)("CustomDisplayName"))
+                                        If drs(0).Table.Columns.Contains("CustomDisplayName") Then sCaption = Convert.ToString(drs(0)("CustomDisplayName"))
                                         If drs(0).Table.Columns.Contains("BackColor") Then
                                             If Not IsDBNull(drs(0)("BackColor")) Then sBackColor = CStr(drs(0)("BackColor"))
                                         End If
@@ -182,7 +182,7 @@ Partial Public Class frmAddEditView
 
 
     Private Sub dgvGroupByHeaders_CellClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
-        If dgvGroupByHeaders.Columns(e.ColumnIndex).Name = "Back Color" OrElse dgvGroupByHeaders.Columns(e.ColumnIndex).Name = "Fore Color" Then
+        If e.ColumnIndex >= 0 AndAlso (dgvGroupByHeaders.Columns(e.ColumnIndex).Name = "Back Color" OrElse dgvGroupByHeaders.Columns(e.ColumnIndex).Name = "Fore Color") Then
             Try
                 Dim frmColorPicker As New ColorPicker()
                 ' The picker starts from the colour the cell currently shows.
@@ -283,8 +283,8 @@ Partial Public Class frmAddEditView
                         If KeyboardForm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                             ' Only an OK result writes the typed text back to the Custom cell.
                             dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = KeyboardForm.KeyboardResults
-                            KeyboardForm = Nothing
                         End If
+                        KeyboardForm = Nothing
                     End If
                 Catch ex As Exception
                     Main.Log.WriteLine(ex)
@@ -404,7 +404,9 @@ Partial Public Class frmAddEditView
     Private Sub lstGroups_DrawColumnHeader(sender As Object, e As DrawListViewColumnHeaderEventArgs) Handles lstGroups.DrawColumnHeader
         ' Headers are painted by hand in dark blue with white text. These events are raised only
         ' while the list is owner-drawn.
-        e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(8, 65, 120)), e.Bounds)
+        Using br As New SolidBrush(Color.FromArgb(8, 65, 120))
+            e.Graphics.FillRectangle(br, e.Bounds)
+        End Using
         e.Graphics.DrawString(e.Header.Text, e.Font, Brushes.White, e.Bounds)
     End Sub
 
@@ -428,12 +430,16 @@ Partial Public Class frmAddEditView
     End Sub
 
     Private Sub lstStatuses_DrawColumnHeader(sender As Object, e As DrawListViewColumnHeaderEventArgs) Handles lstStatuses.DrawColumnHeader
-        e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(8, 65, 120)), e.Bounds)
+        Using br As New SolidBrush(Color.FromArgb(8, 65, 120))
+            e.Graphics.FillRectangle(br, e.Bounds)
+        End Using
         e.Graphics.DrawString(e.Header.Text, e.Font, Brushes.White, e.Bounds)
     End Sub
 
     Private Sub lstHTMLBoards_DrawColumnHeader(sender As Object, e As DrawListViewColumnHeaderEventArgs)
-        e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(8, 65, 120)), e.Bounds)
+        Using br As New SolidBrush(Color.FromArgb(8, 65, 120))
+            e.Graphics.FillRectangle(br, e.Bounds)
+        End Using
         e.Graphics.DrawString(e.Header.Text, e.Font, Brushes.White, e.Bounds)
     End Sub
     Private Sub lstHTMLBoards_DrawItem(sender As Object, e As DrawListViewItemEventArgs)
