@@ -125,6 +125,8 @@ Partial Public Class frmAddEditView
                         If Main.o.DataAccess.exFromLoadSQL IsNot Nothing Then
                             AdvMessageBox.Show(New Exception("Failed to save view data", Main.o.DataAccess.exFromLoadSQL))
                             Main.o.DataAccess.exFromLoadSQL = Nothing
+                        Else
+                            AdvMessageBox.Show(New Exception("Failed to save view data"))
                         End If
                         Exit Sub
                     End If
@@ -160,17 +162,6 @@ Partial Public Class frmAddEditView
                 Dim dt As DataTable = dgvColumnHeaders.DataSource
 
 
-                ' Removing a column shifts the later indexes down, so setting i to -1 makes Next
-                ' restart the scan at 0. The loop ends only after a full pass finds no hidden
-                ' column. Hidden columns are removed from the on-screen grid itself, not just left
-                ' out of the save.
-                For i As Integer = 0 To dgvColumns.Columns.Count - 1
-                    If i < dgvColumns.Columns.Count AndAlso dgvColumns.Columns(i).Visible = False Then
-                        dgvColumns.Columns.RemoveAt(i)
-                        i = -1
-                    End If
-                Next
-
                 For i As Integer = 0 To dgvColumns.Columns.Count - 1
                     If dgvColumns.Columns(i).Visible = True Then
                         isColumnVisible = True
@@ -194,7 +185,7 @@ Partial Public Class frmAddEditView
 
                         ' The width and DisplayIndex are saved exactly as the user left them in
                         ' the grid.
-                        sbQuery.AppendLine(String.Format("EXEC dbo.eb_InsertUpdateViewCustomColumns @ViewSys= {1}, @CustomColumnSys= {2}, @ColumnWidth= {3}, @ColumnDisplayOrder= {4}, @UseStatusColor= {5}, @CustomDisplayName= {6}", Nothing, Main.o.DataAccess.DBInNum(ViewId, False), Main.o.DataAccess.DBInNum(dgvColumns.Columns(i).Name, False), Main.o.DataAccess.DBInNum(dgvColumns.Columns(i).Width, False), Main.o.DataAccess.DBInNum(dgvColumns.Columns(i).DisplayIndex, False), Main.o.DataAccess.DBInNum(useStatusColor, False), Main.o.DataAccess.DBIn(customDisplayName, False, False, False, False)))
+                        sbQuery.AppendLine(String.Format("EXEC dbo.eb_InsertUpdateViewCustomColumns @ViewSys= {1}, @CustomColumnSys= {2}, @ColumnWidth= {3}, @ColumnDisplayOrder= {4}, @UseStatusColor= {5}, @CustomDisplayName= {6}", Nothing, Main.o.DataAccess.DBInNum(ViewId, False), Main.o.DataAccess.DBInNum(dgvColumns.Columns(i).Name, False), Main.o.DataAccess.DBInNum(dgvColumns.Columns(i).Width, False), Main.o.DataAccess.DBInNum(VisibleDisplayIndex(dgvColumns.Columns(i)), False), Main.o.DataAccess.DBInNum(useStatusColor, False), Main.o.DataAccess.DBIn(customDisplayName, False, False, False, False)))
 
                     End If
                 Next
@@ -225,6 +216,16 @@ Partial Public Class frmAddEditView
                 ' Every delete and insert built above goes out as one script in a single call.
                 ' Nothing here is written until this line runs.
                 Main.o.DataAccess.LoadSQLFromWeb(sbQuery.ToString)
+
+                ' Removing a column shifts the later indexes down, so setting i to -1 makes Next
+                ' restart the scan at 0. The loop ends only after a full pass finds no hidden
+                ' column. After the save, hidden columns are removed from the on-screen grid itself.
+                For i As Integer = 0 To dgvColumns.Columns.Count - 1
+                    If i < dgvColumns.Columns.Count AndAlso dgvColumns.Columns(i).Visible = False Then
+                        dgvColumns.Columns.RemoveAt(i)
+                        i = -1
+                    End If
+                Next
 
                 Cursor.Current = Cursors.Default
                 ' After a successful save, the cancel handler is reused to leave the screen.
@@ -340,9 +341,21 @@ Partial Public Class frmAddEditView
             groupScrollInterval = Nothing
         End If
 
+        If rdoHTMLBoard.Checked AndAlso lstHTMLBoards.CheckedItems.Count = 0 Then
+            AdvMessageBox.Show("Please select an HTML board.", "Error", AdvMessageBoxIcon.Error)
+            Return False
+        End If
 
         Return True
 
+    End Function
+
+    Private Function VisibleDisplayIndex(col As DataGridViewColumn) As Integer
+        Dim idx As Integer = 0
+        For Each c As DataGridViewColumn In dgvColumns.Columns
+            If c.Visible AndAlso c.DisplayIndex < col.DisplayIndex Then idx += 1
+        Next
+        Return idx
     End Function
 #End Region
 #Region "Events"
