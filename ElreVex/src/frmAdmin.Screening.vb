@@ -289,6 +289,9 @@ Partial Public Class frmAdmin
                     g_ShowCelsius = currentScreeningSettings.ShowCelcius.GetValueOrDefault()
                     Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "ScreeningAllowManualTempEntry", currentScreeningSettings.AllowManualTemperatureEntry.GetValueOrDefault())
                     g_AllowManualTempEntry = currentScreeningSettings.AllowManualTemperatureEntry.GetValueOrDefault()
+                    If Not currentScreeningSettings.TemperatureServicePort.HasValue Then
+                        currentScreeningSettings.TemperatureServicePort = 8041
+                    End If
                     Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "ScreeningTemperatureServicePort", currentScreeningSettings.TemperatureServicePort)
                     g_TemperatureServicePort = currentScreeningSettings.TemperatureServicePort.Value
 
@@ -322,6 +325,9 @@ Partial Public Class frmAdmin
                     currentScreeningSettings.FailMessageToStaff = g_ScreeningFailMessageToStaff
                     Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "LabelFailMessageToStaff", currentScreeningSettings.FailMessageToStaff)
 
+                    If currentScreeningSettings.ForwardingAddress Is Nothing Then
+                        currentScreeningSettings.ForwardingAddress = String.Empty
+                    End If
                     g_ScreeningForwardAddress = currentScreeningSettings.ForwardingAddress
                     Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "ScreeningForwardingAddress", currentScreeningSettings.ForwardingAddress)
 
