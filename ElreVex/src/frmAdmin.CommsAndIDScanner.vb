@@ -300,8 +300,9 @@ Partial Public Class frmAdmin
 
         ' Set com ports not selected to none
         If Not String.IsNullOrWhiteSpace(cboPorts1.Text) AndAlso cboPorts1.Text <> placeholder Then
-            ' Only a real port name is stored. Choosing the placeholder keeps g_Com1Port and the
-            ' Com1Port registry value as they were and only resets the option to 0. Blank text
+            ' Only a real port name is stored. Choosing the placeholder closes the slot's port
+            ' (InitializePorts no longer finds it by name), clears g_Com1Port and the Com1Port
+            ' registry value and resets the option to 0. Blank text
             ' changes nothing at all. The same rule holds for ports 2 to 4.
             g_Com1Port = cboPorts1.Text
             ' HKEY_CURRENT_USER keeps these settings separate for each Windows user account.
@@ -321,6 +322,9 @@ Partial Public Class frmAdmin
             End If
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com1Option", g_Com1Option)
         ElseIf cboPorts1.Text = placeholder Then
+            If MainScreenForm.Com1 IsNot Nothing AndAlso MainScreenForm.Com1.IsOpen Then MainScreenForm.Com1.Close()
+            g_Com1Port = ""
+            Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com1Port", g_Com1Port)
             g_Com1Option = 0
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com1Option", g_Com1Option)
         End If
@@ -341,6 +345,9 @@ Partial Public Class frmAdmin
             End If
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com2Option", g_Com2Option)
         ElseIf cboPorts2.Text = placeholder Then
+            If MainScreenForm.Com2 IsNot Nothing AndAlso MainScreenForm.Com2.IsOpen Then MainScreenForm.Com2.Close()
+            g_Com2Port = ""
+            Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com2Port", g_Com2Port)
             g_Com2Option = 0
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com2Option", g_Com2Option)
         End If
@@ -361,6 +368,9 @@ Partial Public Class frmAdmin
             End If
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com3Option", g_Com3Option)
         ElseIf cboPorts3.Text = placeholder Then
+            If MainScreenForm.Com3 IsNot Nothing AndAlso MainScreenForm.Com3.IsOpen Then MainScreenForm.Com3.Close()
+            g_Com3Port = ""
+            Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com3Port", g_Com3Port)
             g_Com3Option = 0
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com3Option", g_Com3Option)
         End If
@@ -381,6 +391,9 @@ Partial Public Class frmAdmin
             End If
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com4Option", g_Com4Option)
         ElseIf cboPorts4.Text = placeholder Then
+            If MainScreenForm.Com4 IsNot Nothing AndAlso MainScreenForm.Com4.IsOpen Then MainScreenForm.Com4.Close()
+            g_Com4Port = ""
+            Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com4Port", g_Com4Port)
             g_Com4Option = 0
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com4Option", g_Com4Option)
         End If
