@@ -56,8 +56,8 @@ Partial Public Class frmAdmin
             End If
             'This is important. If wrong credentials, program will crash.
             If (Main.g_adminUser Is Nothing) Then
-                ' This throw only ends the first Try block. The door 1 to 4 blocks below still run
-                ' and write their settings. The message is logged, not shown to the user.
+                ' This throw ends the first Try block, and its Catch then returns, so the door 1 to
+                ' 4 blocks below do not run. The message is logged, not shown to the user.
                 Throw New Exception("Invalid username and password, please validate your kiosk's credentials.")
             End If
             Main.g_DoorControl = chkDoorControl.Checked
@@ -74,6 +74,7 @@ Partial Public Class frmAdmin
         Catch ex As Exception
             ' Errors are only logged. The caller gets no signal that the first block failed.
             Main.Log.WriteLine(ex)
+            If Main.g_adminUser Is Nothing Then Return
         End Try
 
         ' Each door has its own Try, so a failure in one door still lets the later doors save.
@@ -229,7 +230,7 @@ Partial Public Class frmAdmin
             Main.g_DoorOpenTime3 = CUShort(txtDoorOpenTime3.Text)
             Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "DoorOpenTime3", Main.g_DoorOpenTime3)
 
-            Main.g_DoorOpenTime3 = CUShort(txtDoorOpenTime3.Text)
+            Main.g_EthernetRelayEndpoint3 = CUShort(Convert.ToInt16(numRelayPort3.Value))
             Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "EthernetRelayEndpoint3", Main.g_EthernetRelayEndpoint3)
 
             Main.g_DoorControlAllowPreRegVisitors3 = chkDoorControlAllowPreRegVisitors3.Checked
@@ -250,8 +251,8 @@ Partial Public Class frmAdmin
             Main.g_DoorControlAfterVisitorFail3 = chkDoorControlForVisitorFail3.Checked
             Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "DoorControlAfterVisitorFail3", Main.g_DoorControlAfterVisitorFail3)
 
-            ' Door 3's endpoint is persisted by SaveIoTDeviceSettings in the door 4 block, not in
-            ' this block.
+            ' Door 3's endpoint is written above and again by SaveIoTDeviceSettings in the door 4
+            ' block.
             Main.g_EthernetRelayEndpoint3 = CUShort(Convert.ToInt16(numRelayPort3.Value))
 
             If cbAccessIntegration3.SelectedItem IsNot Nothing Then

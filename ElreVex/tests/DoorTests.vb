@@ -47,6 +47,7 @@ Public Class DoorTests
                         Using admin As New frmAdmin
                             admin.Show()
                             PumpUntil(Function() Not Member(Of BackgroundWorker)(admin, "bwLoadTabSettings").IsBusy)
+                            CallPrivate(admin, "LoadDoorSettings") ' as its Load does; a Save follows only a load that passed the login check
                             Member(Of NumericUpDown)(admin, "numRelayPort2").Value = 2
                             CallPrivate(admin, "SaveDoorSettings")
 
