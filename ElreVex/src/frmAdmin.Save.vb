@@ -172,9 +172,11 @@ Partial Public Class frmAdmin
                     ResetLocalization()
                     ' The idle window values are copied before the timer is started or stopped, so
                     ' a restarted timer uses the new settings.
-                    MainScreenForm.IdleUpdater.IdleWaitPeriod = g_IdleWaitPeriod
-                    MainScreenForm.IdleUpdater.IdleWindowStart = g_IdleWindowStart
-                    MainScreenForm.IdleUpdater.IdleWindowEnd = g_IdleWindowEnd
+                    If MainScreenForm.IdleUpdater IsNot Nothing Then
+                        MainScreenForm.IdleUpdater.IdleWaitPeriod = g_IdleWaitPeriod
+                        MainScreenForm.IdleUpdater.IdleWindowStart = g_IdleWindowStart
+                        MainScreenForm.IdleUpdater.IdleWindowEnd = g_IdleWindowEnd
+                    End If
                     If g_EnableAutoUpdates Then
                         MainScreenForm.IdleUpdater?.StartTimer()
                     Else
