@@ -26,7 +26,7 @@ Public Class frmAdminPassword
             btnCancel.Text = GlobalMessages.GetText(GlobalMessages.ButtonMessages.Cancel)
             PanelKeyboard.Visible = True
 
-            lblMessage.Text = GlobalMessages.GetText(GlobalMessages.LabelMessages.PleaseEnterAdminPassword)
+            HandleControls()
         Catch ex As Exception
             Log.WriteLine(ex)
         End Try
