@@ -83,6 +83,13 @@ Public Class frmBase
         End Try
     End Sub
 
+    Private Function HasBackgroundImage(ByVal background As GlobalMessages.Backgrounds) As Boolean
+        Dim img As Image = GlobalMessages.GetRegistryBackgroundImage(background, False)
+        If img Is Nothing Then Return False
+        img.Dispose()
+        Return True
+    End Function
+
     Private Sub Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If (UseBackgroundImage) Then
             ' Me.Name is the name each derived form sets in its designer code, so these cases
@@ -99,25 +106,25 @@ Public Class frmBase
                          "frmGuestQuestionNumeric", "frmGuestToSee", "frmGuestToSeeButton"
                         Select Case g_GuestCurrentQuestionIndex
                             Case 1
-                                If (GlobalMessages.GetRegistryBackgroundImage(GlobalMessages.Backgrounds.Question2, False) IsNot Nothing) Then
+                                If (HasBackgroundImage(GlobalMessages.Backgrounds.Question2)) Then
                                     SetBackgroundImage(GlobalMessages.Backgrounds.Question2)
                                 Else
                                     SetBackgroundImage(m_Background)
                                 End If
                             Case 2
-                                If (GlobalMessages.GetRegistryBackgroundImage(GlobalMessages.Backgrounds.Question3, False) IsNot Nothing) Then
+                                If (HasBackgroundImage(GlobalMessages.Backgrounds.Question3)) Then
                                     SetBackgroundImage(GlobalMessages.Backgrounds.Question3)
                                 Else
                                     SetBackgroundImage(m_Background)
                                 End If
                             Case 3
-                                If (GlobalMessages.GetRegistryBackgroundImage(GlobalMessages.Backgrounds.Question4, False) IsNot Nothing) Then
+                                If (HasBackgroundImage(GlobalMessages.Backgrounds.Question4)) Then
                                     SetBackgroundImage(GlobalMessages.Backgrounds.Question4)
                                 Else
                                     SetBackgroundImage(m_Background)
                                 End If
                             Case 4
-                                If (GlobalMessages.GetRegistryBackgroundImage(GlobalMessages.Backgrounds.Question5, False) IsNot Nothing) Then
+                                If (HasBackgroundImage(GlobalMessages.Backgrounds.Question5)) Then
                                     SetBackgroundImage(GlobalMessages.Backgrounds.Question5)
                                 Else
                                     SetBackgroundImage(m_Background)
@@ -129,7 +136,7 @@ Public Class frmBase
                         Exit Select
                     Case Else
                         If (Me.Name IsNot Nothing AndAlso Me.Name = "frmGuestCancelSignIn") Then
-                            If (GlobalMessages.GetRegistryBackgroundImage(GlobalMessages.Backgrounds.CancelSignIn, False) IsNot Nothing) Then
+                            If (HasBackgroundImage(GlobalMessages.Backgrounds.CancelSignIn)) Then
                                 SetBackgroundImage(GlobalMessages.Backgrounds.CancelSignIn)
                             Else
                                 SetBackgroundImage(m_Background)
