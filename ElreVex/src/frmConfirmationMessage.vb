@@ -55,8 +55,8 @@ Public Class frmConfirmationMessage
                 '//ESCAPE KEY.
             ElseIf e.KeyValue = 27 Then
                 ' cmdNo_Click has no Handles clause, so Escape is its only caller. Setting
-                ' DialogResult closes a modal dialog, so Escape returns No while the No button
-                ' returns Cancel.
+                ' DialogResult closes a modal dialog, so Escape returns No, as the No button
+                ' does.
                 cmdNo_Click(sender, Nothing)
             End If
         Catch ex As Exception
@@ -68,7 +68,7 @@ Public Class frmConfirmationMessage
     Private Sub cmdTryAgain_Click(sender As Object, e As EventArgs) Handles cmdTryAgain.Click
         Try
             ConfirmationMessageForm = Nothing
-            Me.DialogResult = DialogResult.Cancel
+            Me.DialogResult = DialogResult.No
             Me.Close()
         Catch ex As Exception
             Log.WriteLine(ex)
