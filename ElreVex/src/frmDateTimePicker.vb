@@ -41,7 +41,7 @@ Public Class frmDateTimePicker
             Try
 
                 Main.DateTimePickerForm = New frmDateTimePicker
-                Init(Main.DateTimePickerForm, activeControl, allowNull, pickerFormat, UseStyle, backgroundImageType)
+                Init(Main.DateTimePickerForm, activeControl, allowNull, pickerFormat, UseStyle, backgroundImageType, useNewPicker, pickDOB)
                 Main.DateTimePickerForm.Show()
             Catch ex2 As Exception
                 Main.Log.WriteLine(ex2)
