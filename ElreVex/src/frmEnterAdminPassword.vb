@@ -39,7 +39,7 @@ Public Class frmEnterAdminPassword
             lblMessage.Location = New Point(0, lblMessage.Location.Y)
             txtAdminPassword.PasswordChar = "*"c
             If String.IsNullOrEmpty(g_adminMasterPassword) Then
-                g_adminMasterPassword = "0000000"
+                Log.WriteLine("No admin password configured")
             End If
         Catch ex As Exception
             Log.WriteLine(ex)
@@ -48,7 +48,7 @@ Public Class frmEnterAdminPassword
 
     Private Sub btnOK_Click(sender As Object, e As System.EventArgs) Handles btnOK.Click
         Try
-            If txtAdminPassword.Text <> g_adminMasterPassword Then
+            If String.IsNullOrEmpty(g_adminMasterPassword) OrElse txtAdminPassword.Text <> g_adminMasterPassword Then
                 AdvMessageBox.Show(GetText(PromptMessages.AdminPasswordIncorrect))
                 txtAdminPassword.Text = ""
             Else
