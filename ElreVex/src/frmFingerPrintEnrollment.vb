@@ -114,15 +114,17 @@ Public Class frmFingerPrintEnrollment
 
     ''' <summary>
     ''' This runs on every activation, so button texts and Tags are reset each time the form comes
-    ''' back to the front.
+    ''' back to the front, except Cancel while a capture is running.
     ''' </summary>
     Private Sub frmFingerPrintEnrollment_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Try
             GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.Enroll, cmdEnroll, True)
             cmdEnroll.Tag = GlobalMessages.ButtonMessages.Enroll
 
-            GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.Close, cmdCancel, True)
-            cmdCancel.Tag = GlobalMessages.ButtonMessages.Close
+            If SampleCaptured Is Nothing Then
+                GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.Close, cmdCancel, True)
+                cmdCancel.Tag = GlobalMessages.ButtonMessages.Close
+            End If
 
             GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.Save, cmdFinish, True)
             cmdFinish.Tag = GlobalMessages.ButtonMessages.Save
@@ -136,7 +138,7 @@ Public Class frmFingerPrintEnrollment
             GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.Load, cmdLoad, True)
             cmdLoad.Tag = GlobalMessages.ButtonMessages.Load
 
-            GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.SelectTheUserToEnrollFingerprintFeatureFor, lblUser, True)
+            If _SelectedUser Is Nothing OrElse _Admin Then GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.SelectTheUserToEnrollFingerprintFeatureFor, lblUser, True)
         Catch ex As Exception
             Log.WriteLine(ex)
         End Try
@@ -311,10 +313,9 @@ Public Class frmFingerPrintEnrollment
 
             LoadCurrentFingerPrint = True
 
-            numberOfGoodTemplates = numberOfGoodTemplates + 1
+            numberOfGoodTemplates = 0
 
             ClearPreviosEnrollmentData(False)
-            numberOfGoodTemplates = numberOfGoodTemplates + 1
 
             UIUpdateMessageBox(PutFingerIntoDevice)
 
@@ -723,7 +724,7 @@ Public Class frmFingerPrintEnrollment
                     If (UpdateFrameLabel IsNot Nothing) Then UpdateFrameLabel.Invoke("Sample 2 Out of 3")
                 ElseIf templateNo = 2 Then
                     If (UpdateFrameLabel IsNot Nothing) Then UpdateFrameLabel.Invoke("Sample 3 Out of 3")
-                ElseIf templateNo = 3 Then
+                ElseIf templateNo = 0 Then
                     If (UpdateFrameLabel IsNot Nothing) Then UpdateFrameLabel.Invoke("Sample 1 Out of 3")
                 End If
             End If
@@ -899,6 +900,7 @@ Public Class frmFingerPrintEnrollment
             ' Any running save, delete or load thread is stopped before the selection switches to
             ' another user.
             AbortAllThreads()
+            If FPAuthenticationHandlers.SampleCaptured IsNot Nothing Then CancelOperations()
 
             If cmboUsers.SelectedIndex <> -1 AndAlso Not cmboUsers.SelectedValue Is Nothing Then
                 cmdLoad.Enabled = True
@@ -942,6 +944,7 @@ Public Class frmFingerPrintEnrollment
             ' The delete runs on its own thread while the small boxes are cleared here. Success or
             ' failure arrives later as a message.
             ClearPreviosEnrollmentData()
+            _Imgs = Nothing
         Catch ex As Exception
             Log.WriteLine(ex)
         End Try
