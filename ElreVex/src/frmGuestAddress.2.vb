@@ -29,7 +29,7 @@ Public Class frmGuestAddress
             Else
                 ' Checks run in screen order and stop at the first empty field, so only one error
                 ' shows at a time.
-                If String.IsNullOrEmpty(txtAddress.Text) Then
+                If String.IsNullOrWhiteSpace(txtAddress.Text) Then
                     GlobalMessages.ApplySettings(GlobalMessages.TextBoxStates.Error_, txtAddress)
                     GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.EnterAddress, lblError, True)
                     ' Must be set before the timer starts, because the Tick handler restyles this
@@ -38,21 +38,21 @@ Public Class frmGuestAddress
                     timerError.Start()
                     Exit Sub
                 End If
-                If String.IsNullOrEmpty(txtCity.Text) Then
+                If String.IsNullOrWhiteSpace(txtCity.Text) Then
                     GlobalMessages.ApplySettings(GlobalMessages.TextBoxStates.Error_, txtCity)
                     GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.EnterCity, lblError, True)
                     timeoutFocus = txtCity
                     timerError.Start()
                     Exit Sub
                 End If
-                If String.IsNullOrEmpty(txtState.Text) Then
+                If String.IsNullOrWhiteSpace(txtState.Text) Then
                     GlobalMessages.ApplySettings(GlobalMessages.TextBoxStates.Error_, txtState)
                     GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.EnterState, lblError, True)
                     timeoutFocus = txtState
                     timerError.Start()
                     Exit Sub
                 End If
-                If String.IsNullOrEmpty(txtZip.Text) Then
+                If String.IsNullOrWhiteSpace(txtZip.Text) Then
                     GlobalMessages.ApplySettings(GlobalMessages.TextBoxStates.Error_, txtZip)
                     GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.EnterZip, lblError, True)
                     timeoutFocus = txtZip
