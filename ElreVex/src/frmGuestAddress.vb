@@ -29,7 +29,7 @@ Public Class frmGuestAddress
             If txtAddress.Text.Trim <> "" Or txtCity.Text.Trim <> "" Or txtState.Text.Trim <> "" Or txtZip.Text.Trim <> "" Then
                 ' Fields are checked in screen order and only the first empty one is flagged per
                 ' click. Exit Sub keeps the answer unsaved and the visitor on this form.
-                If String.IsNullOrEmpty(txtAddress.Text) Then
+                If String.IsNullOrWhiteSpace(txtAddress.Text) Then
                     ApplySettings(TextBoxStates.Error_, txtAddress)
                     ApplySettings(LabelMessages.EnterAddress, lblError, True)
                     ' Set before the timer starts because timerError_Tick reads it to restore that
@@ -37,19 +37,19 @@ Public Class frmGuestAddress
                     timeoutFocus = txtAddress
                     timerError.Start()
                     Exit Sub
-                ElseIf String.IsNullOrEmpty(txtCity.Text) Then
+                ElseIf String.IsNullOrWhiteSpace(txtCity.Text) Then
                     ApplySettings(TextBoxStates.Error_, txtCity)
                     ApplySettings(LabelMessages.EnterCity, lblError, True)
                     timeoutFocus = txtCity
                     timerError.Start()
                     Exit Sub
-                ElseIf String.IsNullOrEmpty(txtState.Text) Then
+                ElseIf String.IsNullOrWhiteSpace(txtState.Text) Then
                     ApplySettings(TextBoxStates.Error_, txtState)
                     ApplySettings(LabelMessages.EnterState, lblError, True)
                     timeoutFocus = txtState
                     timerError.Start()
                     Exit Sub
-                ElseIf String.IsNullOrEmpty(txtZip.Text) Then
+                ElseIf String.IsNullOrWhiteSpace(txtZip.Text) Then
                     ApplySettings(TextBoxStates.Error_, txtZip)
                     ApplySettings(LabelMessages.EnterZip, lblError, True)
                     timeoutFocus = txtZip
