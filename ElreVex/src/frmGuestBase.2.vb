@@ -426,11 +426,11 @@ Public Class frmGuestBase
         ' to 6 get 2 columns, 7 to 12 get 3, and 13 or more get 4.
         Dim columns As Integer = 4
         Dim rows As Integer 'Resets before every return and is calculated during sub.
-        Dim system_Longest As String = "None"
+        Dim system_Longest As String = String.Empty
 
         'Use fewer columns for low number of buttons
         If buttonCount < 4 Then
-            columns = buttonCount
+            columns = Math.Max(buttonCount, 1)
         ElseIf buttonCount < 7 Then
             columns = 2
         ElseIf buttonCount < 13 Then
@@ -484,6 +484,7 @@ Public Class frmGuestBase
         For Each btn As Button In list
             btn.Height = buttonheight
             btn.Width = buttonWidth
+            If btn.Text.Length > system_Longest.Length Then system_Longest = btn.Text
             tlpOptions.Controls.Add(btn)
         Next
 
@@ -500,8 +501,8 @@ Public Class frmGuestBase
 
         'See if we need bigger buttons and how much bigger we need.
         If list.Count > 0 Then
-            ' system_Longest is always "None" here, so that text is measured in the first button's
-            ' font.
+            ' system_Longest holds the longest button caption here, and that text is measured in
+            ' the first button's font.
             Dim System_LongestTextArea = TextRenderer.MeasureText(system_Longest, list(0).Font)
             ' For example, text 40x13 in a 100 px column with 50 px buttons gives (40/100)/(50/13)
             ' ≈ 0.10, which rounds up to 1, so the heights stay unchanged.
