@@ -159,7 +159,7 @@ Public Class frmGuestConfirmation
                     g_strSQL = g_strSQL & "@UserSys = " & o.DataAccess.DBInNum(o.CurrentUser.UserSys) & ", "
 
                     If g_GuestUserTypeOption = UserTypes.Patient Then
-                        Dim patientName = o.CurrentUser.GuestName
+                        Dim patientName = o.CurrentUser.GuestName.Trim()
 
                         ' The name is split at the last space. For example, "Mary Ann Smith" gives
                         ' first "Mary Ann" and last "Smith". A single word such as "Cher" becomes
@@ -329,8 +329,13 @@ Public Class frmGuestConfirmation
                                             Log.WriteLine("Waiting for Doc Scanner")
                                             writeMessage = False
                                         End If
+                                        Application.DoEvents()
                                     Loop
-                                    bwDocScanner.RunWorkerAsync(imageData)
+                                    If bwDocScanner.IsBusy Then
+                                        Log.WriteLine("Doc Scanner still busy, image data not sent")
+                                    Else
+                                        bwDocScanner.RunWorkerAsync(imageData)
+                                    End If
                                 End If
                             ElseIf o.CurrentUser.GemaltoDataSent Is Nothing Then
                                 Log.WriteLine("[CR5400] o.CurrentUser.GemaltoDataSent was Nothing")
@@ -602,7 +607,7 @@ Public Class frmGuestConfirmation
 
                 ' If UserID as changed, update the UserID as the student ID
                 Try
-                    If o.CurrentUser.LoggedIn AndAlso o.CurrentUser.UserSys > 0 AndAlso Trim(o.CurrentUser.UserID) <> "" AndAlso IsNumeric(o.CurrentUser.UserID) <> o.CurrentUser.UserSys AndAlso o.CurrentUser.UserIdChanged Then
+                    If o.CurrentUser.LoggedIn AndAlso o.CurrentUser.UserSys > 0 AndAlso Trim(o.CurrentUser.UserID) <> "" AndAlso (Not IsNumeric(o.CurrentUser.UserID) OrElse CDbl(o.CurrentUser.UserID) <> o.CurrentUser.UserSys) AndAlso o.CurrentUser.UserIdChanged Then
                         g_strSQL = "EXEC eb_UpdateUserID "
                         g_strSQL = g_strSQL & "@UserSys = " & o.DataAccess.DBInNum(o.CurrentUser.UserSys) & ", "
                         g_strSQL = g_strSQL & "@UserID = " & o.DataAccess.DBIn(o.CurrentUser.UserID)
@@ -714,6 +719,7 @@ Public Class frmGuestConfirmation
                         Log.WriteLine("Waiting for Doc Scanner before printing")
                         writeMessage = False
                     End If
+                    Application.DoEvents()
                 Loop
 
                 ' Sign-outs and failed screenings end here with a door access check and a log-off;
