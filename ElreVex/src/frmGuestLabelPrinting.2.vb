@@ -45,7 +45,7 @@ Public Class frmGuestLabelPrinting
             GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.Printer, lblPrinter, True)
 
             cmdPrint.Tag = GlobalMessages.ButtonMessages.Print
-            cmdClose.Tag = GlobalMessages.ButtonMessages.Close
+            cmdClose.Tag = GlobalMessages.ButtonMessages.Done
             
             FillPrintersCombo()
             cmbPrinter.SelectedItem = g_LabelPrintingPrinterName
@@ -379,7 +379,7 @@ Public Class frmGuestLabelPrinting
     End Sub
 
     Public Shared Function CheckErrors(Optional checkIsPrinterConnected As Boolean = True, Optional throwException As Boolean = False) As String
-        Return CheckErrors(g_LabelPrintingPrinterName, checkIsPrinterConnected, False)
+        Return CheckErrors(g_LabelPrintingPrinterName, checkIsPrinterConnected, throwException)
     End Function
 
     ''' <summary>
