@@ -27,7 +27,7 @@ Public Class frmGuestLabelPrinting
 
             ' For automatic Multilingual translation
             cmdPrint.Tag = GlobalMessages.ButtonMessages.Print
-            cmdClose.Tag = GlobalMessages.ButtonMessages.Close
+            cmdClose.Tag = GlobalMessages.ButtonMessages.Done
 
             ' The combo must be filled before the saved printer can be selected.
             FillPrintersCombo()
@@ -392,7 +392,7 @@ Public Class frmGuestLabelPrinting
     End Sub
 
     Public Shared Function CheckErrors(Optional ByVal checkIsPrinterConnected As Boolean = True, Optional ByVal throwException As Boolean = False) As String
-        Return CheckErrors(g_LabelPrintingPrinterName.Replace(" (DYMO Native)", ""), checkIsPrinterConnected, False)
+        Return CheckErrors(g_LabelPrintingPrinterName.Replace(" (DYMO Native)", ""), checkIsPrinterConnected, throwException)
     End Function
 
     ''' <summary>
