@@ -171,6 +171,7 @@ Public Class frmGuestLogin
             End If
 
             Dim subkeyNames() As String = regkey.GetSubKeyNames()
+            regkey.Close()
             If subkeyNames.Length <= 0 Then
                 Me.cmdLanguageSelect.Visible = False
                 Exit Sub
@@ -470,7 +471,7 @@ Public Class frmGuestLogin
     Private Sub StartTimer()
         ' No countdown runs when the timeout is zero or negative, when this screen is the start-up
         ' screen, or when the back button is hidden.
-        If Not Main.g_GuestQuestionTimeout <= 0 AndAlso Not g_StartUpForm.ToLower = "guest login" AndAlso Not g_StartUpForm.ToLower = "visitor login" AndAlso Not g_GuestSignInHideBackButton Then
+        If Not Main.g_GuestQuestionTimeout <= 0 AndAlso Not LCase(g_StartUpForm) = "guest login" AndAlso Not LCase(g_StartUpForm) = "visitor login" AndAlso Not g_GuestSignInHideBackButton Then
             Me.lblFormTimeout.Text = Main.g_GuestQuestionTimeout
             Me.lblFormTimeout.Visible = True
             Me.tmrFormTimeout.Enabled = True
