@@ -250,6 +250,7 @@ Public Class frmGuestLogin
             End If
 
             localizationKeys = regKey.GetSubKeyNames
+            regKey.Close()
 
             ' Each subkey name is a locale identifier. Names with no match in colAvailableLocales
             ' are skipped.
@@ -681,7 +682,7 @@ Public Class frmGuestLogin
 
         ' The countdown runs only with a positive timeout, when this form is not the start-up
         ' screen, and when the back button is visible.
-        If g_GuestQuestionTimeout > 0 AndAlso g_StartUpForm.ToLower <> "guest login" AndAlso g_StartUpForm.ToLower <> "visitor login" AndAlso Not g_GuestSignInHideBackButton Then
+        If g_GuestQuestionTimeout > 0 AndAlso (g_StartUpForm Is Nothing OrElse (g_StartUpForm.ToLower <> "guest login" AndAlso g_StartUpForm.ToLower <> "visitor login")) AndAlso Not g_GuestSignInHideBackButton Then
             Me.lblFormTimeout.Text = CInt(g_GuestQuestionTimeout).ToString
             Me.lblFormTimeout.Visible = True
             Me.tmrFormTimeout.Enabled = True
@@ -712,7 +713,7 @@ Public Class frmGuestLogin
         If errorDisplayTicks > 0 Then
             errorDisplayTicks -= 1
         ElseIf errorDisplayTicks = 0 Then
-            GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.WelcomeGuest, lblScanYourIDOrPressSignInToBegin, True)
+            GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.ScanYourIDOrPressSignInToBegin, lblScanYourIDOrPressSignInToBegin, True)
             errorDisplayTicks = -1
         End If
 
