@@ -216,7 +216,9 @@ Public Class frmGuestPictureWebcam
             ' must take a new one.
             If image IsNot Nothing AndAlso image.ImageData IsNot Nothing AndAlso guestPictureExistsOption <> GuestPictureExistsOptions.RequireEachTime Then
                 Dim stream As MemoryStream = New MemoryStream(image.ImageData)
-                SourceImage = CType(System.Drawing.Image.FromStream(stream), Bitmap)
+                Using loadedImage As System.Drawing.Image = System.Drawing.Image.FromStream(stream)
+                    SourceImage = New Bitmap(loadedImage)
+                End Using
                 stream.Dispose()
                 stream = Nothing
                 takePicture = False
@@ -331,6 +333,23 @@ Public Class frmGuestPictureWebcam
             Return m_sourceImage
         End Get
         Set(ByVal value As Bitmap)
+            ' NewFrame is raised on the capture thread, so the change is posted to the UI thread.
+            If Me.InvokeRequired Then
+                If Not Me.IsDisposed AndAlso Me.IsHandleCreated Then
+                    ' A frame still queued when the camera has stopped is dropped, so it cannot replace
+                    ' the picture taken.
+                    Me.BeginInvoke(New Action(Sub()
+                                                  If Me.IsDisposed OrElse Me.VideoSourcePlayer1.VideoSource Is Nothing Then
+                                                      If value IsNot Nothing Then value.Dispose()
+                                                  Else
+                                                      Me.SourceImage = value
+                                                  End If
+                                              End Sub))
+                ElseIf value IsNot Nothing Then
+                    value.Dispose()
+                End If
+                Exit Property
+            End If
             ' The picture box gets the new bitmap before the old one is disposed, so it never
             ' holds a disposed image.
             Me.currentPicture.BackgroundImage = value
@@ -345,12 +364,15 @@ Public Class frmGuestPictureWebcam
     Private Sub videoDevice_NewFrame(sender As Object, eventArgs As AForge.Video.NewFrameEventArgs) Handles videoDevice.NewFrame
         ' The frame belongs to the video source, so a clone is kept. Each new frame also replaces
         ' the still image shown after capture.
-        Me.SourceImage = DirectCast(eventArgs.Frame.Clone(), Bitmap)
+        Dim frame As Bitmap = DirectCast(eventArgs.Frame.Clone(), Bitmap)
+        Dim frameWidth As Integer = frame.Width
+        Dim frameHeight As Integer = frame.Height
+        Me.SourceImage = frame
         ' Until the first frame arrives, the size is assumed to be 160x120. Each change in frame
         ' size re-fits the player.
-        If (Me.m_VideoSourceWidth <> Me.SourceImage.Width) OrElse (Me.m_VideoSourceHeight <> Me.SourceImage.Height) Then
-            Me.m_VideoSourceWidth = Me.SourceImage.Width
-            Me.m_VideoSourceHeight = Me.SourceImage.Height
+        If (Me.m_VideoSourceWidth <> frameWidth) OrElse (Me.m_VideoSourceHeight <> frameHeight) Then
+            Me.m_VideoSourceWidth = frameWidth
+            Me.m_VideoSourceHeight = frameHeight
             Me.CorrectVideoSourcePlayerSizeAndLocation()
         End If
     End Sub
