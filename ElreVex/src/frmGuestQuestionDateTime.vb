@@ -96,7 +96,9 @@ Public Class frmGuestQuestionDateTime
                                 If g_adminUser Is Nothing AndAlso Not String.IsNullOrWhiteSpace(g_UserName) AndAlso Not String.IsNullOrWhiteSpace(g_Password) Then
                                     g_adminUser = daBoard.LoginCheck(g_UserName, g_Password, 0).ToList(Of BasicData.BDLoginCheck)().FirstOrDefault()
                                 End If
-                                caseMod.userSys = g_adminUser.UserSys
+                                If g_adminUser IsNot Nothing Then
+                                    caseMod.userSys = g_adminUser.UserSys
+                                End If
 
                                 Dim json As String = JsonConvert.SerializeObject(caseMod)
                                 response = wc.UploadString(url, "POST", json)
@@ -126,9 +128,8 @@ Public Class frmGuestQuestionDateTime
 
                                         End If
                                         b.AppendLine("")
-                                        Dim bg As JObject = JObject.Parse(response)
-
                                         Try
+                                            Dim bg As JObject = JObject.Parse(response)
 
                                             Dim records As JArray = JArray.Parse(JObject.Parse(CStr(bg("JsonResponse")))("records").ToString())
 
@@ -154,7 +155,9 @@ Public Class frmGuestQuestionDateTime
                             Catch exW As WebException
                                 Log.WriteLine("Web Error calling BGCheck endpoint " & url)
                                 If exW.Response IsNot Nothing Then
-                                    response = New IO.StreamReader(exW.Response.GetResponseStream()).ReadToEnd()
+                                    Using reader As New IO.StreamReader(exW.Response.GetResponseStream())
+                                        response = reader.ReadToEnd()
+                                    End Using
                                 End If
                                 Log.WriteLine("Result: " & response)
                             Catch ex As Exception
