@@ -329,13 +329,14 @@ Public Class frmGuestQuestionDocumentViewer
                     'prepare object for pdf viewer
                     dsfile = Main.daBoard.GetFiles(New Integer() {FileSys}, New Boolean?(True), hasError)
                     Me.selectedFile = dsfile.ToList(Of BasicData.BDFiles)().FirstOrDefault()
-                    ' FileData is set only when no error has been flagged; otherwise the file
-                    ' details are still cached, but without the downloaded bytes.
+                    ' FileData is set only when no error has been flagged. The details are cached
+                    ' only with downloaded bytes, so a failed download is tried again next time
+                    ' (GetFiles resets hasError, so the bytes are checked as well).
                     If Not hasError Then Me.selectedFile.FileData = bytePDFDocument
 
                     If Main.o.CurrentUser.Files Is Nothing Then Main.o.CurrentUser.Files = New Dictionary(Of Integer, BasicData.BDFiles)
                     ' AddOrUpdate replaces any entry already stored under this id.
-                    Main.o.CurrentUser.Files.AddOrUpdate(FileSys, Me.selectedFile)
+                    If Not hasError AndAlso bytePDFDocument IsNot Nothing Then Main.o.CurrentUser.Files.AddOrUpdate(FileSys, Me.selectedFile)
                 Finally
                     If dsfile IsNot Nothing Then
                         dsfile.Dispose()
@@ -386,6 +387,8 @@ Public Class frmGuestQuestionDocumentViewer
                 If row IsNot Nothing AndAlso Not IsDBNull(row("CustomColumnValueToDBType")) _
                                                             AndAlso Convert.ToString(row("CustomColumnValueToDBType")) <> "" Then
                     reachedLastPage = True
+                    GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.GuestDocumentViewerNext,
+                                                    Me.cmdNext, True)
                 End If
             End If
 
