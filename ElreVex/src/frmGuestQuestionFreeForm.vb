@@ -117,7 +117,7 @@ Public Class frmGuestQuestionFreeForm
                     ' Both sides are reduced to digits before comparing, so "(555) 123-4567"
                     ' matches "555.123.4567". The typed answer is checked against both the Phone
                     ' and GovernmentID columns, and only the first matching row is selected.
-                    If CompareNumbers(txtAnswer.Text, phoneSearchDS.Tables(0).Rows(i)("Phone")) OrElse CompareNumbers(txtAnswer.Text, phoneSearchDS.Tables(0).Rows(i)("GovernmentID")) Then
+                    If CompareNumbers(txtAnswer.Text, Convert.ToString(phoneSearchDS.Tables(0).Rows(i)("Phone"))) OrElse CompareNumbers(txtAnswer.Text, Convert.ToString(phoneSearchDS.Tables(0).Rows(i)("GovernmentID"))) Then
                         frmGuestSignIn.OnSelectingLoggedInVisitor(phoneSearchDS.Tables(0).Rows(i))
                         Exit For
                     End If
@@ -168,6 +168,8 @@ Public Class frmGuestQuestionFreeForm
 
         phone1 = New String(number1.Where(Function(c) Char.IsDigit(c)).ToArray())
         phone2 = New String(number2.Where(Function(c) Char.IsDigit(c)).ToArray())
+
+        If phone1.Length = 0 OrElse phone2.Length = 0 Then Return False
 
         Return phone1 = phone2
     End Function
