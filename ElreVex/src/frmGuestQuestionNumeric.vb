@@ -543,7 +543,7 @@ Public Class frmGuestQuestionNumeric
                 ' The designer places lblError above the form (Top = -25), so it is moved to the
                 ' vertical centre before it can be seen.
                 If lblError.Top < 0 Then lblError.Top = (g_ScreenHeight - lblError.Height) / 2
-                If lblError.Width < 0 Then lblError.Width = (g_ScreenWidth - lblError.Width) / 2
+                If lblError.Left < 0 Then lblError.Left = (g_ScreenWidth - lblError.Width) / 2
             End If
         End If
 
