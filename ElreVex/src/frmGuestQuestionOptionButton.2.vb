@@ -292,10 +292,10 @@ Public Class frmGuestQuestionOptionButton
         Dim txt = GetTextFromDrAnswer(drAnswer)
 
         If drAnswer IsNot Nothing AndAlso sys.HasValue Then
-            Dim bt As Button = DirectCast(tableLayoutPanelOptionButtons.Controls.Find(sys.Value.ToString, True)(0), Button)
-            OptionButton_Click(bt, EventArgs.Empty)
+            Dim bt As Button = DirectCast(tableLayoutPanelOptionButtons.Controls.Find(sys.Value.ToString, True).FirstOrDefault(), Button)
+            If bt IsNot Nothing Then OptionButton_Click(bt, EventArgs.Empty)
         ElseIf Main.g_GuestUserTypeOption = ElreVex.UserTypes.Patient AndAlso drAnswer IsNot Nothing AndAlso txt IsNot Nothing Then
-            For i As Integer = 1 To tableLayoutPanelOptionButtons.Controls.Count - 1
+            For i As Integer = If(NoneButton Is Nothing, 0, 1) To tableLayoutPanelOptionButtons.Controls.Count - 1
                 If tableLayoutPanelOptionButtons.Controls.Item(i).Text = txt Then
                     OptionButton_Click(DirectCast(tableLayoutPanelOptionButtons.Controls.Item(i), Button), EventArgs.Empty)
                     Return
