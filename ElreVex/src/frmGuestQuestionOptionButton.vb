@@ -335,11 +335,11 @@ Public Class frmGuestQuestionOptionButton
         ' configured default.
         If drAnswer IsNot Nothing AndAlso SysFromDrAnswer IsNot Nothing Then
 
-            Dim OptionButton = CType(tableLayoutPanelOptionButtons.Controls.Find(SysFromDrAnswer.Value.ToString(), True)(0), Button)
-            OptionButton_Click(OptionButton, EventArgs.Empty)
+            Dim OptionButton = CType(tableLayoutPanelOptionButtons.Controls.Find(SysFromDrAnswer.Value.ToString(), True).FirstOrDefault(), Button)
+            If OptionButton IsNot Nothing Then OptionButton_Click(OptionButton, EventArgs.Empty)
 
         ElseIf Main.g_GuestUserTypeOption = UserTypes.Patient AndAlso drAnswer IsNot Nothing AndAlso text IsNot Nothing Then
-            For i As Integer = 1 To tableLayoutPanelOptionButtons.Controls.Count - 1
+            For i As Integer = If(NoneButton Is Nothing, 0, 1) To tableLayoutPanelOptionButtons.Controls.Count - 1
                 If tableLayoutPanelOptionButtons.Controls(i).Text = text Then
                     OptionButton_Click(CType(tableLayoutPanelOptionButtons.Controls(i), Button), EventArgs.Empty)
                     Exit For
