@@ -30,6 +30,14 @@ Public Class frmGuestQuestionRadioButton
             GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.GuestRadioButtonFieldNext, cmdNext, True)
             GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.GuestRadioButtonFieldYes, rbtnYes, True)
             GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.GuestRadioButtonFieldNo, rbtnNo, True)
+            Dim rbtnChecked As RadioButton = If(rbtnYes.Checked, rbtnYes, If(rbtnNo.Checked, rbtnNo, Nothing))
+            If rbtnChecked IsNot Nothing Then
+                Dim SelectedColor As Button = New Button()
+                GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.VisitorSectionSelectedButton, SelectedColor, False)
+                rbtnChecked.BackColor = SelectedColor.BackColor
+                rbtnChecked.ForeColor = SelectedColor.ForeColor
+                SelectedColor.Dispose()
+            End If
         Catch ex As Exception
             Log.WriteLine(ex)
         End Try
@@ -108,8 +116,12 @@ Public Class frmGuestQuestionRadioButton
             ElseIf Not String.IsNullOrEmpty(Me.DefaultValue) Then
                 If Me.DefaultValue = "1" Then
                     rbtnYes.Checked = True
+                    rbtnYes.BackColor = SelectedColor.BackColor
+                    rbtnYes.ForeColor = SelectedColor.ForeColor
                 ElseIf Me.DefaultValue = "0" Then
                     rbtnNo.Checked = True
+                    rbtnNo.BackColor = SelectedColor.BackColor
+                    rbtnNo.ForeColor = SelectedColor.ForeColor
                 End If
             Else
                 rbtnYes.Checked = False
