@@ -45,8 +45,22 @@ Public Class frmGuestQuestionRadioButton
         Try
             ApplySettings(ButtonMessages.GuestRadioButtonFieldBack, cmdBack, True)
             ApplySettings(ButtonMessages.GuestRadioButtonFieldNext, cmdNext, True)
+            ' A toggle that already shows the selected colours keeps them after the normal style.
+            Dim btnSelected As New Button
+            ApplySettings(ButtonMessages.VisitorSectionSelectedButton, btnSelected, False)
+            Dim bYesSelected As Boolean = rbtnYes.Checked AndAlso rbtnYes.BackColor = btnSelected.BackColor AndAlso rbtnYes.ForeColor = btnSelected.ForeColor
+            Dim bNoSelected As Boolean = rbtnNo.Checked AndAlso rbtnNo.BackColor = btnSelected.BackColor AndAlso rbtnNo.ForeColor = btnSelected.ForeColor
             ApplySettings(ButtonMessages.GuestRadioButtonFieldYes, rbtnYes, True)
             ApplySettings(ButtonMessages.GuestRadioButtonFieldNo, rbtnNo, True)
+            If bYesSelected Then
+                rbtnYes.BackColor = btnSelected.BackColor
+                rbtnYes.ForeColor = btnSelected.ForeColor
+            End If
+            If bNoSelected Then
+                rbtnNo.BackColor = btnSelected.BackColor
+                rbtnNo.ForeColor = btnSelected.ForeColor
+            End If
+            btnSelected.Dispose()
         Catch ex As Exception
             Log.WriteLine(ex)
         End Try
@@ -121,7 +135,8 @@ Public Class frmGuestQuestionRadioButton
             Dim dr As DataRow = CurrentAnswer
 
             ' A stored answer may be "1" or "Yes", or "0" or "No". Any other value leaves both
-            ' toggles off. Only a stored answer gets the selected colours.
+            ' toggles off. A stored answer or default that checks a toggle gives it the selected
+            ' colours.
             If Not dr Is Nothing AndAlso Not IsDBNull(dr("CustomColumnValueToDBType")) Then
                 If dr("CustomColumnValueToDBType") = "1" OrElse dr("CustomColumnValueToDBType") = "Yes" Then
                     rbtnYes.Checked = True
@@ -138,8 +153,12 @@ Public Class frmGuestQuestionRadioButton
             ElseIf Not String.IsNullOrEmpty(DefaultValue) Then
                 If DefaultValue = "1" Then
                     rbtnYes.Checked = True
+                    rbtnYes.BackColor = btnVisitorSelection.BackColor
+                    rbtnYes.ForeColor = btnVisitorSelection.ForeColor
                 ElseIf DefaultValue = "0" Then
                     rbtnNo.Checked = True
+                    rbtnNo.BackColor = btnVisitorSelection.BackColor
+                    rbtnNo.ForeColor = btnVisitorSelection.ForeColor
                 End If
             Else
                 rbtnYes.Checked = False
