@@ -280,16 +280,19 @@ Public Class frmGuestToSee
 
     Private Sub SelectToSeeItemAndEnsureVisibility()
         Try
+            ' Clearing the selection resets the stored answer, so the stored ids are kept first.
+            Dim storedContactSys As Long = o.CurrentUser.GuestToSeeContactSys
+            Dim storedGroupSys As Long = o.CurrentUser.GuestToSeeGroupSys
             lsvContacts.SelectedItems.Clear()
 
             Try
 
                 'Default the currently selected item
                 If filterType = VisitorContactToSeeOptions.BYContact Then
-                    ' The stored contact is looked up only when there is more than one row.
-                    If o.CurrentUser.GuestToSeeContactSys > 0 AndAlso lsvContacts.Items.Count > 1 Then
+                    ' The stored contact is looked up whenever the list has rows.
+                    If storedContactSys > 0 AndAlso lsvContacts.Items.Count > 0 Then
                         For i As Integer = 0 To lsvContacts.Items.Count - 1
-                            If CLng(lsvContacts.Items(i).SubItems(3).Text) = o.CurrentUser.GuestToSeeContactSys Then
+                            If CLng(lsvContacts.Items(i).SubItems(3).Text) = storedContactSys Then
                                 lsvContacts.Items(i).Selected = True
                                 lsvContacts.EnsureVisible(i)
                                 Exit For
@@ -297,9 +300,9 @@ Public Class frmGuestToSee
                         Next
                     End If
                 Else
-                    If o.CurrentUser.GuestToSeeGroupSys > 0 AndAlso lsvContacts.Items.Count > 1 Then
+                    If storedGroupSys > 0 AndAlso lsvContacts.Items.Count > 0 Then
                         For i As Integer = 0 To lsvContacts.Items.Count - 1
-                            If CLng(lsvContacts.Items(i).SubItems(1).Text) = o.CurrentUser.GuestToSeeGroupSys Then
+                            If CLng(lsvContacts.Items(i).SubItems(1).Text) = storedGroupSys Then
                                 lsvContacts.Items(i).Selected = True
                                 lsvContacts.EnsureVisible(i)
                                 Exit For
