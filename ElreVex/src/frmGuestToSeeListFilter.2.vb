@@ -9,7 +9,7 @@ Imports HelperLibrary
 ''' </summary>
 Public Class frmGuestToSeeListFilter
     Private _contactToSeeOption As DAEIOBoard.VisitorContactToSeeOptions
-    Private _contactToSeeList As List(Of Integer)
+    Private _contactToSeeList As New List(Of Integer)
 
     '
     'Public Variables.
