@@ -234,10 +234,9 @@ Public Class frmGuestToSeeListFilter
                     End If
 
                     li.Tag = keyId
-                    ' Preselects the ids from LoadList or the constructor. This needs
-                    ' _contactToSeeList to be set; otherwise the whole build drops to the handler
-                    ' below.
-                    li.Checked = _contactToSeeList.Contains(keyId)
+                    ' Preselects the ids from LoadList or the constructor. When
+                    ' _contactToSeeList is not set, nothing is preselected.
+                    li.Checked = _contactToSeeList IsNot Nothing AndAlso _contactToSeeList.Contains(keyId)
 
                     lsvContacts.Items.Add(li)
                     ItemsBackup.Add(keyId, li)
@@ -305,8 +304,9 @@ Public Class frmGuestToSeeListFilter
     End Sub
 
     Private Sub lsvContacts_DrawColumnHeader(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewColumnHeaderEventArgs) Handles lsvContacts.DrawColumnHeader
-        Dim headerBrush As Object = New SolidBrush(Color.FromArgb(8, 65, 120))
-        e.Graphics.FillRectangle(headerBrush, e.Bounds)
+        Using headerBrush As New SolidBrush(Color.FromArgb(8, 65, 120))
+            e.Graphics.FillRectangle(headerBrush, e.Bounds)
+        End Using
         e.Graphics.DrawString(e.Header.Text, e.Font, Brushes.White, e.Bounds)
     End Sub
 
@@ -316,6 +316,8 @@ Public Class frmGuestToSeeListFilter
         If e.ItemIndex Mod 2 = 1 Then
             e.Item.BackColor = Color.FromArgb(247, 249, 252)
             e.Item.UseItemStyleForSubItems = True
+        Else
+            e.Item.BackColor = lsvContacts.BackColor
         End If
     End Sub
 
