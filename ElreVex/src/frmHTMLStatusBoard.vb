@@ -18,6 +18,7 @@ Public Class frmHTMLStatusBoard
     Private dataTypeFormats As List(Of BDDataTypeFormats)
 
     Private htmlContentList As New List(Of IExtendableHTMLContent)
+    Private ReadOnly boardDataLock As New Object
 
     'Chromium-Related Properties
     Private htmlGrid As ExtendableHTMLGrid
@@ -50,7 +51,9 @@ Public Class frmHTMLStatusBoard
             .SchemeName = "eioboard",
             .SchemeHandlerFactory = New HTMLBoardSchemeHandlerFactory
         })
-        Cef.Initialize(settings)
+        If Not Cef.IsInitialized Then
+            Cef.Initialize(settings)
+        End If
         Me.gridBrowser = New ChromiumWebBrowser("about:blank") With {
             .Dock = DockStyle.Fill
         }
@@ -95,8 +98,10 @@ Public Class frmHTMLStatusBoard
                 columnDictionary = customColumns.ToDictionary(Function(p) p.CustomColumnSys, Function(p) p)
                 dataTypeFormatDictionary = DataTypeFormatsList.ToDictionary(Function(p) p.DataTypeFormatSys, Function(p) p)
 
-                InitHTMLGrid()
-                LoadViewData()
+                SyncLock boardDataLock
+                    InitHTMLGrid()
+                    LoadViewData()
+                End SyncLock
             Catch ex As Exception
                 Log.WriteLine(ex)
             End Try
@@ -199,7 +204,9 @@ Public Class frmHTMLStatusBoard
                     Me.CloseStatusBoard()
                 Else
                     If Me.dsUserStatuses IsNot Nothing Then
-                        BindBrowser(htmlGrid.BindGridData(ParseGridData))
+                        SyncLock boardDataLock
+                            BindBrowser(htmlGrid.BindGridData(ParseGridData))
+                        End SyncLock
                     End If
                 End If
             End If
@@ -452,10 +459,12 @@ Public Class frmHTMLStatusBoard
                 reloadImmediately = False
                 Return ""
             Else
-                LoadViewData()
-                counter += 1
-                reloadImmediately = False
-                Return htmlGrid.GetPartialUpdate(ParseGridData)
+                SyncLock boardDataLock
+                    LoadViewData()
+                    counter += 1
+                    reloadImmediately = False
+                    Return htmlGrid.GetPartialUpdate(ParseGridData)
+                End SyncLock
             End If
         End If
     End Function
@@ -472,6 +481,7 @@ Public Class frmHTMLStatusBoard
                 ShowDefaultMainScreen()
             End If
 
+            If Me.closeStatusBoardTimer IsNot Nothing Then Me.closeStatusBoardTimer.Dispose()
             Me.closeStatusBoardTimer = New System.Threading.Timer(New System.Threading.TimerCallback(AddressOf CloseStatusBoardTask))
             Me.closeStatusBoardTimer.Change(50, System.Threading.Timeout.Infinite)
 
@@ -485,6 +495,10 @@ Public Class frmHTMLStatusBoard
         If Me.InvokeRequired Then
             BeginInvoke(New CloseStatusBoardTaskDelegate(AddressOf CloseStatusBoardTask), StateObj)
         Else
+            If Me.closeStatusBoardTimer IsNot Nothing Then
+                Me.closeStatusBoardTimer.Dispose()
+                Me.closeStatusBoardTimer = Nothing
+            End If
             Me.Close()
             If HTMLStatusBoardForm IsNot Nothing Then
                 HTMLStatusBoardForm.Dispose()
@@ -513,7 +527,7 @@ Public Class frmHTMLStatusBoard
     End Sub
 
     Private Sub frmHTMLStatusBoard_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
-        If e.KeyCode = Keys.Alt Then
+        If e.KeyCode = Keys.Menu Then
             gridBrowser.ShowDevTools()
         End If
     End Sub
@@ -523,11 +537,15 @@ Public Class frmHTMLStatusBoard
     End Sub
 
     Private Sub bwRefreshWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwRefreshWorker.DoWork
-        LoadViewData()
+        SyncLock boardDataLock
+            LoadViewData()
+        End SyncLock
     End Sub
 
     Private Sub bwRefreshWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwRefreshWorker.RunWorkerCompleted
-        htmlGrid.BindGridData(ParseGridData)
+        SyncLock boardDataLock
+            htmlGrid.BindGridData(ParseGridData)
+        End SyncLock
     End Sub
 
 
