@@ -100,28 +100,28 @@ Public Class frmKeyBoard
 
         Try
 
-            CurrentTextBox = ActiveTextBox
+            Main.KeyboardForm.CurrentTextBox = ActiveTextBox
 
             If UsePassword Then
-                txtKeyboardResults.PasswordChar = "*"
+                Main.KeyboardForm.txtKeyboardResults.PasswordChar = "*"
             Else
-                txtKeyboardResults.PasswordChar = ""
+                Main.KeyboardForm.txtKeyboardResults.PasswordChar = ""
             End If
 
-            txtKeyboardResults.Text = CurrentTextBox.Text
+            Main.KeyboardForm.txtKeyboardResults.Text = ActiveTextBox.Text
 
             ' A MaxLength of zero or less keeps the box's current limit.
-            If MaxLength > 0 Then txtKeyboardResults.MaxLength = MaxLength
+            If MaxLength > 0 Then Main.KeyboardForm.txtKeyboardResults.MaxLength = MaxLength
 
             ' Set selection start to end of text
-            txtKeyboardResults.Select(Len(txtKeyboardResults.Text), 0)
-            txtKeyboardResults.ScrollToCaret()
+            Main.KeyboardForm.txtKeyboardResults.Select(Len(Main.KeyboardForm.txtKeyboardResults.Text), 0)
+            Main.KeyboardForm.txtKeyboardResults.ScrollToCaret()
 
         Catch ex As Exception
             ' Any failure while binding closes the keyboard and clears the shared reference, so
             ' the next call builds a new form.
             Main.Log.WriteLine(ex)
-            Close()
+            Main.KeyboardForm.Close()
             Main.KeyboardForm = Nothing
         End Try
 
