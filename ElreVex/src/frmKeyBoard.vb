@@ -100,25 +100,25 @@ Public Class frmKeyBoard
         Try
             ' MaxLength is set after Text, and MaxLength only limits typing, so a longer existing
             ' value is kept whole. A MaxLength of zero or less leaves the current limit unchanged.
-            Me.CurrentTextBox = ActiveTextBox
+            KeyboardForm.CurrentTextBox = ActiveTextBox
             If UsePassword = True Then
-                Me.txtKeyboardResults.PasswordChar = Chr(42)
+                KeyboardForm.txtKeyboardResults.PasswordChar = Chr(42)
             Else
-                Me.txtKeyboardResults.PasswordChar = Nothing
+                KeyboardForm.txtKeyboardResults.PasswordChar = Nothing
             End If
-            Me.txtKeyboardResults.Text = Me.CurrentTextBox.Text
+            KeyboardForm.txtKeyboardResults.Text = KeyboardForm.CurrentTextBox.Text
             If MaxLength > 0 Then
-                Me.txtKeyboardResults.MaxLength = MaxLength
+                KeyboardForm.txtKeyboardResults.MaxLength = MaxLength
             End If
             ' Put the caret after the last character. For "1234" that is position 4, with nothing
             ' selected.
-            Me.txtKeyboardResults.Select(Len(Me.txtKeyboardResults.Text), 0)
-            Me.txtKeyboardResults.ScrollToCaret()
+            KeyboardForm.txtKeyboardResults.Select(Len(KeyboardForm.txtKeyboardResults.Text), 0)
+            KeyboardForm.txtKeyboardResults.ScrollToCaret()
         Catch ex As Exception
             ' If binding fails, the form is closed and KeyboardForm is cleared so the next call
             ' starts fresh.
             Log.WriteLine(ex)
-            Me.Close()
+            KeyboardForm.Close()
             KeyboardForm = Nothing
         End Try
 
@@ -143,7 +143,7 @@ Public Class frmKeyBoard
                 GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.Enter, Me.cmdEnter, True)
                 GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.Cancel, Me.cmdCancel, True)
 
-                If Me.keyboardControl.KeyboardType = KeyboardControl.KeyboardTypes.NumberPad OrElse Me.keyboardControl.KeyboardType = KeyboardControl.KeyboardTypes.NumberPad Then
+                If Me.keyboardControl.KeyboardType = KeyboardControl.KeyboardTypes.NumberPad OrElse Me.keyboardControl.KeyboardType = KeyboardControl.KeyboardTypes.Calculator Then
                     GlobalMessages.ApplySettings(GlobalMessages.CustomControls.NumericPad, Me.keyboardControl)
                 Else
                     GlobalMessages.ApplySettings(GlobalMessages.CustomControls.Keyboard, Me.keyboardControl)
