@@ -59,6 +59,7 @@ Public Class frmLoggedIn
         ' Offline without caching, status changes could not be saved, so the form closes.
         If g_ConnectionInteruption AndAlso Not g_EnableOfflineCaching Then
             Close()
+            Exit Sub
         End If
 
         Try
@@ -184,7 +185,7 @@ Public Class frmLoggedIn
 
                 ' Any status other than In, including custom ones, flips to In; In flips to Out.
                 ' The same test is repeated below to pick the status sent to UpdateStatus.
-                If Main.o.DataAccess.DBOLong(Main.o.CurrentUser.ContactStatus.Rows(0).Item("StatusSys")) <> g_lngInStatusSys Then
+                If Main.o.CurrentUser.ContactStatus.Rows.Count = 0 OrElse Main.o.DataAccess.DBOLong(Main.o.CurrentUser.ContactStatus.Rows(0).Item("StatusSys")) <> g_lngInStatusSys Then
                     'currently out. update to active 
                     strNewStatus = inName
                     ' inColor, inName, outColor and outName are taken from the In and Out buttons
@@ -202,7 +203,7 @@ Public Class frmLoggedIn
                 lblQuickSignInOut.Text = lblQuickSignInOut.Text.Replace("{NewStatus}", strNewStatus)
                 lblQuickSignInOut.Visible = True
 
-                If Main.o.DataAccess.DBOLong(Main.o.CurrentUser.ContactStatus.Rows(0).Item("StatusSys")) <> g_lngInStatusSys Then 'currently out. update to active 
+                If Main.o.CurrentUser.ContactStatus.Rows.Count = 0 OrElse Main.o.DataAccess.DBOLong(Main.o.CurrentUser.ContactStatus.Rows(0).Item("StatusSys")) <> g_lngInStatusSys Then 'currently out. update to active 
                     UpdateStatus(g_lngInStatusSys)
                 Else
                     UpdateStatus(g_lngOutStatusSys)
@@ -346,7 +347,9 @@ Public Class frmLoggedIn
                     Log.WriteLine(String.Format("[ContactPicture]: {0}", strFileName))
                     res = System.Net.WebRequest.Create(strFileName).GetResponse
                     Dim str As IO.StreamReader = New IO.StreamReader(res.GetResponseStream, System.Text.Encoding.UTF8, True)
-                    img = New System.Drawing.Bitmap(str.BaseStream)
+                    Using tempBitmap As New System.Drawing.Bitmap(str.BaseStream)
+                        img = New System.Drawing.Bitmap(tempBitmap)
+                    End Using
                     Dim imgWidth As Double = img.Width
                     Dim imgHeight As Double = img.Height
                     Dim initialRatio As Double = imgWidth / imgHeight
@@ -434,7 +437,7 @@ Public Class frmLoggedIn
 
         Dim intFontSize As Single = 9
 
-        If screenHeightRatio > 1 OrElse screenHeightRatio > 1 Then
+        If screenWidthRatio > 1 OrElse screenHeightRatio > 1 Then
             intFontSize = 9 + 2 * g_ScreenWidthRatio
             If intFontSize >= 18 Then
                 intFontSize = Int(intFontSize * 0.8)
@@ -818,7 +821,7 @@ Public Class frmLoggedIn
             ' Caption_StatusSys_UnknownReturningTime_RequireComment, built in LoadStatusButtons.
             ' Guest buttons carry only three parts, so the length check below leaves
             ' requireComments False for them.
-            Dim arrButtonNameParts() As String = btnSender.Name.Split("_")
+            Dim arrButtonNameParts() As String = btnSender.Name.Substring(btnSender.Text.Length).Split("_")
 
             Dim strStatusSys As String = arrButtonNameParts(1)
             Dim booUnknownReturningTime As Boolean = Boolean.Parse(arrButtonNameParts(2))
@@ -900,7 +903,7 @@ Public Class frmLoggedIn
             Me.Enabled = False
 
             Dim btnSender As Button = CType(sender, Button)
-            Dim arrButtonNameParts() As String = btnSender.Name.Split("_")
+            Dim arrButtonNameParts() As String = btnSender.Name.Substring(btnSender.Text.Length).Split("_")
 
             Dim strStatusSys As String = arrButtonNameParts(1)
             Dim booUnknownReturningTime As Boolean = Boolean.Parse(arrButtonNameParts(2))
@@ -918,10 +921,12 @@ Public Class frmLoggedIn
             Else
                 ApplySettings(LabelMessages.SorryYourCustomStatusButtonHasNotBeenConfiguredPleaseContactYourEIOBoardAdministrator, lblErrorMessage, True)
                 lblErrorMessage.Visible = True
+                Me.Enabled = True
             End If
 
         Catch exc As Exception
             Log.WriteLine(exc)
+            Me.Enabled = True
         End Try
     End Sub
 
@@ -1189,7 +1194,7 @@ Public Class frmLoggedIn
                     ' as the LocationSys itself.
                     Case -3 'Current
                         If Not (Main.o.CurrentUser.ContactStatus Is Nothing) AndAlso Main.o.CurrentUser.ContactStatus.Rows.Count > 0 AndAlso Main.o.CurrentUser.ContactStatus.Columns.Contains("LocationSys") Then
-                            lngLocationSys = Convert.ToInt32(Main.o.CurrentUser.ContactStatus.Rows(0).Item("LocationSys"))
+                            lngLocationSys = Main.o.DataAccess.DBOLong(Main.o.CurrentUser.ContactStatus.Rows(0).Item("LocationSys"))
                         End If
                     Case -2 'Primary
                         lngLocationSys = Main.o.CurrentUser.OrganizationLocationSys
@@ -1329,7 +1334,7 @@ Public Class frmLoggedIn
 
                 Dim ds As DataSet = Nothing
                 If Not g_ConnectionInteruption Then
-                    ds = Main.o.DataAccess.LoadSQLFromWeb_Async("EXEC eb_Anomalies_GetBySQLString @SQLString = " & Main.o.DataAccess.DBIn(sbSQL.ToString, False, False, False, False))
+                    ds = Main.o.DataAccess.LoadSQLFromWeb_Async("EXEC eb_Anomalies_GetBySQLString @SQLString = " & Main.o.DataAccess.DBIn(SetStatusCommand, False, False, False, False))
                 End If
 
                 ' A returned anomaly row means the server rejected the update. The form stays open
