@@ -49,6 +49,7 @@ Public Class frmLoggedIn
 
         If (g_ConnectionInteruption AndAlso Not g_EnableOfflineCaching) Then
             Close()
+            Exit Sub
         End If
 
         Try
@@ -143,7 +144,7 @@ Public Class frmLoggedIn
 
             End If
 
-            If o.CurrentUser.ContactStatus IsNot Nothing Then
+            If o.CurrentUser.ContactStatus IsNot Nothing AndAlso o.CurrentUser.ContactStatus.Rows.Count > 0 Then
                 o.CurrentUser.PreviousStatusSys = o.DataAccess.DBOLong(o.CurrentUser.ContactStatus.Rows(0).Item("StatusSys"))
             End If
 
@@ -232,7 +233,9 @@ Public Class frmLoggedIn
             NextButtonColor = cmdNext.BackColor
             backButtonColor = cmdPrevious.BackColor
 
-            DisplayNextAndPreviousButtons()
+            If DSButtons IsNot Nothing Then
+                DisplayNextAndPreviousButtons()
+            End If
 
             SetControlLocation()
             Log.WriteLine("END frmLoggedIn_Load")
@@ -305,7 +308,9 @@ Public Class frmLoggedIn
                     If URLExists(strContactPictureLocation) Then
                         objWebResponse = WebRequest.Create(strContactPictureLocation).GetResponse()
                         Dim responseStreamReader As New StreamReader(objWebResponse.GetResponseStream(), System.Text.Encoding.UTF8, detectEncodingFromByteOrderMarks:=True)
-                        imageStream = New Bitmap(responseStreamReader.BaseStream)
+                        Using tempBitmap As New Bitmap(responseStreamReader.BaseStream)
+                            imageStream = New Bitmap(tempBitmap)
+                        End Using
                         responseStreamReader.Close()
 
                         If Not objWebResponse Is Nothing Then
@@ -320,7 +325,9 @@ Public Class frmLoggedIn
                             End If
                             If objImage.ImageData IsNot Nothing Then
                                 Using ms As New MemoryStream(objImage.ImageData)
-                                    imageStream = New Bitmap(ms)
+                                    Using tempBitmap As New Bitmap(ms)
+                                        imageStream = New Bitmap(tempBitmap)
+                                    End Using
                                 End Using
                             End If
                         End If
@@ -606,10 +613,10 @@ Public Class frmLoggedIn
                             If colorCode IsNot "" Then
                                 NewButton.BackColor = HelperLibrary.ExtendedGraphics.ParseColor(colorCode, Color.White)
 
-                                If CDbl(strMappingStatusSys) = g_lngInStatusSys Then
+                                If Not String.IsNullOrEmpty(strMappingStatusSys) AndAlso CDbl(strMappingStatusSys) = g_lngInStatusSys Then
                                     inColor = NewButton.BackColor
                                     inName = btnText
-                                ElseIf CDbl(strMappingStatusSys) = g_lngOutStatusSys Then
+                                ElseIf Not String.IsNullOrEmpty(strMappingStatusSys) AndAlso CDbl(strMappingStatusSys) = g_lngOutStatusSys Then
 
                                     outColor = NewButton.BackColor
                                     outName = btnText
@@ -679,7 +686,7 @@ Public Class frmLoggedIn
             Dim StatusButton As Windows.Forms.Button = CType(sender, Windows.Forms.Button)
             strStatusClicked = StatusButton.Text
             strColorCode = $"{StatusButton.BackColor.R:X2}{StatusButton.BackColor.G:X2}{StatusButton.BackColor.B:X2}"
-            Dim strInfo As String() = StatusButton.Name.Split(CChar("_"))
+            Dim strInfo As String() = StatusButton.Name.Substring(StatusButton.Text.Length).Split(CChar("_"))
             Dim strMappingStatusSys As String = strInfo(1)
             Dim blnUseUnknownReturningTime As Boolean = Boolean.Parse(strInfo(2))
             Dim isCustom As Boolean = False
@@ -765,7 +772,7 @@ Public Class frmLoggedIn
 
         Try
             Me.Enabled = False
-            Dim strInfo As String() = CType(sender, Button).Name.Split(CChar("_"))
+            Dim strInfo As String() = CType(sender, Button).Name.Substring(CType(sender, Button).Text.Length).Split(CChar("_"))
             Dim strText As String = strInfo(1)
             Dim blnUseUnknownReturningTime As Boolean = Boolean.Parse(strInfo(2))
             Dim isCustom As Boolean = False
@@ -779,9 +786,11 @@ Public Class frmLoggedIn
             Else
                 GlobalMessages.ApplySettings(GlobalMessages.LabelMessages.SorryYourCustomStatusButtonHasNotBeenConfiguredPleaseContactYourEIOBoardAdministrator, lblErrorMessage, True)
                 lblErrorMessage.Visible = True
+                Me.Enabled = True
             End If
         Catch ex As Exception
             Log.WriteLine(ex)
+            Me.Enabled = True
         End Try
 
     End Sub
@@ -1033,7 +1042,7 @@ Public Class frmLoggedIn
                 Select Case g_ShowLocationSelection
                     Case SelectionViewAction.LoadPreviousStatusLocation
                         If (o.CurrentUser.ContactStatus IsNot Nothing AndAlso o.CurrentUser.ContactStatus.Rows.Count > 0 AndAlso o.CurrentUser.ContactStatus.Columns.Contains("LocationSys")) Then
-                            lngLocationSys = Convert.ToInt32(o.CurrentUser.ContactStatus.Rows(0).Item("LocationSys"))
+                            lngLocationSys = o.DataAccess.DBOLong(o.CurrentUser.ContactStatus.Rows(0).Item("LocationSys"))
                         End If
                     Case SelectionViewAction.LoadOrganizationLocation
                         lngLocationSys = o.CurrentUser.OrganizationLocationSys
