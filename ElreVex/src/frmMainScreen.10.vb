@@ -39,6 +39,7 @@ Public Class frmMainScreen
     Public tmrOfflineCacheCheck As System.Threading.Timer
     Public processingCard As Boolean
     Public UserIdQueue As Collections.Generic.Queue(Of UserIdQueueItem)
+    Private comPendingData As New System.Collections.Concurrent.ConcurrentDictionary(Of String, String)
     Public tmrQueueCheck As System.Timers.Timer
 
     Private showWindowedChanged As Boolean
@@ -279,7 +280,10 @@ Public Class frmMainScreen
             If UserIdQueue.Count > 0 Then
                 If Not o.CurrentUser.LoggedIn AndAlso AssignIDForm Is Nothing AndAlso Not g_SendingDoorControl Then
                     processingCard = True
-                    Dim userIdQueueItem As UserIdQueueItem = UserIdQueue.Dequeue()
+                    Dim userIdQueueItem As UserIdQueueItem
+                    SyncLock UserIdQueue
+                        userIdQueueItem = UserIdQueue.Dequeue()
+                    End SyncLock
                     Dim strUserID As String = userIdQueueItem.UserId
 
 
@@ -546,6 +550,7 @@ EndOfOnNetwork:
             End If
 
             If intBackbone <> 0 And intStartCounter = 0 Then
+                If comPendingData.TryRemove(Com.PortName, strTmp) Then strData = strTmp.TrimStart(ControlChars.Lf)
                 Do While intBackbone <> 0
                     strTmp = Mid(strRaw, 1, intBackbone - 1)
                     strRaw = Mid(strRaw, intBackbone + 1)
@@ -560,7 +565,7 @@ EndOfOnNetwork:
                     intBackbone = InStr(1, strRaw, vbCr)
                 Loop
             ElseIf intStartCounter = 0 Then
-                strData = strData & strRaw
+                comPendingData.AddOrUpdate(Com.PortName, strRaw, Function(k, v) v & strRaw)
             Else
                 If orp.ParseData("", strRaw, "") Then
                     InvokeIDCardParsed(orp)
@@ -594,7 +599,9 @@ EndOfOnNetwork:
                             .UserId = barcodeData,
                             .ComOption = g_ComOption
                         }
-                        UserIdQueue.Enqueue(queueItem)
+                        SyncLock UserIdQueue
+                            UserIdQueue.Enqueue(queueItem)
+                        End SyncLock
                     End If
                 End If
 
@@ -1310,7 +1317,7 @@ EndOfOnNetwork:
             Dim k_Response As New Remote.kResponse()
 
             If mb_WaitButton Then
-                k_Response.s_Result = "Sorry! Slave is currently busy." & "\r\n" & "Try again later"
+                k_Response.s_Result = "Sorry! Slave is currently busy." & vbCrLf & "Try again later"
                 Return k_Response
             End If
 
@@ -1618,9 +1625,15 @@ EndOfOnNetwork:
             Else
                 Dim url As String = String.Format("net.pipe://localhost/{0}/{1}/Mex", "EBKioskService", "EBService")
                 If ebServiceClient Is Nothing OrElse ebServiceClient.State = ServiceModel.CommunicationState.Faulted OrElse ebServiceClient.State = ServiceModel.CommunicationState.Closed OrElse ebServiceClient.State = ServiceModel.CommunicationState.Closing OrElse ebServiceClient.Endpoint.ListenUri.AbsoluteUri <> url Then
+                    If ebServiceClient IsNot Nothing Then ebServiceClient.Abort()
                     Dim ic As New InstanceContext(Me)
                     Dim t As New EBServiceClient(ic, "DefaultEndPoint", url)
-                    t.RegisterCallback()
+                    Try
+                        t.RegisterCallback()
+                    Catch
+                        t.Abort()
+                        Throw
+                    End Try
 
                     ebServiceClient = t
                 End If
@@ -1770,6 +1783,7 @@ EndOfOnNetwork:
 
     Public Sub ServiceStopped() Implements IHandleService.ServiceStopped
         Try
+            If ebServiceClient IsNot Nothing Then ebServiceClient.Abort()
             ebServiceClient = Nothing
         Catch ex As Exception
             Log.WriteLine(ex.ToString())
