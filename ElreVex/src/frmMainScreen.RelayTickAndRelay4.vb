@@ -48,9 +48,9 @@ Partial Public Class frmMainScreen
                 Dim device = CType(tmrRelayControlTimer.Tag, BDIOTDevice)
                 ''make call, capture result
                 Dim result = Await relayNetwork.FireRelay("off", device)
-                ' Stopped whatever the result, so the off command is sent once per opening and a
-                ' failed close is not retried.
-                tmrRelayControlTimer.Enabled = False
+                ' Stopped only when the close succeeds, so a failed close is retried on the next
+                ' tick.
+                tmrRelayControlTimer.Enabled = result.Error
                 'Start the door open ignore out of range
                 tmrDoorControlIgnoreCommsOff.Enabled = True
                 ' On failure, the ignore timer stays running and g_SendingDoorControl stays True.
@@ -102,7 +102,11 @@ Partial Public Class frmMainScreen
 
             tokenSource.CancelAfter(4000)
             ''make call, capture result
-            result = Await relayNetwork.FireRelay("on", device)
+            Dim relayTask = relayNetwork.FireRelay("on", device)
+            If Await System.Threading.Tasks.Task.WhenAny(relayTask, System.Threading.Tasks.Task.Delay(Timeout.Infinite, token)) IsNot relayTask Then
+                token.ThrowIfCancellationRequested()
+            End If
+            result = Await relayTask
 
             'Set door open status
             If result.Error = False Then
