@@ -15,6 +15,8 @@ Partial Public Class frmMainScreen
 
 #Region "Variable Definitions... "
 
+    Private ReadOnly _comPartialCodes As New System.Collections.Generic.Dictionary(Of String, String)
+
 #End Region
 
 #Region "COM Port Stuff"
@@ -133,6 +135,12 @@ Partial Public Class frmMainScreen
             strUserID = ReadBinaryInput(Com)
         ElseIf DeviceType = 3 OrElse DeviceType = 1 OrElse DeviceType = 4 Then
             strRead = Com.ReadExisting
+            SyncLock _comPartialCodes
+                If _comPartialCodes.ContainsKey(Com.PortName) Then
+                    strPartialCode = _comPartialCodes(Com.PortName).TrimStart(ControlChars.Lf)
+                    _comPartialCodes.Remove(Com.PortName)
+                End If
+            End SyncLock
             intCR = InStr(strRead, vbCr)
             ' Logs the UTF-16 bytes of each character, two per character. For example, "A" appears
             ' as "41-00".
@@ -172,6 +180,9 @@ Partial Public Class frmMainScreen
                 Loop
             ElseIf intFound = 0 Then
                 strPartialCode = strPartialCode + strRead
+                SyncLock _comPartialCodes
+                    _comPartialCodes(Com.PortName) = strPartialCode
+                End SyncLock
 
             ElseIf idParser.ParseData("", strRead, "") Then
                 InvokeIDCardParsed(idParser)
@@ -207,7 +218,9 @@ Partial Public Class frmMainScreen
                     uiq.PortName = Com.PortName
                     uiq.UserId = strUserID
                     uiq.ComOption = DeviceType
-                    UserIdQueue.Enqueue(uiq)
+                    SyncLock UserIdQueue
+                        UserIdQueue.Enqueue(uiq)
+                    End SyncLock
                 End If
             Else
                 Log.WriteLine($"Exiting: Nothing to do; string UserID is: {strUserID}")
@@ -477,9 +490,9 @@ Partial Public Class frmMainScreen
                 If e.Cancelled Then Exit Sub
 
                 Dim ds As DataSet = CType(e.Result, DataSet)
-                ' Only a result that has tables is cached. An empty result shows the configuration
+                ' Only a result that has rows is cached. An empty result shows the configuration
                 ' message only when online.
-                If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
+                If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
                     If g_EnableOfflineCaching Then
                         SaveToCache(DSName.Views, ds)
                     End If
@@ -487,10 +500,9 @@ Partial Public Class frmMainScreen
                     SetErrorMessage("The views haven't been configured yet, please check the application settings first")
                 End If
 
-                If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
-                    ' A first table with no rows throws here, and the Catch logs it. BoardType 1
-                    ' selects the HTML board, which is not available offline. Any other value
-                    ' selects the standard board.
+                If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
+                    ' The first row's BoardType 1 selects the HTML board, which is not available
+                    ' offline. Any other value selects the standard board.
                     If CInt(ds.Tables(0).Rows(0).Item("BoardType")) = 1 Then
                         If g_ConnectionInteruption Then
                             SetErrorMessage("HTML Status Board not supported while offline.")
