@@ -343,7 +343,13 @@ Partial Public Class frmMainScreen
                 ' errors thrown while starting it reach the Catch.
                 Dim task = client.UploadStringTaskAsync(uri, "PUT", "")
                 task.ContinueWith(
-                  Sub()
+                  Sub(t)
+                      If t.IsFaulted Then
+                          Log.WriteLine("Error calling webhook endpoint " & uri)
+                          Log.WriteLine(t.Exception)
+                      ElseIf t.IsCanceled Then
+                          Log.WriteLine("Webhook call canceled " & uri)
+                      End If
                   End Sub)
             Catch ex As Exception
                 Log.WriteLine("Error calling webhook endpoint " & uri)
