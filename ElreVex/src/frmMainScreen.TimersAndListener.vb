@@ -301,6 +301,13 @@ Partial Public Class frmMainScreen
                     checkUtilServiceIsHosted -= 1
                 End If
             End If
+        Catch ex As System.ServiceModel.EndpointNotFoundException
+            Log.WriteLine("No endpoint was found for the app utility service, meaning it is likely not running.", False)
+        Catch ex As Exception
+            Log.WriteLine(ex, True)
+        End Try
+
+        Try
 
             If g_ShowOpenMusteringButton = True Then
                 If checkUtilServiceIsHostedForMustering = 0 OrElse ResetServiceConnectionForMustering Then
@@ -398,7 +405,7 @@ Partial Public Class frmMainScreen
             Dim k_Response As Remote.kResponse
             k_Response = New Remote.kResponse
             If mb_WaitButton Then
-                k_Response.s_Result = "Sorry! Slave is currently busy.\r\nTry again later"
+                k_Response.s_Result = "Sorry! Slave is currently busy." & vbCrLf & "Try again later"
                 Return k_Response
             Else
                 If Not String.IsNullOrEmpty(k_Action.s_Command) Then
