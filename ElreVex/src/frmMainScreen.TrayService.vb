@@ -161,7 +161,13 @@ Partial Public Class frmMainScreen
                     ' RegisterCallback runs before the new client is stored, so a client whose
                     ' registration throws is never kept; the property then returns the client it
                     ' held before.
-                    cltTmp.RegisterCallback()
+                    Try
+                        cltTmp.RegisterCallback()
+                    Catch
+                        cltTmp.Abort()
+                        Throw
+                    End Try
+                    If ebServiceClient IsNot Nothing Then ebServiceClient.Abort()
                     ebServiceClient = cltTmp
                 End If
             Catch ex As Exception
@@ -321,6 +327,7 @@ Partial Public Class frmMainScreen
         Try
             ' Dropping the client makes the next EBService read build and register a new one once
             ' the tray process is back.
+            If ebServiceClient IsNot Nothing Then ebServiceClient.Abort()
             ebServiceClient = Nothing
         Catch ex As Exception
             Log.WriteLine(ex.ToString())
@@ -568,9 +575,9 @@ Partial Public Class frmMainScreen
                 If _bdScreeningSettings IsNot Nothing Then
                     g_TemperatureMin = _bdScreeningSettings.TemperatureMin
                     g_TemperatureMax = _bdScreeningSettings.TemperatureMax
-                    g_ShowCelsius = _bdScreeningSettings.ShowCelcius.Value
-                    g_AllowManualTempEntry = _bdScreeningSettings.AllowManualTemperatureEntry.Value
-                    g_TemperatureServicePort = _bdScreeningSettings.TemperatureServicePort.Value
+                    g_ShowCelsius = _bdScreeningSettings.ShowCelcius.GetValueOrDefault()
+                    g_AllowManualTempEntry = _bdScreeningSettings.AllowManualTemperatureEntry.GetValueOrDefault()
+                    g_TemperatureServicePort = _bdScreeningSettings.TemperatureServicePort.GetValueOrDefault(8041)
                     g_ScreeningAlertEmail = _bdScreeningSettings.AlertEmail
                     g_ScreeningPassStatusSysGuest = _bdScreeningSettings.PassStatusSysGuest
                     g_ScreeningFailStatusSysGuest = _bdScreeningSettings.FailStatusSysGuest
@@ -579,7 +586,7 @@ Partial Public Class frmMainScreen
                     g_ScreeningPassStatusSysStaff = _bdScreeningSettings.PassStatusSysStaff
                     g_ScreeningFailMessageToStaff = _bdScreeningSettings.FailMessageToStaff
                     g_ScreeningForwardAddress = _bdScreeningSettings.ForwardingAddress
-                    g_ScreeningHideTemperature = _bdScreeningSettings.HideTemperature.Value
+                    g_ScreeningHideTemperature = _bdScreeningSettings.HideTemperature.GetValueOrDefault()
                 End If
             End If
 

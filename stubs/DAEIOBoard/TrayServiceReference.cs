@@ -46,5 +46,7 @@ namespace DAEIOBoard.TrayServiceReference
         public void IDCardScannerStopDevice() { }
 
         public void ExitTrayApplication() => State = CommunicationState.Closed;
+
+        public void Abort() => State = CommunicationState.Closed;
     }
 }
