@@ -115,7 +115,10 @@ Partial Public Class frmMainScreen
             If UserIdQueue.Count > 0 Then
                 If ShouldForwardEventToMustering() Then
                     ' Only one queued ID is forwarded to mustering per tick.
-                    Dim id As String = UserIdQueue.Dequeue().UserId
+                    Dim id As String
+                    SyncLock UserIdQueue
+                        id = UserIdQueue.Dequeue().UserId
+                    End SyncLock
                     g_AppUtilityServiceClientManagerForMustering.AppUtilityServiceClient.SendData(id)
                 Else
                     ' An item is only consumed when no user is held, no assign-ID form is open and
@@ -127,7 +130,10 @@ Partial Public Class frmMainScreen
                         processingCard = True
                         ' processingCard is cleared both at the end of this branch and in the
                         ' catch.
-                        Dim item As UserIdQueueItem = UserIdQueue.Dequeue()
+                        Dim item As UserIdQueueItem
+                        SyncLock UserIdQueue
+                            item = UserIdQueue.Dequeue()
+                        End SyncLock
                         Dim strValue As String = item.UserId
                         g_DoorControlSentByPortName = item.PortName
                         Main.Log.WriteLine("User ID " & strValue & " was scanned")
@@ -264,7 +270,9 @@ Partial Public Class frmMainScreen
                         processingCard = False
                     ElseIf Not g_QuickSignInOut Then
                         ' This discards the scan made while another user or form was busy.
-                        UserIdQueue.Dequeue()
+                        SyncLock UserIdQueue
+                            UserIdQueue.Dequeue()
+                        End SyncLock
                     End If
                 End If
             End If
@@ -520,7 +528,7 @@ Partial Public Class frmMainScreen
                     g_devExpressXReport.ContactSys = o.CurrentUser.ContactSys
                     g_devExpressXReport.GuestLogSys = o.CurrentUser.GuestLogSys
                     g_devExpressXReport.PrintToGenericPrinter(g_LabelPrintingPrinterName)
-                    Main.Log.WriteLine("Handle Generic Label Printing Through DevExpress. Span: " & Timing.Subtract(DateTime.Now).ToString & g_devExpressXReport.ContactSys & " FULL: " & o.CurrentUser.FullName & "  " & g_devExpressXReport.GuestLogSys)
+                    Main.Log.WriteLine("Handle Generic Label Printing Through DevExpress. Span: " & DateTime.Now.Subtract(Timing).ToString & g_devExpressXReport.ContactSys & " FULL: " & o.CurrentUser.FullName & "  " & g_devExpressXReport.GuestLogSys)
                     ' IsFormatted is True here, so this always sets IsInitialized to False after a
                     ' generic print.
                     g_PrintingLabel.IsInitialized = Not g_PrintingLabel.IsFormatted
@@ -691,6 +699,7 @@ Partial Public Class frmMainScreen
 
         ' ShowDialog blocks this timer callback until the dialog closes.
         faceSync.ShowDialog()
+        faceSync.Dispose()
 
     End Sub
 
