@@ -67,7 +67,7 @@ Partial Public Class frmMainScreen
                                              selectedDevice.Port, selectedDevice.Terminal))
                 Dim relay As RelayReturn = Await (New NetworkComm()).FireRelay("on", selectedDevice)
 
-                If Not relay.Error OrElse (relay.Resp IsNot Nothing AndAlso relay.Resp.Contains("failed")) Then
+                If Not relay.Error AndAlso Not (relay.Resp IsNot Nothing AndAlso relay.Resp.Contains("failed")) Then
                     ' Set before the timer is enabled, so the flag is already true when the first
                     ' tick fires.
                     g_SendingDoorControl = True
@@ -140,7 +140,11 @@ Partial Public Class frmMainScreen
 
             Log.WriteLine(String.Format("Opening Door with Relay at IP:  {0}:{1}#{2}", selectedDevice.IpAddress, selectedDevice.Port, selectedDevice.Terminal))
             cts.CancelAfter(4000)
-            relay = Await relayControl.FireRelay("on", selectedDevice)
+            Dim relayTask As System.Threading.Tasks.Task(Of RelayReturn) = relayControl.FireRelay("on", selectedDevice)
+            If Await System.Threading.Tasks.Task.WhenAny(relayTask, System.Threading.Tasks.Task.Delay(Timeout.Infinite, token)) IsNot relayTask Then
+                token.ThrowIfCancellationRequested()
+            End If
+            relay = Await relayTask
 
             If Not relay.Error Then
                 g_SendingDoorControl = True
@@ -199,7 +203,11 @@ Partial Public Class frmMainScreen
 
             Log.WriteLine(String.Format("Opening Door with Relay at IP:  {0}:{1}#{2}", selectedDevice.IpAddress, selectedDevice.Port, selectedDevice.Terminal))
             cts.CancelAfter(4000) '@Cancel after 4 seconds
-            relay = Await relayControl.FireRelay("on", selectedDevice)
+            Dim relayTask As System.Threading.Tasks.Task(Of RelayReturn) = relayControl.FireRelay("on", selectedDevice)
+            If Await System.Threading.Tasks.Task.WhenAny(relayTask, System.Threading.Tasks.Task.Delay(Timeout.Infinite, token)) IsNot relayTask Then
+                token.ThrowIfCancellationRequested()
+            End If
+            relay = Await relayTask
 
             If Not relay.Error Then
                 g_SendingDoorControl = True
@@ -257,7 +265,11 @@ Partial Public Class frmMainScreen
 
             Log.WriteLine(String.Format("Opening Door with Relay at IP:  {0}:{1}#{2}", selectedDevice.IpAddress, selectedDevice.Port, selectedDevice.Terminal))
             cts.CancelAfter(4000) '@Cancel after 4 seconds
-            relay = Await relayControl.FireRelay("on", selectedDevice)
+            Dim relayTask As System.Threading.Tasks.Task(Of RelayReturn) = relayControl.FireRelay("on", selectedDevice)
+            If Await System.Threading.Tasks.Task.WhenAny(relayTask, System.Threading.Tasks.Task.Delay(Timeout.Infinite, token)) IsNot relayTask Then
+                token.ThrowIfCancellationRequested()
+            End If
+            relay = Await relayTask
 
             If Not relay.Error Then
                 g_SendingDoorControl = True

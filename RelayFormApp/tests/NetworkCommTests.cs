@@ -55,7 +55,7 @@ namespace RelayFormApp.Tests
 
                 Assert.True(result.Error);
                 Assert.Contains("did not answer", result.Resp);
-                Assert.DoesNotContain("failed", result.Resp); // the kiosk takes "failed" as a relay switched
+                Assert.DoesNotContain("failed", result.Resp);
             }
             finally
             {
