@@ -180,7 +180,7 @@ Public Class frmReviewTimeRecords
         selectQuery = "Exec eb_GetReportTimeAndAttendance "
         selectQuery = selectQuery & " @ContactSys = " & Main.o.DataAccess.DBInNum(CStr(Main.o.CurrentUser.ContactSys), False)
         selectQuery = selectQuery & " ,@OrganizationSys = " & Main.o.DataAccess.DBInNum(CStr(Main.o.CurrentUser.OrganizationSys), False)
-        selectQuery = selectQuery & " ,@StartDateTime = " & Main.o.DataAccess.DBInDate(HelperFunctions.DateOffset(dtpFromDate.Value, True))
+        selectQuery = selectQuery & " ,@StartDateTime = " & Main.o.DataAccess.DBInDate(HelperFunctions.DateOffset(datStartDate, True))
         selectQuery = selectQuery & " ,@EndDateTime = " & Main.o.DataAccess.DBInDate(HelperFunctions.DateOffset(datEndDate, True))
         dsTimeRecord = Main.o.DataAccess.LoadSQLFromWeb(selectQuery)
     End Sub
@@ -253,8 +253,7 @@ Public Class frmReviewTimeRecords
         Dim rndx As Integer
         Dim drs As HelperLibrary.ArrayList(Of Object)
 
-        ' When neither query returns rows, the grid is not rebound and keeps what it showed
-        ' before.
+        ' When neither query returns rows, the grid is bound to the new empty table.
         If (dsPreviousStatus IsNot Nothing AndAlso dsPreviousStatus.Tables.Count <> 0 AndAlso dsPreviousStatus.Tables(0).Rows.Count <> 0) _
             OrElse (dsTimeRecord IsNot Nothing AndAlso dsTimeRecord.Tables.Count <> 0 AndAlso dsTimeRecord.Tables(0).Rows.Count <> 0) Then
 
@@ -385,6 +384,8 @@ Public Class frmReviewTimeRecords
             dsPreviousStatus.Dispose()
             dsTimeRecord.Dispose()
 
+        Else
+            dgvReviewTimeRecord.DataSource = dt
         End If
 
     End Sub
