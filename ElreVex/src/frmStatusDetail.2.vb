@@ -86,7 +86,7 @@ Public Class frmStatusDetail
 
                         Case -3
 
-                            If o.CurrentUser.ContactStatus IsNot Nothing AndAlso o.CurrentUser.ContactStatus.Rows.Count > 0 AndAlso o.CurrentUser.ContactStatus.Columns.Contains("LocationSys") Then
+                            If o.CurrentUser.ContactStatus IsNot Nothing AndAlso o.CurrentUser.ContactStatus.Rows.Count > 0 AndAlso o.CurrentUser.ContactStatus.Columns.Contains("LocationSys") AndAlso Not IsDBNull(Me.o.CurrentUser.ContactStatus.Rows(0)("LocationSys")) Then
 
                                 strLocationSys = Convert.ToInt32(Me.o.CurrentUser.ContactStatus.Rows(0)("LocationSys"))
 
@@ -249,17 +249,15 @@ Public Class frmStatusDetail
 
         Dim newFuncFontSize As Single = 9
 
-        ' Controls are rescaled only when the height ratio exceeds 1. Otherwise the designer
-        ' layout stays and only the button panel is widened.
-        If dblRH > 1 OrElse dblRH > 1 Then
+        ' Controls are rescaled only when the width or height ratio exceeds 1. Otherwise the
+        ' designer layout stays and only the button panel is widened.
+        If dblRW > 1 OrElse dblRH > 1 Then
 
             newFuncFontSize = 9 + (2 * g_ScreenWidthRatio)
 
             If newFuncFontSize >= 18 Then
                 newFuncFontSize = Int(newFuncFontSize * 0.8)
             End If
-
-            newFuncFontSize = iDefaultVerticalMargin
 
             'Comment
             lblComment.Scale(strRatio)
@@ -417,6 +415,9 @@ Public Class frmStatusDetail
 
             ' Page size is columns times rows, so page 1 of a 6 x 2 grid starts at table row 12.
             Dim iChartStart As Integer = CurrentPage * iNbOfButtonsX * iNbOfButtonsY
+            While panelReturningButtons.Controls.Count > 0
+                panelReturningButtons.Controls(0).Dispose()
+            End While
             panelReturningButtons.Controls.Clear()
 
             For i As Integer = iChartStart To DSButtons.Tables(0).Rows.Count - 1
@@ -630,7 +631,7 @@ Public Class frmStatusDetail
                 DTAtHour = HelperFunctions.DateOffset(DTAtHour, True)
 
                 strReturningDate = o.DataAccess.DBInDate(New Date(nextDate.Year, nextDate.Month, nextDate.Day, DTAtHour.Hour, DTAtHour.Minute, 0))
-                strReturningTime = o.Functions.FormatTime(strAtHour)
+                strReturningTime = o.Functions.FormatTime(DTAtHour)
 
             End If
 
@@ -649,6 +650,8 @@ Public Class frmStatusDetail
                     EmployeeLoginForm.Close()
                     EmployeeLoginForm = Nothing
                 End If
+
+                ShowDefaultMainScreen(False, False, DirectCast(Me, frmBase), False)
 
                 StatusDetailForm = Nothing
             End If
@@ -825,6 +828,13 @@ Public Class frmStatusDetail
         Catch ex As Exception
 
             Log.WriteLine(ex)
+            AdvMessageBox.Show("Failed to update status", "Error", AdvMessageBoxIcon.ErrorIcon)
+
+            Try
+                Me.Enabled = True
+            Catch ex2 As Exception
+                Log.WriteLine(ex2)
+            End Try
 
         End Try
 
