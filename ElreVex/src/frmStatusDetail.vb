@@ -59,10 +59,10 @@ Partial Public Class frmStatusDetail
             NextButtonColor = cmdNext.BackColor
             backButtonColor = cmdPrevious.BackColor
             DisplayNextAndPreviousButtons()
-            ' Activated can fire many times, and each time the panel moves down another 2 pixels.
+            ' Activated can fire many times, so the panel is placed 2 pixels below the label each time.
             If adjustReturnTimeLbl Then
                 lblReturnTime.Top = txtComment.Bottom
-                panelReturningButtons.Top = panelReturningButtons.Top + 2
+                panelReturningButtons.Top = lblReturnTime.Bottom + 2
             End If
         Catch ex As Exception
 
@@ -103,10 +103,8 @@ Partial Public Class frmStatusDetail
                     ' selects nothing, because only positive values are searched.
                     Select Case g_ShowLocationSelection
                         Case -3
-                            ' A DBNull LocationSys makes Convert.ToInt32 throw. The outer Catch
-                            ' then only logs it, and the rest of Load, including the returning
-                            ' buttons, is skipped.
-                            If o.CurrentUser.ContactStatus IsNot Nothing AndAlso o.CurrentUser.ContactStatus.Rows.Count > 0 AndAlso o.CurrentUser.ContactStatus.Columns.Contains("LocationSys") Then
+                            ' A DBNull LocationSys leaves no location preselected.
+                            If o.CurrentUser.ContactStatus IsNot Nothing AndAlso o.CurrentUser.ContactStatus.Rows.Count > 0 AndAlso o.CurrentUser.ContactStatus.Columns.Contains("LocationSys") AndAlso Not IsDBNull(o.CurrentUser.ContactStatus.Rows(0)("LocationSys")) Then
                                 iCurrentLocationSys = Convert.ToInt32(o.CurrentUser.ContactStatus.Rows(0)("LocationSys"))
                             End If
                         Case -2
@@ -379,6 +377,9 @@ Partial Public Class frmStatusDetail
             ' The first row for this page. For example, with 3 columns and 2 rows, page 1 starts
             ' at row 6.
             Dim i As Integer = CurrentPage * xStep * yStep
+            While panelReturningButtons.Controls.Count > 0
+                panelReturningButtons.Controls(0).Dispose()
+            End While
             panelReturningButtons.Controls.Clear()
 
             For i = i To DSButtons.Tables(0).Rows.Count - 1
@@ -563,7 +564,7 @@ Partial Public Class frmStatusDetail
                 hour = HelperFunctions.DateOffset(hour, True)
                 Dim returningTime = New DateTime(day.Year, day.Month, day.Day, hour.Hour, hour.Minute, 0)
                 strReturningDate = o.DataAccess.DBInDate(returningTime)
-                strReturningTime = o.Functions.FormatTime(ateHour)
+                strReturningTime = o.Functions.FormatTime(returningTime)
             End If
             If Not String.IsNullOrEmpty(strSelectedStat) Then
                 LoggedInForm.strStatusClicked = strSelectedStat
@@ -727,6 +728,12 @@ Partial Public Class frmStatusDetail
             End If
         Catch ex As Exception
             Log.WriteLine(ex)
+            AdvMessageBox.Show("Failed to update status", "Error", AdvMessageBoxIcon.Error)
+            Try
+                Enabled = True
+            Catch ex2 As Exception
+                Log.WriteLine(ex2)
+            End Try
         End Try
     End Sub
     Private Sub cmdNext_Click(sender As Object, e As EventArgs) Handles cmdNext.Click
