@@ -225,7 +225,7 @@ Partial Public Class frmAddEditView
         Me.dataTypeFormatList = DABoard.StaticListFromDataSet(Of BasicData.BDDataTypeFormats)( _
             Main.daBoard.GetDataTypeFormats(Nothing))
 
-        customColumnsList.Sort(New BasicData.BDCustomColumns.NameComparer())
+        If customColumnsList IsNot Nothing Then customColumnsList.Sort(New BasicData.BDCustomColumns.NameComparer())
 
         If Me.customColumnsList IsNot Nothing Then
             ' Walks backwards so that RemoveAt does not shift the items still to be checked.
