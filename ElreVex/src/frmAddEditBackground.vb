@@ -91,8 +91,18 @@ Public Class frmAddEditBackground
                     If Not BackgroundImageObject Is Nothing Then
                         ' The stored original, not the stored preview, is the source for
                         ' re-rendering.
+                        ' The default logo and its preview, made by the CheckedChanged handler
+                        ' above, are released when replaced here.
+                        Dim oldTagImage As Image = TryCast(PictureBoxBackground.Tag, Image)
+                        Dim oldPBImage As Image = PictureBoxBackground.Image
                         PictureBoxBackground.Tag = BackgroundOriginalImageObject
                         PictureBoxBackground.Image = GlobalMessages.GenerateImageWithOpacity(BackgroundOriginalImageObject, BackgroundOpacity, PictureBoxBackground.Width, PictureBoxBackground.Height, ResizeImageModes.Zoom)
+                        If oldPBImage IsNot Nothing AndAlso (BackgroundImageObject Is Nothing OrElse oldPBImage.GetHashCode <> BackgroundImageObject.GetHashCode) Then
+                            oldPBImage.Dispose()
+                        End If
+                        If oldTagImage IsNot Nothing AndAlso (BackgroundOriginalImageObject Is Nothing OrElse oldTagImage.GetHashCode <> BackgroundOriginalImageObject.GetHashCode) Then
+                            oldTagImage.Dispose()
+                        End If
 
                         txtOpacity.Text = BackgroundOpacity.ToString
                         txtOpacity.Enabled = True
@@ -179,6 +189,17 @@ Public Class frmAddEditBackground
     Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
         Try
             DialogResult = Windows.Forms.DialogResult.Cancel
+            ' The images made while editing are released, skipping any the row still references.
+            Dim oldTagImage As Image = TryCast(PictureBoxBackground.Tag, Image)
+            Dim oldPBImage As Image = PictureBoxBackground.Image
+            PictureBoxBackground.Tag = Nothing
+            PictureBoxBackground.Image = Nothing
+            If oldPBImage IsNot Nothing AndAlso (BackgroundImageObject Is Nothing OrElse oldPBImage.GetHashCode <> BackgroundImageObject.GetHashCode) Then
+                oldPBImage.Dispose()
+            End If
+            If oldTagImage IsNot Nothing AndAlso (BackgroundOriginalImageObject Is Nothing OrElse oldTagImage.GetHashCode <> BackgroundOriginalImageObject.GetHashCode) Then
+                oldTagImage.Dispose()
+            End If
         Catch ex As Exception
             Log.WriteLine(ex)
         End Try
