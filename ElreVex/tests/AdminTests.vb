@@ -164,6 +164,23 @@ Public Class AdminTests
                    End Sub)
     End Sub
 
+    ''' <summary>A comm port box set back to None and saved: the next start has no port there, so the box shows None again.</summary>
+    <Fact>
+    Public Sub PortSetToNoneIsClearedAtTheNextStart()
+        OnUIThread(Sub()
+                       Registry.SetValue(EBRegistryKey, "Com1Port", "COM7")
+                       Registry.SetValue(EBRegistryKey, "Com1Option", 1)
+                       LoadEIOBoardSettings()
+                       Dim admin = OpenAdmin()
+                       Member(Of ComboBox)(admin, "cboPorts1").Text = GlobalMessages.GetText(GlobalMessages.LabelMessages.CommPortOptionNone)
+                       CallPrivate(admin, "cmdSave_Click", admin, EventArgs.Empty)
+
+                       LoadEIOBoardSettings()
+                       Assert.Equal("", g_Com1Port)
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
     Private Function OpenAdmin() As frmAdmin
         o.LoadForm.Admin()
         PumpUntil(Function() Not Member(Of BackgroundWorker)(AdminForm, "bwLoadTabSettings").IsBusy)
