@@ -403,6 +403,39 @@ Public Class VisitorTests
     End Sub
 
     ''' <summary>
+    ''' With the watch-list check on and no admin account in the kiosk's settings, a visitor on the watch list who gives her
+    ''' date of birth is stopped (the cancel screen), not signed in.
+    ''' </summary>
+    <Fact>
+    Public Sub WatchlistedVisitorIsStoppedWithoutAnAdminAccount()
+        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        free.Start()
+        Dim port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
+        free.Stop()
+        Using DAEIOBoard.WebEndpoints.Start($"http://127.0.0.1:{port}/")
+            OnUIThread(Sub()
+                           Store("INSERT INTO CustomColumns (CustomColumnSys, OrganizationSys, ColumnName, SettingValueTypeSys, MappedColumn, MappedColumnName) VALUES (2, 1, 'Birth date', 3, 8, 'DOB');" &
+                                 "INSERT INTO Questions (QuestionSys, CustomColumnSys, QuestionProfileSys, QuestionText, DisplayOrder) VALUES (2, 2, 1, 'Date of birth', 2);" &
+                                 "INSERT INTO WatchlistRecords (FirstName, LastName, DOB, Category) VALUES ('Jane', 'Visitor', '1980-05-04', 'wanted')")
+                           Setting("EnableThirdPartyWatchlistCheck", True)
+                           Setting("AdminUserName", "")
+                           Setting("AdminPassword", "")
+                           LoadEIOBoardSettings()
+                           g_adminUser = Nothing
+                           g_strEIOBoardServer = $"http://127.0.0.1:{port}/"
+                           o.CurrentUser.GuestName = "Jane Visitor"
+                           o.CurrentUser.Guest = True
+                           o.LoadForm.LoadGuestLoginQuestions()
+                           o.LoadForm.GuestNextButton()
+                           Answer(Of frmGuestQuestionDateTime)(Sub(f) Member(Of HelperLibrary.AdvDateTimePicker)(f, "dtpDateTime").Value = New Date(1980, 5, 4))
+                           g_strEIOBoardServer = "http://127.0.0.1/"
+                           Assert.True(PumpUntil(Function() Showing(Of frmGuestCancelSignIn)() IsNot Nothing, 3000), "the visitor was not stopped")
+                           Assert.Null(Showing(Of frmGuestQuestionFreeForm)())
+                       End Sub)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The store's profile gets the questions of a full visitor profile after its free-form one: name (LastName), here-to-see
     ''' (the organisation's default here-to-see profile, staff Ann Host and Bob Other), company, badge number (UserID), location,
     ''' an option list shown as buttons and a webcam photo (a plugged camera the kiosk's WebcamName setting names).
