@@ -481,7 +481,7 @@ Public Class frmGuestBase
             Dim buttonHeight As Integer = 150
             Dim btnCount As Integer = CInt(list.Count)
             Dim columnCount As Integer = 4
-            Dim maxText As String = "None"
+            Dim maxText As String = String.Empty
 
             ' Up to 6 buttons use 2 columns, 7 to 12 use 3, and 13 or more use 4.
             If btnCount < 7 Then
@@ -546,6 +546,7 @@ Public Class frmGuestBase
                 btn.Height = buttonHeight
                 btn.Width = buttonWidth
                 btn.Dock = DockStyle.None
+                If btn.Text.Length > maxText.Length Then maxText = btn.Text
             Next
 
             ' During a build the buttons are added only when the here-to-see list is shown
@@ -569,11 +570,15 @@ Public Class frmGuestBase
                 Dim sizeMaxText As Size = TextRenderer.MeasureText(maxText, list(0).Font)
                 Dim numobuttonProportion As Integer = CInt(Math.Ceiling((sizeMaxText.Width / ((tlpOptions.Width) / (columnCount))) / (((buttonHeight)) / sizeMaxText.Height)))
 
-                ' When the measured ratio exceeds 1, every button is made that many times
-                ' taller.
+                ' When the measured ratio exceeds 1, every button and its row are made that
+                ' many times taller.
                 If numobuttonProportion > 1 Then
+                    buttonHeight = buttonHeight * numobuttonProportion
                     For Each fnd As Control In tlpOptions.Controls
-                        fnd.Height = buttonHeight * numobuttonProportion
+                        fnd.Height = buttonHeight
+                    Next
+                    For Each row As RowStyle In tlpOptions.RowStyles
+                        row.Height = CSng(buttonHeight + 6)
                     Next
                 End If
             End If
