@@ -402,6 +402,38 @@ Public Class VisitorTests
                    End Sub)
     End Sub
 
+    ''' <summary>An option shown as a button whose caption is too long for the button gets a taller button, so the whole caption shows.</summary>
+    <Fact>
+    Public Sub LongOptionCaptionGetsATallerButton()
+        OnUIThread(Sub()
+                       Dim caption = String.Join(" ", Enumerable.Repeat("Parking in the underground garage below the north building, level two, near the lifts", 3))
+                       Store("DELETE FROM Questions;" &
+                             "INSERT INTO CustomColumns (CustomColumnSys, OrganizationSys, ColumnName, SettingValueTypeSys, MappedColumn, ShowOptionAsButton) VALUES (7, 1, 'Parking', 122, 0, 1);" &
+                             "INSERT INTO CustomColumnOptions (CustomColumnOptionSys, CustomColumnSys, OrganizationSys, OptionName) VALUES (1, 7, 1, 'Lot A'), (2, 7, 1, '" & caption & "');" &
+                             "INSERT INTO Questions (QuestionSys, CustomColumnSys, QuestionProfileSys, QuestionText, DisplayOrder) VALUES (7, 7, 1, 'Parking', 1);")
+                       o.CurrentUser.GuestName = "Jane Visitor"
+                       o.CurrentUser.Guest = True
+                       o.LoadForm.LoadGuestLoginQuestions()
+                       o.LoadForm.GuestNextButton()
+                       Application.DoEvents()
+                       Dim button = Member(Of TableLayoutPanel)(Showing(Of frmGuestQuestionOptionButton)(), "tableLayoutPanelOptionButtons").Controls.Cast(Of Control)().Single(Function(c) c.Text = caption)
+                       Assert.InRange(TextRenderer.MeasureText(caption, button.Font, New Drawing.Size(button.Width, 0), TextFormatFlags.WordBreak).Height, 0, button.Height)
+                   End Sub)
+    End Sub
+
+    ''' <summary>Once an invalid scan's message has had its ten seconds, the visitor screen asks for a scan again.</summary>
+    <Fact>
+    Public Sub VisitorScreenAsksForAScanAgainAfterAnInvalidScan()
+        OnUIThread(Sub()
+                       Dim screen = VisitorScreen()
+                       screen.DisplayInvalidScanMessage()
+                       For tick = 1 To 11
+                           CallPrivate(screen, "tmrFormTimeout_Tick", screen, EventArgs.Empty)
+                       Next
+                       Assert.Equal(GlobalMessages.GetText(GlobalMessages.LabelMessages.ScanYourIDOrPressSignInToBegin), Member(Of Label)(screen, "lblScanYourIDOrPressSignInToBegin").Text)
+                   End Sub)
+    End Sub
+
     ''' <summary>
     ''' With the watch-list check on and no admin account in the kiosk's settings, a visitor on the watch list who gives her
     ''' date of birth is stopped (the cancel screen), not signed in.
