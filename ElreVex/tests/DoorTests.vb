@@ -75,4 +75,43 @@ Public Class DoorTests
             End Sub)
     End Sub
 
+    ' The board out of reach when the door's open time is up (its relay stays on): the off command fails, and is sent
+    ' again on the next ticks until the board answers, which switches the relay off.
+    <Fact>
+    Public Sub FailedCloseIsRetriedUntilTheBoardAnswers()
+        OnUIThread(
+            Sub()
+                Kiosk.Fresh()
+                Dim board As New RelayBoard.Board(0)
+                Dim port = board.Port
+                Try
+                    Using f As New frmMainScreen
+                        daBoard.InsertUpdateIOTDevice(New BDIOTDevice With {.IOTDeviceName = "Door", .IpAddress = "127.0.0.1", .Port = CStr(port),
+                                                                           .Terminal = "3", .DeviceTypeId = "1", .CurrentValue = True}, Nothing, 1)
+                        Globals.RelayDevices = daBoard.GetIOTDevices(CInt(g_OrganizationSys))
+                        g_DoorControl = True
+                        g_EthernetRelayDoorCtlEnabled = True
+                        g_EthernetRelayDeviceSys = Globals.RelayDevices(0).IOTDeviceSys
+                        g_EthernetRelayIpAddr = "127.0.0.1"
+                        g_EthernetRelayPortNumber = port
+                        g_EthernetRelayEndpoint = 3
+                        g_DoorOpenTime = 1
+
+                        f.OpenDoor(DoorAccessRule.AccessRuleA)
+                        Assert.True(PumpUntil(Function() board.Relays(2)), "relay 3 switched on; dialogs: " & String.Join(", ", DialogsClosed))
+                        board.Dispose()
+                        PumpUntil(Function() False, 2500) ' the open time is up: the off command finds no board
+
+                        ' The board back, its relay 3 still on (the stand-in starts with all off: switched on as it was).
+                        board = New RelayBoard.Board(port)
+                        Assert.False((New RelayFormApp.NetworkComm().FireRelay("on", Globals.RelayDevices(0))).Result.Error)
+                        Assert.True(PumpUntil(Function() Not board.Relays(2)), "relay 3 stays on: the off command was not sent again")
+                    End Using
+                Finally
+                    board.Dispose()
+                    g_SendingDoorControl = False
+                End Try
+            End Sub)
+    End Sub
+
 End Class
