@@ -56,6 +56,21 @@ Public Class BoardTests
                    End Sub)
     End Sub
 
+    ' The start with the status board as its first screen while offline, offline caching on and nothing cached yet: the
+    ' main screen takes over from the screen before, which closes.
+    <Fact>
+    Public Sub OfflineWithNothingCachedTheBoardStartShowsTheMainScreen()
+        OnUIThread(Sub()
+                       Setting("StartUpForm", "Status Board")
+                       LoadEIOBoardSettings()
+                       o.LoadForm.EmployeeLogin()
+                       g_EnableOfflineCaching = True
+                       g_ConnectionInteruption = True
+                       ShowDefaultMainScreen(previousForm:=EmployeeLoginForm)
+                       Assert.Same(MainScreenForm, FPAuthenticationHandlers.ActiveForm)
+                   End Sub)
+    End Sub
+
     <Fact>
     Public Sub BoardShowsThePeopleAndAClickOnOneReachesTheirLogin()
         OnUIThread(Sub()
