@@ -178,7 +178,7 @@ Public Class frmReviewTimeRecords
     sSQL = "Exec eb_GetReportTimeAndAttendance "
     sSQL = sSQL & " @ContactSys = " & Main.o.DataAccess.DBInNum(CStr(Main.o.CurrentUser.ContactSys), False)
     sSQL = sSQL & " ,@OrganizationSys = " & Main.o.DataAccess.DBInNum(CStr(Main.o.CurrentUser.OrganizationSys), False)
-    sSQL = sSQL & " ,@StartDateTime = " & Main.o.DataAccess.DBInDate(HelperFunctions.DateOffset(dtpFromDate.Value, True))
+    sSQL = sSQL & " ,@StartDateTime = " & Main.o.DataAccess.DBInDate(HelperFunctions.DateOffset(datStartDate, True))
     sSQL = sSQL & " ,@EndDateTime = " & Main.o.DataAccess.DBInDate(HelperFunctions.DateOffset(datEndDate, True))
     dsTimeRecord = Main.o.DataAccess.LoadSQLFromWeb(sSQL)
   End Sub
@@ -245,7 +245,7 @@ Public Class frmReviewTimeRecords
 
     PrepareData(datStart, datEnd)
 
-    ' Builds the grid when either query returned rows. Otherwise the grid is left as it was.
+    ' Builds the grid when either query returned rows. Otherwise the grid is bound to the new empty table.
     If Not dsPreviousStatus Is Nothing AndAlso dsPreviousStatus.Tables.Count <> 0 AndAlso dsPreviousStatus.Tables(0).Rows.Count <> 0 _
       OrElse Not dsTimeRecord Is Nothing AndAlso dsTimeRecord.Tables.Count <> 0 AndAlso dsTimeRecord.Tables(0).Rows.Count <> 0 Then
 
@@ -365,6 +365,8 @@ Public Class frmReviewTimeRecords
       dsPreviousStatus.Dispose()
       dsTimeRecord.Dispose()
 
+    Else
+      dgvReviewTimeRecord.DataSource = dt
     End If
   End Sub
 
