@@ -125,6 +125,20 @@ Public Class EmployeeStatusTests
                    End Sub)
     End Sub
 
+    ' A status button whose caption holds an underscore (the button's Name joins the caption and its data with "_") still
+    ' sets its status.
+    <Fact>
+    Public Sub StatusButtonWithAnUnderscoreInItsCaptionSetsItsStatus()
+        OnUIThread(Sub()
+                       Seed("UPDATE StatusButtons SET ButtonCaption = 'In_Office' WHERE MappingStatusSys = 1")
+                       Caching.CheckCachedData(o.DataAccess.LoadSQLFromWeb("EXEC eb_CheckCachedData @LastCachedTime = NULL, @OrganizationSys = 1"))
+                       LogIn("E100").Single(Function(b) b.Text = "In_Office").PerformClick()
+                       Application.DoEvents()
+                       Assert.Equal({"1 (Kiosk Punch)"}, History(10))
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
     ' Screening questions (StaffAskQuestions with a staff profile): In asks the staff free-text question, then the safety video
     ' (asked again once a day: skipped while answered within 24 hours); once answered and confirmed, the status is stored
     ' with the kiosk's comment, without the SQL quotes.
@@ -188,7 +202,8 @@ Public Class EmployeeStatusTests
     End Sub
 
     ' Time Records: a day punched In at 9:00 and Out at 17:00 through the kiosk counts 8 hours, on the screen's first
-    ' Show and again after another date range.
+    ' Show and again after another date range, also when the From date carries a time of day; a range without records
+    ' shows no rows.
     <Fact>
     Public Sub TimeRecordsCountThePunchedHours()
         OnUIThread(Sub()
@@ -201,7 +216,7 @@ Public Class EmployeeStatusTests
                        Member(Of Button)(LoggedInForm, "cmdTimeRecords").PerformClick()
                        Dim f = ReviewTimeRecordsForm
                        Dim dateText = Function(d As Date) Format(d, Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern)
-                       For Each from In {day.AddDays(-3), day}
+                       For Each from In {day.AddDays(-3), day, day.AddHours(12)}
                            Member(Of DateTimePicker)(f, "dtpFromDate").Value = from
                            Member(Of Button)(f, "btnShow").PerformClick()
                            Dim rows = CType(Member(Of DataGrid)(f, "dgvReviewTimeRecord").DataSource, DataTable).Rows.Cast(Of DataRow)()
@@ -209,6 +224,10 @@ Public Class EmployeeStatusTests
                            Assert.Equal("8.00", rows.Single(Function(r) r("Date") = dateText(day))("Time"))
                            Assert.Equal("8.00", rows.Last()("Time")) ' the totals
                        Next
+                       Member(Of DateTimePicker)(f, "dtpFromDate").Value = day.AddDays(-12)
+                       Member(Of DateTimePicker)(f, "dtpToDate").Value = day.AddDays(-10)
+                       Member(Of Button)(f, "btnShow").PerformClick()
+                       Assert.Empty(CType(Member(Of DataGrid)(f, "dgvReviewTimeRecord").DataSource, DataTable).Rows)
                        NoDialogs()
                    End Sub)
     End Sub
