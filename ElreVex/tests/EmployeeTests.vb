@@ -139,6 +139,18 @@ Public Class EmployeeStatusTests
                    End Sub)
     End Sub
 
+    ' A custom status button while no custom status is configured: the logged-in screen says so and stays usable.
+    <Fact>
+    Public Sub UnconfiguredCustomStatusButtonLeavesTheScreenUsable()
+        OnUIThread(Sub()
+                       Seed("INSERT INTO StatusButtons (OrganizationSys, ButtonCaption, MappingStatusSys, IsCustom, DisplayOrder) VALUES (1, 'Other', NULL, 1, 4)")
+                       Caching.CheckCachedData(o.DataAccess.LoadSQLFromWeb("EXEC eb_CheckCachedData @LastCachedTime = NULL, @OrganizationSys = 1"))
+                       LogIn("E100").Single(Function(b) b.Text = "Other").PerformClick()
+                       Assert.True(LoggedInForm.Enabled)
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
     ' Screening questions (StaffAskQuestions with a staff profile): In asks the staff free-text question, then the safety video
     ' (asked again once a day: skipped while answered within 24 hours); once answered and confirmed, the status is stored
     ' with the kiosk's comment, without the SQL quotes.
