@@ -91,8 +91,8 @@ Partial Module Main
         End Get
         Set(ByVal value As Integer)
             ' Compares only with the cached field and never reads the registry. Before the first
-            ' get, the field is Nothing.
-            If Not _remotingTCPPort = value Then
+            ' get, the field is Nothing, and the new port is then cached and written.
+            If _remotingTCPPort Is Nothing OrElse Not Convert.ToInt32(_remotingTCPPort) = value Then
                 _remotingTCPPort = value
                 Microsoft.Win32.Registry.SetValue(EBRegistryKey, "RemotingTCPPort", value, RegistryValueKind.DWord)
             End If
