@@ -364,7 +364,7 @@ Partial Public Class frmAddEditGuestQuestion
 
         ' AndAlso short-circuits, so SelectedIndices(0) is only read when something is selected.
         ' Rows whose Tag is not an option object cannot be edited, deleted or moved.
-        btnCustomOptionEdit.Enabled = lstOptions.SelectedIndices.Count > 0 AndAlso CType(lstOptions.Items(lstOptions.SelectedIndices(0)).Tag, BDCustomColumnOptions) IsNot Nothing
+        btnCustomOptionEdit.Enabled = lstOptions.SelectedIndices.Count > 0 AndAlso TryCast(lstOptions.Items(lstOptions.SelectedIndices(0)).Tag, BDCustomColumnOptions) IsNot Nothing
         btnCustomOptionDelete.Enabled = btnCustomOptionEdit.Enabled
         ' Up needs a row above and Down a row below. For example, with 3 items and index 2
         ' selected, Up is enabled and Down is disabled.
