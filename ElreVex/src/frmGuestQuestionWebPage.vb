@@ -15,13 +15,15 @@ Public Class frmGuestQuestionWebPage
     Private pageAddress As String = String.Empty
 
     Public Sub New()
-        ' The browser takes the kiosk's scheme as the HTML status board registers it; the first Cef.Initialize stands.
+        ' The browser takes the kiosk's scheme as the HTML status board registers it; Cef is initialised once, by whichever opens first.
         Dim settings As New CefSettings
         settings.RegisterScheme(New CefCustomScheme() With {
             .SchemeName = "eioboard",
             .SchemeHandlerFactory = New HTMLBoardSchemeHandlerFactory
         })
-        Cef.Initialize(settings)
+        If Not Cef.IsInitialized Then
+            Cef.Initialize(settings)
+        End If
 
         ' This call is required by the designer.
         InitializeComponent()
