@@ -1902,7 +1902,6 @@ Public Class LoadForm
                                         ' DateUpdated is inside the skip window.
                                         Case CustomColumnMappedColumn.DOB
                                             'edited to handle changing birthdays
-                                            'bug 5002349
                                             If Not o.CurrentUser.Guest OrElse _
                                                 (g_GuestUniqueVisitorFilter <> UniqueVisitorFilters.NameAndDOB AndAlso
                                                   (q.SkipAnswered AndAlso

@@ -342,8 +342,8 @@ Public Class frmAddEditEvent
                     End If
                 End If
 
-                'TASK-492 Reserve now button
-                'TASK-392 Reserve kiosk doesn't match a46 host behaviro (for the former unreserve kiosk should be #1 and this one should be 2)
+                'Reserve now button
+                'Reserve kiosk doesn't match a46 host behaviro (for the former unreserve kiosk should be #1 and this one should be 2)
                 Dim eiobKioskId As Integer = 1
                 Dim modifierContactSys As Integer? = Nothing
                 Dim modifierUserSys As Integer? = Nothing

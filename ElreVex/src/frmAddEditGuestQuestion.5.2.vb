@@ -391,7 +391,7 @@ Partial Public Class frmAddEditGuestQuestion
                                                                      .FilterTypeOption = 1,
                                                                      .DisplayTypeOption = 1}
             End If
-            'SCRUM-10392 Here-To-See Incorporation
+            'Here-To-See Incorporation
             'assign the client guest profile to the old popup so we can reuse it
             Main.AddEditGuestContactToSeeOptions.HereToSeeProfile = guestHereToSeeProfile
 
@@ -482,7 +482,6 @@ Partial Public Class frmAddEditGuestQuestion
                 Return
             End If
             If AdvConfirmBox.ShowDialog(String.Format("Are you sure you want to permanently delete selected profile '{0}'?", guestHereToSeeProfile.ProfileName), "Confirm Deletion", AdvMessageBoxIcon.Question) = DialogResult.Cancel Then Return
-            'SCRUM-11686
             Main.daBoard.DeleteGuestHereToSeeProfile(guestHereToSeeProfile.GuestHereToSeeProfileSys)
             HereToSeeProfiles.Remove(guestHereToSeeProfile)
             lstHereToSeeProfiles.Items.Remove(lstHereToSeeProfiles.SelectedItems(0))

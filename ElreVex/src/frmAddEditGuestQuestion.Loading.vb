@@ -241,7 +241,7 @@ Partial Public Class frmAddEditGuestQuestion
         Me.rbWebPageViewerUrl.Checked = viewerUrlMode = WebPageViewerUrlMode.StaticLink
         Me.rbWebPageViewerStaticFile.Checked = viewerUrlMode = WebPageViewerUrlMode.StaticFile
 
-        'fill in the url VSTS-46123
+        'fill in the url
         Dim webPageViewerUrl As String = BDExtendedPropertyValueEx.GetDefaultValue(Of String)(BDExtendedProperties, ExtendedProperties.WebPageViewerUrl, Nothing)
         ' A missing or whitespace-only stored URL shows as an empty box.
         Me.txtWebPageViewerUrl.Text = IIf(Not String.IsNullOrWhiteSpace(webPageViewerUrl), webPageViewerUrl, "")

@@ -390,7 +390,7 @@ Public Class frmGuestQuestionNumeric
                 Exit Sub
             End If
 
-            'patch for .net QN-109
+            'patch for .net
             If String.Compare(e.KeyboardKey.Value, ".", True) = 0 Then
                 'multiple . are not allowed
                 'Exclude used decimal key, allow digits or clear button tap
@@ -399,7 +399,7 @@ Public Class frmGuestQuestionNumeric
                     Exit Sub
                 End If
             End If
-            'end patch QN-109
+            'end patch
 
             If Not txtAnswer.Focused Then
                 ' SendKeys types into the focused control, so the box must have focus first.
@@ -423,7 +423,7 @@ Public Class frmGuestQuestionNumeric
                 Exit Sub
             End If
 
-            'patch for .net QN-109
+            'patch for .net
             If String.Compare(e.KeyboardKey.Value, ".", True) = 0 Then
                 ' The decimal key is usable only for Float questions, which keeps integer answers
                 ' free of a point.
@@ -433,7 +433,7 @@ Public Class frmGuestQuestionNumeric
                     e.KeyboardKey.Enabled = False ' disable decimal button
                 End If
             End If
-            'end patch QN-109
+            'end patch
 
         Catch ex As Exception
             Log.WriteLine(ex)

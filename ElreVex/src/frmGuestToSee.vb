@@ -84,7 +84,7 @@ Public Class frmGuestToSee
 
     Public Sub GetHereToSeeDetails()
         Try
-            ' OPH-2286 Here To See form can be a custom form.
+            ' Here To See form can be a custom form.
             SetGuestHereToSeeProfile(Me.Question.DisplayQuestion, Me.Question.ExtendedProperties.GetValue(Of Integer)(ExtendedProperties.GuestHereToSeeOptions))
 
             Me.filterType = CType(g_GuestHereToSeeProfile("FilterType"), VisitorContactToSeeOptions)
@@ -116,7 +116,7 @@ Public Class frmGuestToSee
             Me.allItems.Clear()
 
             If Not Me.QuestionRequired Then
-                ' OPH-2286 Show None of These or Continue with no selection in View By Contact Groups.
+                ' Show None of These or Continue with no selection in View By Contact Groups.
                 tmpListItem = New ListViewItem
 
                 ' The none row gets the same sub-item count as a data row of that view, with "0"

@@ -568,7 +568,7 @@ Partial Public Class frmMainScreen
                 Caching.CheckCachedData(Nothing)
             End If
 
-            ' Screening Conf Settings - INC0041225
+            ' Screening Conf Settings
             If result.Length > 2 AndAlso result(2) IsNot Nothing Then
                 Dim _bdScreeningSettings As DAEIOBoard.BasicData.BDScreeningSettings = DirectCast(result(2), DataSet).ToList(Of DAEIOBoard.BasicData.BDScreeningSettings)().FirstOrDefault
 
