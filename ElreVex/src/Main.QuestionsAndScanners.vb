@@ -258,18 +258,17 @@ Partial Module Main
             tempCollectionTimer.Stop()
             Dim bestTempEvent As TempDataReceivedEventArgs = Nothing
             Dim invalidTempEvent As TempDataReceivedEventArgs = Nothing
-            ' This literal matches STRANGERID. If no reading carries a real ID, the processed
-            ' event keeps the stranger ID.
-            Dim bestUserId As String = "99999999"
+            ' If no reading carries a real ID, the processed event keeps the stranger ID.
+            Dim bestUserId As String = STRANGERID
             Dim multipleUserScans As Boolean = False
             ' This date is older than any real scan, so the first real ID always replaces it. If
             ' no ID is seen, the processed event's TimeStamp is overwritten with this date.
             Dim userScanDate As DateTime = New DateTime(2000, 01, 01)
             For Each tempEvent In tempsReceived
-                If Not String.IsNullOrWhiteSpace(tempEvent.UserId) AndAlso tempEvent.UserId <> "99999999" Then
+                If Not String.IsNullOrWhiteSpace(tempEvent.UserId) AndAlso tempEvent.UserId <> STRANGERID Then
                     ' Seeing a different ID flags the burst even when that ID is older. bestUserId
                     ' still ends on the newest ID either way.
-                    If bestUserId <> "99999999" AndAlso tempEvent.UserId <> bestUserId Then
+                    If bestUserId <> STRANGERID AndAlso tempEvent.UserId <> bestUserId Then
                         TempScannerLog.WriteLine(String.Format("Multiple user IDs received from scanner. Keeping newest ID; {0} at {1} vs {2} at {3}", bestUserId, userScanDate, tempEvent.UserId, tempEvent.TimeStamp))
                         multipleUserScans = True
                         If tempEvent.TimeStamp > userScanDate Then

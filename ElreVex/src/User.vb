@@ -196,7 +196,7 @@ Public Class User
     Public StatuslngAccountSys As Long
 
 
-    Public BiometricID As String = "99999999"
+    Public BiometricID As String = STRANGERID
     Public BiometricSys As Integer
 
 End Class

@@ -28,10 +28,10 @@ Public Class frmFaceSignIn : Inherits frmGuestBase
             Main.FaceScannerLog.WriteLine("_generateBiometric was false")
             _contactName = If(Main.o.CurrentUser.Guest, Main.o.CurrentUser.GuestName, Main.o.CurrentUser.FirstName)
 
-            ' BiometricID "99999999" is the value delete_user writes back after removing a guest
+            ' BiometricID STRANGERID is the value delete_user writes back after removing a guest
             ' from the scanner. Any other value means the guest already has an ID, so no insert
             ' runs, ds stays Nothing, and the block below is skipped.
-            If Main.o.CurrentUser.BiometricID <> "99999999" Then
+            If Main.o.CurrentUser.BiometricID <> Main.STRANGERID Then
                 Main.FaceScannerLog.WriteLine($"CurrentUser with ContactSys: {Main.o.CurrentUser.ContactSys} has a BiometricID: {Main.o.CurrentUser.BiometricID}.")
             Else
                 Main.FaceScannerLog.WriteLine($"CurrentUser with ContactSys: {Main.o.CurrentUser.ContactSys} did not have a BiometricID. Inserting a new one.")
@@ -273,7 +273,7 @@ Public Class frmFaceSignIn : Inherits frmGuestBase
         ' After the scanner delete, these values make the next GenerateBiometric call insert a new
         ' biometric record. With _generateBiometric cleared, re-entering this step assigns a fresh
         ' ID.
-        Main.o.CurrentUser.BiometricID = "99999999"
+        Main.o.CurrentUser.BiometricID = Main.STRANGERID
         Main.o.CurrentUser.BiometricSys = -1
     End Sub
 

@@ -494,7 +494,7 @@ Public Class frmGuestConfirmation
 
                                         ' If a new user enrolls a fingerprint, we set their statusDate to make them available to have access.
                                         If currentQuestion.CustomColumn.SettingValueType = SettingValueTypes.Biometrics AndAlso Not IsDBNull(questionAnswer("Answer")) AndAlso questionAnswer("Answer") = "enrolled" Then
-                                            If o.CurrentUser.BiometricID <> "99999999" Then
+                                            If o.CurrentUser.BiometricID <> STRANGERID Then
                                                 daBoard.InsertUpdateBiometrics(o.CurrentUser.BiometricSys, o.CurrentUser.BiometricID, Nothing, Nothing, o.CurrentUser.ContactSys, o.CurrentUser.GuestLogSys)
                                             End If
                                         End If
