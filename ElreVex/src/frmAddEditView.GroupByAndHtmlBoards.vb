@@ -319,11 +319,9 @@ Partial Public Class frmAddEditView
 
         Dim itm As ListViewItem
         Dim sBoardName As String
-        ' 1 selects users boards and 2 selects resources boards, following the Display Resources
-        ' option.
-        Dim iHTMLBoardTypeSys As Integer = 1
+        Dim iHTMLBoardTypeSys As Integer = HTMLStatusBoardTypes.Users
         If Me.rbDisplayResources.Checked Then
-            iHTMLBoardTypeSys = 2
+            iHTMLBoardTypeSys = HTMLStatusBoardTypes.Resources
         End If
         Try
             ' The HTML boards tab is absent while a standard board is chosen, giving -1 and
