@@ -83,12 +83,12 @@ Public Class frmEventTime
 
             ' Only a button still showing its default back colour is recoloured. A configured
             ' colour is kept.
-            If Me.cmdCancel.BackColor = System.Drawing.Color.FromArgb(CType(GlobalMessages.GetDefaultBackColorArgb(GlobalMessages.ButtonMessages.Back), Integer)) Then
+            If Me.cmdCancel.BackColor = System.Drawing.Color.FromArgb(GlobalMessages.GetDefaultBackColorArgb(GlobalMessages.ButtonMessages.Back)) Then
                 Me.cmdCancel.BackColor = Color.Red
                 Me.cmdCancel.ForeColor = Color.White
             End If
 
-            If Me.cmdOK.BackColor = System.Drawing.Color.FromArgb(CType(GlobalMessages.GetDefaultBackColorArgb(GlobalMessages.ButtonMessages.OK), Integer)) Then
+            If Me.cmdOK.BackColor = System.Drawing.Color.FromArgb(GlobalMessages.GetDefaultBackColorArgb(GlobalMessages.ButtonMessages.OK)) Then
                 ' Green, RGB 0, 176, 80.
                 Me.cmdOK.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(176, Byte), Integer), CType(CType(80, Byte), Integer))
                 Me.cmdOK.ForeColor = Color.White
@@ -109,9 +109,9 @@ Public Class frmEventTime
             ' SelectedEvent is read without a null check, so it must be set whenever
             ' SelectedResource is.
             If SelectedEvent.Happening Then
-                lblHeader.BackColor = Color.FromArgb(CType(GlobalMessages.GetRegistryBackColorArgb(GlobalMessages.LabelMessages.InUse), Integer))
+                lblHeader.BackColor = Color.FromArgb(GlobalMessages.GetRegistryBackColorArgb(GlobalMessages.LabelMessages.InUse))
             Else
-                lblHeader.BackColor = Color.FromArgb(CType(GlobalMessages.GetRegistryBackColorArgb(GlobalMessages.LabelMessages.Available), Integer))
+                lblHeader.BackColor = Color.FromArgb(GlobalMessages.GetRegistryBackColorArgb(GlobalMessages.LabelMessages.Available))
             End If
         End If
     End Sub

@@ -82,12 +82,12 @@ Public Class frmEventTitle
             GlobalMessages.ApplySettings(GlobalMessages.ButtonMessages.ResourceBack, Me.cmdCancel, True)
             GlobalMessages.ApplySettings(GlobalMessages.CustomControls.Keyboard, keyboardControl)
 
-            If Me.cmdCancel.BackColor = System.Drawing.Color.FromArgb(CType(GlobalMessages.GetDefaultBackColorArgb(GlobalMessages.ButtonMessages.Back), Integer)) Then
+            If Me.cmdCancel.BackColor = System.Drawing.Color.FromArgb(GlobalMessages.GetDefaultBackColorArgb(GlobalMessages.ButtonMessages.Back)) Then
                 Me.cmdCancel.BackColor = Color.Red
                 Me.cmdCancel.ForeColor = Color.White
             End If
 
-            If Me.cmdOK.BackColor = System.Drawing.Color.FromArgb(CType(GlobalMessages.GetDefaultBackColorArgb(GlobalMessages.ButtonMessages.OK), Integer)) Then
+            If Me.cmdOK.BackColor = System.Drawing.Color.FromArgb(GlobalMessages.GetDefaultBackColorArgb(GlobalMessages.ButtonMessages.OK)) Then
                 Me.cmdOK.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(176, Byte), Integer), CType(CType(80, Byte), Integer))
                 Me.cmdOK.ForeColor = Color.White
             End If
@@ -110,9 +110,9 @@ Public Class frmEventTitle
             End If
             lblHeader.Text = lblHeader.Text.Replace("[Resource Name]", SelectedResource.ResourceName)
             If SelectedEvent.Happening Then
-                lblHeader.BackColor = Color.FromArgb(CType(GlobalMessages.GetRegistryBackColorArgb(GlobalMessages.LabelMessages.InUse), Integer))
+                lblHeader.BackColor = Color.FromArgb(GlobalMessages.GetRegistryBackColorArgb(GlobalMessages.LabelMessages.InUse))
             Else
-                lblHeader.BackColor = Color.FromArgb(CType(GlobalMessages.GetRegistryBackColorArgb(GlobalMessages.LabelMessages.Available), Integer))
+                lblHeader.BackColor = Color.FromArgb(GlobalMessages.GetRegistryBackColorArgb(GlobalMessages.LabelMessages.Available))
             End If
         End If
     End Sub

@@ -362,7 +362,7 @@ Public Class frmLoggedIn
                         AdjustPictureBoxSize(initialRatio)
                     End If
 
-                    pictureBoxContactImage.Image = CType(img, Bitmap)
+                    pictureBoxContactImage.Image = img
                     str.Close()
                     If Not res Is Nothing Then
                         res.Close()
@@ -375,7 +375,7 @@ Public Class frmLoggedIn
                 ' the response is always closed.
                 Try
                     If Not img Is Nothing Then
-                        pictureBoxContactImage.Image = CType(img, Bitmap)
+                        pictureBoxContactImage.Image = img
                     End If
                     If Not res Is Nothing Then
                         res.Close()
