@@ -2444,7 +2444,7 @@ Public Class LoadForm
 
                 ' Stays -1 when quick sign-in is off, there is no screening pass status, and
                 ' ContactStatus is Nothing.
-                Dim strNewStatusSys As Long = -1
+                Dim lngNewStatusSys As Long = -1
 
                 If g_QuickSignInOut Then
                     ' Just now is where the quick sign in/out needs to happen (the form needs to show a message as if they signed in or out,
@@ -2454,31 +2454,31 @@ Public Class LoadForm
                         ' Quick sign-in toggles: anyone whose previous status is not In is signed
                         ' In, and anyone already In is signed Out. Example: Out or Lunch goes In,
                         ' and In goes Out.
-                        strNewStatusSys = g_lngInStatusSys
+                        lngNewStatusSys = g_lngInStatusSys
                     Else
-                        strNewStatusSys = g_lngOutStatusSys
+                        lngNewStatusSys = g_lngOutStatusSys
                     End If
                 ElseIf g_ScreeningPassStatusSysStaff > 0 Then
                     ' A configured screening pass status replaces whatever the staff member had.
-                    strNewStatusSys = g_ScreeningPassStatusSysStaff
+                    lngNewStatusSys = g_ScreeningPassStatusSysStaff
                     ' SET THE STATUSSYS HERE!  If a change was made to the database, then when running the casestatement for this new
                     ' updated status below, things like "DoNotAllowStatusIfCheckedIn" and "SignInStatusSys" won't be set for the staffer.
-                    o.CurrentUser.StatusSys = CInt(strNewStatusSys)
+                    o.CurrentUser.StatusSys = CInt(lngNewStatusSys)
                 Else
                     ' It's supposed to set the "previous status" variable to your current status
                     If o.CurrentUser.ContactStatus IsNot Nothing Then
                         ' Without quick sign-in or a pass status, the current status is both the
                         ' previous status and the new one.
                         o.CurrentUser.PreviousStatusSys = CInt(o.DataAccess.DBOLong(o.CurrentUser.ContactStatus.Rows(0).Item("StatusSys")))
-                        strNewStatusSys = o.CurrentUser.PreviousStatusSys
+                        lngNewStatusSys = o.CurrentUser.PreviousStatusSys
                     End If
                 End If
 
                 'more code needed to handle roving
                 If g_QuickSignInOut Then
                     ' this gets called when a staff is logging in other people
-                    LoggedInForm.UpdateStatus(strNewStatusSys, "NULL", "NULL", "", 0, 0, False)
-                ElseIf LoggedInForm.CanLoadStaffQuestions(CInt(strNewStatusSys)) Then
+                    LoggedInForm.UpdateStatus(lngNewStatusSys, "NULL", "NULL", "", 0, 0, False)
+                ElseIf LoggedInForm.CanLoadStaffQuestions(CInt(lngNewStatusSys)) Then
                     ' things hadn't been updated enough at this point, so what if it's true?  log in other people here.
 
                     'if g_StaffShowLanguageSelect load the list of languages to select from, 
@@ -2490,7 +2490,7 @@ Public Class LoadForm
                     End If
                 Else
                     'here is where they normally land.
-                    LoggedInForm.UpdateStatus(strNewStatusSys, "NULL", "NULL", "", 0, 0, False)
+                    LoggedInForm.UpdateStatus(lngNewStatusSys, "NULL", "NULL", "", 0, 0, False)
                 End If
 
                 'need special close time on this one

@@ -44,14 +44,14 @@ Partial Module Main
         ' disabled.
         Dim intFilterType As Integer = CInt(GetRegistrySettingValue("GuestContactToSeeOption", 1, EBRegistryKey))
 
-        Dim strDisplayOption As Integer = CInt(GetRegistrySettingValue("GuestContactToSeeDisplayOption", 1, EBRegistryKey))
+        Dim intDisplayOption As Integer = CInt(GetRegistrySettingValue("GuestContactToSeeDisplayOption", 1, EBRegistryKey))
         Dim intOrderNum As Integer = 1
         Dim intEnabled As Integer = IIf(CBool(GetRegistrySettingValue("GuestContactStatusEnabled", False, EBRegistryKey)), 1, 0)
 
         Try
             ' The new profile's key is read from the first row of the first table. A missing
             ' table, row or column throws, and the exception is logged.
-            intResError = daBoard.InsertGuestHereToSeeProfile(strProfileName, intOrgSys, intFilterType, strDisplayOption, intOrderNum, intEnabled).Tables(0).Rows(0).Item("GuestHereToSeeProfileSys")
+            intResError = daBoard.InsertGuestHereToSeeProfile(strProfileName, intOrgSys, intFilterType, intDisplayOption, intOrderNum, intEnabled).Tables(0).Rows(0).Item("GuestHereToSeeProfileSys")
         Catch ex As Exception
             Log.WriteLine(ex)
         End Try

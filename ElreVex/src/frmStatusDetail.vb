@@ -537,7 +537,7 @@ Partial Public Class frmStatusDetail
             Dim rbName = DirectCast(sender, Button).Name.Split("_")
             Dim amountTime = rbName(1)
             Dim unitOfTime = rbName(2)
-            Dim ateHour = rbName(3)
+            Dim atHour = rbName(3)
 
             ' Units are compared case-insensitively. Any other unit leaves strReturningDate and
             ' strReturningTime as they were.
@@ -559,7 +559,7 @@ Partial Public Class frmStatusDetail
                 Dim day = DateAdd("d", (Integer.Parse(amountTime)), Now)
                 ' AtHour is parsed as a time of day, and only its hour and minute are used. The
                 ' date comes from the offset day, and the seconds are zeroed.
-                Dim hour = Date.Parse(ateHour)
+                Dim hour = Date.Parse(atHour)
                 day = HelperFunctions.DateOffset(day, True)
                 hour = HelperFunctions.DateOffset(hour, True)
                 Dim returningTime = New DateTime(day.Year, day.Month, day.Day, hour.Hour, hour.Minute, 0)
