@@ -214,13 +214,13 @@ Partial Public Class frmAdmin
         End If
 
         ' Set option of pre-selected comm ports
-        If g_Com1Option = 0 Then
+        If g_Com1Option = COMM_OPTION_NONE Then
             optCom1None.Checked = True
-        ElseIf g_Com1Option = 1 Then
+        ElseIf g_Com1Option = COMM_OPTION_MAGREADER Then
             optCom1MagneticStrip.Checked = True
-        ElseIf g_Com1Option = 3 Then
+        ElseIf g_Com1Option = COMM_OPTION_PCPROX Then
             optCom1PCProx.Checked = True
-        ElseIf g_Com1Option = 4 Then
+        ElseIf g_Com1Option = COMM_OPTION_HID Then
             optCom1HIDModule.Checked = True
         Else
             optCom1None.Checked = True
@@ -228,37 +228,37 @@ Partial Public Class frmAdmin
 
         ' Ports 2 to 4 use the same codes as port 1. Any unknown stored value shows as None, so
         ' one option is always checked.
-        If g_Com2Option = 0 Then
+        If g_Com2Option = COMM_OPTION_NONE Then
             optCom2None.Checked = True
-        ElseIf g_Com2Option = 1 Then
+        ElseIf g_Com2Option = COMM_OPTION_MAGREADER Then
             optCom2MagneticStrip.Checked = True
-        ElseIf g_Com2Option = 3 Then
+        ElseIf g_Com2Option = COMM_OPTION_PCPROX Then
             optCom2PCProx.Checked = True
-        ElseIf g_Com2Option = 4 Then
+        ElseIf g_Com2Option = COMM_OPTION_HID Then
             optCom2HIDModule.Checked = True
         Else
             optCom2None.Checked = True
         End If
 
-        If g_Com3Option = 0 Then
+        If g_Com3Option = COMM_OPTION_NONE Then
             optCom3None.Checked = True
-        ElseIf g_Com3Option = 1 Then
+        ElseIf g_Com3Option = COMM_OPTION_MAGREADER Then
             optCom3MagneticStrip.Checked = True
-        ElseIf g_Com3Option = 3 Then
+        ElseIf g_Com3Option = COMM_OPTION_PCPROX Then
             optCom3PCProx.Checked = True
-        ElseIf g_Com3Option = 4 Then
+        ElseIf g_Com3Option = COMM_OPTION_HID Then
             optCom3HIDModule.Checked = True
         Else
             optCom3None.Checked = True
         End If
 
-        If g_Com4Option = 0 Then
+        If g_Com4Option = COMM_OPTION_NONE Then
             optCom4None.Checked = True
-        ElseIf g_Com4Option = 1 Then
+        ElseIf g_Com4Option = COMM_OPTION_MAGREADER Then
             optCom4MagneticStrip.Checked = True
-        ElseIf g_Com4Option = 3 Then
+        ElseIf g_Com4Option = COMM_OPTION_PCPROX Then
             optCom4PCProx.Checked = True
-        ElseIf g_Com4Option = 4 Then
+        ElseIf g_Com4Option = COMM_OPTION_HID Then
             optCom4HIDModule.Checked = True
         Else
             optCom4None.Checked = True
@@ -310,22 +310,22 @@ Partial Public Class frmAdmin
             ' Option codes are 0 None, 1 magnetic strip, 3 PC prox and 4 HID module. Code 2 is
             ' never written, and having no button checked also gives 0.
             If optCom1None.Checked Then
-                g_Com1Option = 0
+                g_Com1Option = COMM_OPTION_NONE
             ElseIf optCom1MagneticStrip.Checked Then
-                g_Com1Option = 1
+                g_Com1Option = COMM_OPTION_MAGREADER
             ElseIf optCom1PCProx.Checked Then
-                g_Com1Option = 3
+                g_Com1Option = COMM_OPTION_PCPROX
             ElseIf optCom1HIDModule.Checked Then
-                g_Com1Option = 4
+                g_Com1Option = COMM_OPTION_HID
             Else
-                g_Com1Option = 0
+                g_Com1Option = COMM_OPTION_NONE
             End If
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com1Option", g_Com1Option)
         ElseIf cboPorts1.Text = placeholder Then
             If MainScreenForm.Com1 IsNot Nothing AndAlso MainScreenForm.Com1.IsOpen Then MainScreenForm.Com1.Close()
             g_Com1Port = ""
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com1Port", g_Com1Port)
-            g_Com1Option = 0
+            g_Com1Option = COMM_OPTION_NONE
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com1Option", g_Com1Option)
         End If
 
@@ -333,22 +333,22 @@ Partial Public Class frmAdmin
             g_Com2Port = cboPorts2.Text
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com2Port", g_Com2Port)
             If optCom2None.Checked Then
-                g_Com2Option = 0
+                g_Com2Option = COMM_OPTION_NONE
             ElseIf optCom2MagneticStrip.Checked Then
-                g_Com2Option = 1
+                g_Com2Option = COMM_OPTION_MAGREADER
             ElseIf optCom2PCProx.Checked Then
-                g_Com2Option = 3
+                g_Com2Option = COMM_OPTION_PCPROX
             ElseIf optCom2HIDModule.Checked Then
-                g_Com2Option = 4
+                g_Com2Option = COMM_OPTION_HID
             Else
-                g_Com2Option = 0
+                g_Com2Option = COMM_OPTION_NONE
             End If
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com2Option", g_Com2Option)
         ElseIf cboPorts2.Text = placeholder Then
             If MainScreenForm.Com2 IsNot Nothing AndAlso MainScreenForm.Com2.IsOpen Then MainScreenForm.Com2.Close()
             g_Com2Port = ""
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com2Port", g_Com2Port)
-            g_Com2Option = 0
+            g_Com2Option = COMM_OPTION_NONE
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com2Option", g_Com2Option)
         End If
 
@@ -356,22 +356,22 @@ Partial Public Class frmAdmin
             g_Com3Port = cboPorts3.Text
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com3Port", g_Com3Port)
             If optCom3None.Checked Then
-                g_Com3Option = 0
+                g_Com3Option = COMM_OPTION_NONE
             ElseIf optCom3MagneticStrip.Checked Then
-                g_Com3Option = 1
+                g_Com3Option = COMM_OPTION_MAGREADER
             ElseIf optCom3PCProx.Checked Then
-                g_Com3Option = 3
+                g_Com3Option = COMM_OPTION_PCPROX
             ElseIf optCom3HIDModule.Checked Then
-                g_Com3Option = 4
+                g_Com3Option = COMM_OPTION_HID
             Else
-                g_Com3Option = 0
+                g_Com3Option = COMM_OPTION_NONE
             End If
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com3Option", g_Com3Option)
         ElseIf cboPorts3.Text = placeholder Then
             If MainScreenForm.Com3 IsNot Nothing AndAlso MainScreenForm.Com3.IsOpen Then MainScreenForm.Com3.Close()
             g_Com3Port = ""
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com3Port", g_Com3Port)
-            g_Com3Option = 0
+            g_Com3Option = COMM_OPTION_NONE
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com3Option", g_Com3Option)
         End If
 
@@ -379,22 +379,22 @@ Partial Public Class frmAdmin
             g_Com4Port = cboPorts4.Text
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com4Port", g_Com4Port)
             If optCom4None.Checked Then
-                g_Com4Option = 0
+                g_Com4Option = COMM_OPTION_NONE
             ElseIf optCom4MagneticStrip.Checked Then
-                g_Com4Option = 1
+                g_Com4Option = COMM_OPTION_MAGREADER
             ElseIf optCom4PCProx.Checked Then
-                g_Com4Option = 3
+                g_Com4Option = COMM_OPTION_PCPROX
             ElseIf optCom4HIDModule.Checked Then
-                g_Com4Option = 4
+                g_Com4Option = COMM_OPTION_HID
             Else
-                g_Com4Option = 0
+                g_Com4Option = COMM_OPTION_NONE
             End If
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com4Option", g_Com4Option)
         ElseIf cboPorts4.Text = placeholder Then
             If MainScreenForm.Com4 IsNot Nothing AndAlso MainScreenForm.Com4.IsOpen Then MainScreenForm.Com4.Close()
             g_Com4Port = ""
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com4Port", g_Com4Port)
-            g_Com4Option = 0
+            g_Com4Option = COMM_OPTION_NONE
             Registry.SetValue("HKEY_CURRENT_USER\Software\Sytaria\EIOBoardKiosk", "Com4Option", g_Com4Option)
         End If
 
