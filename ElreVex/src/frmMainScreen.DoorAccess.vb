@@ -376,25 +376,25 @@ Partial Public Class frmMainScreen
 
         Try
             'Filter matching configuration for Com Port.
-            If (g_DoorControlSentByPortName = g_Com1Port) AndAlso (g_Com1Option <> 0) Then
+            If (g_DoorControlSentByPortName = g_Com1Port) AndAlso (g_Com1Option <> COMM_OPTION_NONE) Then
                 _DoorLimitAccessToGroup = g_DoorLimitAccessToGroup
                 _DoorLimitAccessToStatus = g_DoorLimitAccessToStatus
                 _DoorControlAllowPreRegVisitors = g_DoorControlAllowPreRegVisitors
                 _DoorControlAfterGuestLogin = g_DoorControlAfterGuestLogin
                 _DoorControlAfterGuestLogout = g_DoorControlAfterGuestLogout
-            ElseIf (g_DoorControlSentByPortName = g_Com2Port) AndAlso (g_Com2Option <> 0) Then
+            ElseIf (g_DoorControlSentByPortName = g_Com2Port) AndAlso (g_Com2Option <> COMM_OPTION_NONE) Then
                 _DoorLimitAccessToGroup = g_DoorLimitAccessToGroup2
                 _DoorLimitAccessToStatus = g_DoorLimitAccessToStatus2
                 _DoorControlAllowPreRegVisitors = g_DoorControlAllowPreRegVisitors2
                 _DoorControlAfterGuestLogin = g_DoorControlAfterGuestLogin2
                 _DoorControlAfterGuestLogout = g_DoorControlAfterGuestLogout2
-            ElseIf (g_DoorControlSentByPortName = g_Com3Port) AndAlso (g_Com3Option <> 0) Then
+            ElseIf (g_DoorControlSentByPortName = g_Com3Port) AndAlso (g_Com3Option <> COMM_OPTION_NONE) Then
                 _DoorLimitAccessToGroup = g_DoorLimitAccessToGroup3
                 _DoorLimitAccessToStatus = g_DoorLimitAccessToStatus3
                 _DoorControlAllowPreRegVisitors = g_DoorControlAllowPreRegVisitors3
                 _DoorControlAfterGuestLogin = g_DoorControlAfterGuestLogin3
                 _DoorControlAfterGuestLogout = g_DoorControlAfterGuestLogout3
-            ElseIf (g_DoorControlSentByPortName = g_Com4Port) AndAlso (g_Com4Option <> 0) Then
+            ElseIf (g_DoorControlSentByPortName = g_Com4Port) AndAlso (g_Com4Option <> COMM_OPTION_NONE) Then
                 _DoorLimitAccessToGroup = g_DoorLimitAccessToGroup4
                 _DoorLimitAccessToStatus = g_DoorLimitAccessToStatus4
                 _DoorControlAllowPreRegVisitors = g_DoorControlAllowPreRegVisitors4
@@ -616,28 +616,28 @@ Partial Public Class frmMainScreen
                     End If
 
                 Else
-                    If (Not Com1 Is Nothing) AndAlso (g_DoorControlSentByPortName = Com1.PortName) AndAlso (g_Com1Option <> 0) Then
+                    If (Not Com1 Is Nothing) AndAlso (g_DoorControlSentByPortName = Com1.PortName) AndAlso (g_Com1Option <> COMM_OPTION_NONE) Then
                         lblErrorMessage.Invoke(New myDelegate(AddressOf EnableRelayControlTimer))
-                    ElseIf (Not Com2 Is Nothing) AndAlso (g_DoorControlSentByPortName = Com2.PortName) AndAlso (g_Com2Option <> 0) Then
+                    ElseIf (Not Com2 Is Nothing) AndAlso (g_DoorControlSentByPortName = Com2.PortName) AndAlso (g_Com2Option <> COMM_OPTION_NONE) Then
                         lblErrorMessage.Invoke(New myDelegate(AddressOf EnableRelayControlTimer))
-                    ElseIf (Not Com3 Is Nothing) AndAlso (g_DoorControlSentByPortName = Com3.PortName) AndAlso (g_Com3Option <> 0) Then
+                    ElseIf (Not Com3 Is Nothing) AndAlso (g_DoorControlSentByPortName = Com3.PortName) AndAlso (g_Com3Option <> COMM_OPTION_NONE) Then
                         lblErrorMessage.Invoke(New myDelegate(AddressOf EnableRelayControlTimer))
-                    ElseIf (Not Com4 Is Nothing) AndAlso (g_DoorControlSentByPortName = Com4.PortName) AndAlso (g_Com4Option <> 0) Then
+                    ElseIf (Not Com4 Is Nothing) AndAlso (g_DoorControlSentByPortName = Com4.PortName) AndAlso (g_Com4Option <> COMM_OPTION_NONE) Then
                         lblErrorMessage.Invoke(New myDelegate(AddressOf EnableRelayControlTimer))
                     End If
                 End If
             Else
                 ' Every port whose option is 3 opens, not only the port that sent the reading.
-                If g_Com1Option = 3 Then
+                If g_Com1Option = COMM_OPTION_PCPROX Then
                     lblErrorMessage.Invoke(New myDelegate(AddressOf EnableDoorTimerCom1))
                 End If
-                If g_Com2Option = 3 Then
+                If g_Com2Option = COMM_OPTION_PCPROX Then
                     lblErrorMessage.Invoke(New myDelegate(AddressOf EnableDoorTimerCom2))
                 End If
-                If g_Com3Option = 3 Then
+                If g_Com3Option = COMM_OPTION_PCPROX Then
                     lblErrorMessage.Invoke(New myDelegate(AddressOf EnableDoorTimerCom3))
                 End If
-                If g_Com4Option = 3 Then
+                If g_Com4Option = COMM_OPTION_PCPROX Then
                     lblErrorMessage.Invoke(New myDelegate(AddressOf EnableDoorTimerCom4))
                 End If
             End If
