@@ -131,9 +131,9 @@ Partial Public Class frmMainScreen
 
         ' Option 2 is read as binary. Options 1, 3 and 4 are read as CR-terminated text, and only
         ' option 1 is passed through GetMagUserID.
-        If DeviceType = 2 Then
+        If DeviceType = COMM_OPTION_BIOSCRYPT Then
             strUserID = ReadBinaryInput(Com)
-        ElseIf DeviceType = 3 OrElse DeviceType = 1 OrElse DeviceType = 4 Then
+        ElseIf DeviceType = COMM_OPTION_PCPROX OrElse DeviceType = COMM_OPTION_MAGREADER OrElse DeviceType = COMM_OPTION_HID Then
             strRead = Com.ReadExisting
             SyncLock _comPartialCodes
                 If _comPartialCodes.ContainsKey(Com.PortName) Then
@@ -170,9 +170,9 @@ Partial Public Class frmMainScreen
                     'Reset the partial code
                     strPartialCode = ""
 
-                    If DeviceType = 3 OrElse DeviceType = 4 Then
+                    If DeviceType = COMM_OPTION_PCPROX OrElse DeviceType = COMM_OPTION_HID Then
                         strUserID = strUserID
-                    ElseIf DeviceType = 1 Then
+                    ElseIf DeviceType = COMM_OPTION_MAGREADER Then
                         strUserID = GetMagUserID(strUserID)
                     End If
 
@@ -249,14 +249,14 @@ Partial Public Class frmMainScreen
     Private Sub ComDeviceInit(ComDevice As SerialPort, ComOption As Integer)
         Try
             Select Case ComOption
-                Case 0 ' Disabled
-                Case 3, 1, 4
+                Case COMM_OPTION_NONE ' Disabled
+                Case COMM_OPTION_PCPROX, COMM_OPTION_MAGREADER, COMM_OPTION_HID
                     ComDevice.BaudRate = 9600
             End Select
         Catch ex As Exception
             Log.WriteLine(ex)
             ' The error box appears only in reader debug mode and never for a disabled port.
-            If (ComOption <> 0) AndAlso (g_blnReaderDebugMode) Then
+            If (ComOption <> COMM_OPTION_NONE) AndAlso (g_blnReaderDebugMode) Then
                 AdvMessageBox.Show("Error Opening ComDevice: " + ex.Message, "Error", AdvMessageBoxIcon.Error)
             End If
         End Try
@@ -288,7 +288,7 @@ Partial Public Class frmMainScreen
         If g_blnValidateUserLoginAgainstUserPINOnly Then
             bLogin = CheckLogin("", 0, strUserID, True, True, True, False)
         Else
-            If g_ComOption = 5 Then
+            If g_ComOption = COMM_OPTION_FACE_SCANNER Then
                 FaceScannerLog.WriteLine($"Checking Login for BiometricID: {strUserID}")
                 bLogin = CheckLogin(strUserID, 0, "1111", True, False, False, True)
             Else
