@@ -175,7 +175,7 @@ Partial Public Class frmMainScreen
                                     ' hidden, card assignment is on, and the scan came in with
                                     ' ComOption 1, 3 or 4.
                                     If Not frmLocked.IsCurrentInstanceVisible AndAlso g_AssignAuthenticationToCard Then
-                                        If (item.ComOption = 1 OrElse item.ComOption = 3 OrElse item.ComOption = 4) Then
+                                        If (item.ComOption = COMM_OPTION_MAGREADER OrElse item.ComOption = COMM_OPTION_PCPROX OrElse item.ComOption = COMM_OPTION_HID) Then
                                             o.LoadForm.GetActiveEmployeeLoginForm().lblErrorMessage.Invoke(New myDelegate(AddressOf ClearStatusMessage))
                                             MainScreenForm.Invoke(New AssignCardDelegate(AddressOf ShowUserNamePasswordFomForCardEnrollment), strValue, item.PortName, item.ComOption)
 
@@ -187,7 +187,7 @@ Partial Public Class frmMainScreen
                                             'not trying again to ask for card
                                             g_DoorControlSentByPortName = String.Empty
                                             'reset temperature if there was a scan.
-                                            If item.ComOption.Equals(5) Then
+                                            If item.ComOption.Equals(COMM_OPTION_FACE_SCANNER) Then
                                                 o.CurrentUser.ScannedTemperatureInfo = Nothing
                                             End If
 
