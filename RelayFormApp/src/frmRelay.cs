@@ -922,7 +922,6 @@ namespace RelayFormApp
         {
             try
             {
-                var comboBox = (ComboBox)sender;
                 var selectedCategory = (string)cmbIOTDeviceType.SelectedItem;
                 // The item strings are distinct, so this index equals SelectedIndex. Types above 1
                 // hide the per-relay controls, while the port field stays visible for all types.

@@ -57,8 +57,6 @@ namespace SerialPortLibrary
         {
             byte[] bytInputData;
             string strOutput = "";
-            string strData = "";
-            long i;
             long lngByte = mscData.BytesToRead;
 
             bytInputData = new byte[lngByte];
@@ -70,11 +68,6 @@ namespace SerialPortLibrary
             if (LogChanged != null)
             {
                 LogChanged.Invoke(this, new EBSerialLogEventArgs(mscData, "Data Received", Convert.ToString(Encoding.Default.GetChars(bytInputData)), ComDataHex));
-            }
-
-            for (i = 0; i < lngByte; i++)
-            {
-                strData += " " + bytInputData[i].ToString("X");
             }
 
             if (lngByte >= 36)
@@ -263,7 +256,6 @@ namespace SerialPortLibrary
         private HelperLibrary.ArrayList<string> CheckMultipleUserIDExistance(string userID)
         {
             HelperLibrary.ArrayList<string> lstTempID = new HelperLibrary.ArrayList<string>();
-            int nMaxSearch = userID.Length;
 
             int nNewLineindex = 0;
             int nCurrent = 0;

@@ -647,7 +647,6 @@ namespace Sytaria.IDCheck
             List<char> charsToIgnore = new List<char>() { 'S', 's', 'C', 'c', ' ', '0' };
 
             List<string> newLineHexCodes = HexCodes[HexCode.NewLine];
-            List<string> substituteHexCodes = HexCodes[HexCode.Substitute];
             List<string> groupSeparatorHexCodes = HexCodes[HexCode.GroupSeparator];
 
             List<string> cardStartsWith = Cards[cardType];
