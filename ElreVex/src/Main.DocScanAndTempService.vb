@@ -275,18 +275,7 @@ Partial Module Main
 			g_TempServiceClient = New HttpClient
 
 			Log.WriteLineIf(g_EnableLog, "Temp Sensor Server Host Initialized")
-			' 100 ms interval. A previous timer is released; the new one is started here only
-			' when the previous one was still collecting a burst.
-			Dim collecting As Boolean = tempCollectionTimer IsNot Nothing AndAlso tempCollectionTimer.Enabled
-			If tempCollectionTimer IsNot Nothing Then
-				tempCollectionTimer.Stop()
-				RemoveHandler tempCollectionTimer.Elapsed, AddressOf tempCollectionTimer_Elapsed
-				tempCollectionTimer.Dispose()
-			End If
-			tempCollectionTimer = New Timers.Timer(100)
-			tempCollectionTimer.AutoReset = True
-			AddHandler tempCollectionTimer.Elapsed, AddressOf tempCollectionTimer_Elapsed
-			If collecting Then tempCollectionTimer.Start()
+			RenewTempCollectionTimer()
 		Catch ex As Exception
 			' Abort drops the host without a graceful close.
 			g_TempSensorServiceHost?.Abort()

@@ -216,16 +216,7 @@ Partial Module Main
 
             Log.WriteLineIf(g_EnableLog, "Web Socket Server Host Initialized")
 
-            Dim collecting As Boolean = tempCollectionTimer IsNot Nothing AndAlso tempCollectionTimer.Enabled
-            If tempCollectionTimer IsNot Nothing Then
-                tempCollectionTimer.Stop()
-                RemoveHandler tempCollectionTimer.Elapsed, AddressOf tempCollectionTimer_Elapsed
-                tempCollectionTimer.Dispose()
-            End If
-            tempCollectionTimer = New Timers.Timer(100)
-            tempCollectionTimer.AutoReset = True
-            AddHandler tempCollectionTimer.Elapsed, AddressOf tempCollectionTimer_Elapsed
-            If collecting Then tempCollectionTimer.Start()
+            RenewTempCollectionTimer()
         Catch ex As Exception
             StopTempSensorServiceWebSocket()
             Log.WriteLine(ex)
@@ -247,6 +238,23 @@ Partial Module Main
         Catch ex As Exception
             Log.WriteLine(ex)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Makes the 100 ms timer that collects a burst of readings. A previous timer is released; the
+    ''' new one is started here only when the previous one was still collecting a burst.
+    ''' </summary>
+    Private Sub RenewTempCollectionTimer()
+        Dim collecting As Boolean = tempCollectionTimer IsNot Nothing AndAlso tempCollectionTimer.Enabled
+        If tempCollectionTimer IsNot Nothing Then
+            tempCollectionTimer.Stop()
+            RemoveHandler tempCollectionTimer.Elapsed, AddressOf tempCollectionTimer_Elapsed
+            tempCollectionTimer.Dispose()
+        End If
+        tempCollectionTimer = New Timers.Timer(100)
+        tempCollectionTimer.AutoReset = True
+        AddHandler tempCollectionTimer.Elapsed, AddressOf tempCollectionTimer_Elapsed
+        If collecting Then tempCollectionTimer.Start()
     End Sub
 
     Private Sub tempCollectionTimer_Elapsed(ByVal sender As Object, ByVal e As Timers.ElapsedEventArgs)
