@@ -134,6 +134,15 @@ Public Module Kiosk
              "@s", userSys, "@id", userID, "@pin", pin, "@f", first, "@l", last)
     End Sub
 
+    ''' <summary>A TCP port on this machine that nothing listens on now.</summary>
+    Public Function FreePort() As Integer
+        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        free.Start()
+        Dim port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
+        free.Stop()
+        Return port
+    End Function
+
     ''' <summary>The kiosk's admin account (registry AdminUserName / AdminPassword, read by LoadEIOBoardSettings).</summary>
     Public Sub SeedAdmin()
         Seed("INSERT INTO Users (UserSys, ContactSys, OrganizationSys, UserName, Password) VALUES (900, 900, 1, @n, @p)", "@n", "kioskadmin", "@p", "secret")

@@ -440,10 +440,7 @@ Public Class VisitorTests
     ''' </summary>
     <Fact>
     Public Sub WatchlistedVisitorIsStoppedWithoutAnAdminAccount()
-        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        free.Start()
-        Dim port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
-        free.Stop()
+        Dim port = FreePort()
         Using DAEIOBoard.WebEndpoints.Start($"http://127.0.0.1:{port}/")
             OnUIThread(Sub()
                            Store("INSERT INTO CustomColumns (CustomColumnSys, OrganizationSys, ColumnName, SettingValueTypeSys, MappedColumn, MappedColumnName) VALUES (2, 1, 'Birth date', 3, 8, 'DOB');" &

@@ -28,10 +28,7 @@ Public Class Win32Tests
     ' from the server's listener and runs it.
     <Fact>
     Public Sub IdleUpdaterDownloadsTheNewerVersionAndRunsIt()
-        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        free.Start()
-        Dim port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
-        free.Stop()
+        Dim port = FreePort()
         Dim setup = IO.Path.Combine(IO.Path.GetTempPath(), "ElreVexSetup.msi")
         Dim data As Byte() = {1, 2, 3}
         Using DAEIOBoard.WebEndpoints.Start($"http://127.0.0.1:{port}/")
