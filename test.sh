@@ -20,8 +20,12 @@ fi
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 results=$(mktemp -d)
 tests=$(dotnet sln ElreVex.sln list | grep -E '/tests/.*\.(cs|vb)proj$' | tr '\\' '/')
+# The tests run with a HOME of their own, so they find none of the Mono settings (~/.mono) that the user or an earlier run
+# left: Mono's file dialog, for one, opens at its remembered folder and, when that is gone, at ~/Desktop, where a typed path
+# is refused if no such folder exists.
+mkdir "$results/home"
 # One X server for all test assemblies; -noreset keeps it up between them (a connection made while it resets is dropped).
-xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" bash -c '
+HOME="$results/home" xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" bash -c '
 runner=$1; results=$2; shift 2
 for proj in "$@"; do
   name=$(basename "${proj%.*}")

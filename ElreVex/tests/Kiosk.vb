@@ -69,9 +69,7 @@ Public Module Kiosk
 
     ''' <summary>
     ''' Runs a test's steps on one thread of its own that keeps a message loop, as the kiosk's one UI thread does: its
-    ''' forms, timers and workers' completions all live there. A step that does not end within five minutes fails the test:
-    ''' the main screen's tray timer lists the machine's processes on that thread, and under Mono that can stall for a minute
-    ''' while other programs start (a build beside the tests).
+    ''' forms, timers and workers' completions all live there. A step that does not end within a minute fails the test.
     ''' </summary>
     Public Sub OnUIThread(steps As Action)
         If uiThread Is Nothing Then
@@ -99,7 +97,7 @@ Public Module Kiosk
                                                                      failure = ex
                                                                  End Try
                                                              End Sub))
-        Assert.True(result.AsyncWaitHandle.WaitOne(300000), "the kiosk did not finish within five minutes")
+        Assert.True(result.AsyncWaitHandle.WaitOne(60000), "the kiosk did not finish within a minute")
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
