@@ -71,16 +71,20 @@ Public Class EBKioskPCInstaller
 
 
         Dim keyname As String = "Software\Microsoft\Windows\CurrentVersion\Run"
-        machineRunKey = Registry.LocalMachine.OpenSubKey(keyname, True)
         userRunKey = Registry.CurrentUser.OpenSubKey(keyname, True)
 
+        ' Writing to the machine key needs administrator rights; a failure there is only traced, and
+        ' the current-user entry is still removed.
         Try
-            ' Both deletes share one Try, so an error on the machine key skips the current-user
-            ' one.
+            machineRunKey = Registry.LocalMachine.OpenSubKey(keyname, True)
             If machineRunKey.GetValue("EIOBoardKiosk") IsNot Nothing Then        ''need to check both hklm and hkcu
                 machineRunKey.DeleteValue("EIOBoardKiosk")
             End If
+        Catch ex As Exception
+            Trace.WriteLine(AdvMessageBox.PrintExceptionRec(ex))
+        End Try
 
+        Try
             If userRunKey.GetValue("EIOBoardKiosk") IsNot Nothing Then
                 userRunKey.DeleteValue("EIOBoardKiosk")
             End If
