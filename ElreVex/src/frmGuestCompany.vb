@@ -71,10 +71,10 @@ Public Class frmGuestCompany
         Me.txtCompanyName.Text = Main.o.Functions.FormatProperCase(Me.txtCompanyName.Text)
 
         If Me.lsvCompany.SelectedIndices.Count <= 1 Then
-            ' With the placeholder chosen, an exact match is looked for, ignoring case and outer
+            ' With the placeholder chosen, or no row, an exact match is looked for, ignoring case and outer
             ' spaces, so typing an existing name reuses its account. Example: typed "Acme Ltd"
             ' with "ACME LTD" at index 3 moves the selection from 0 to 3.
-            If Me.lsvCompany.SelectedIndices(0) = 0 Then
+            If Me.lsvCompany.SelectedIndices.Count = 0 OrElse Me.lsvCompany.SelectedIndices(0) = 0 Then
                 For i = 0 To Me.lsvCompany.Items.Count - 1
                     'Look for an exact match in the search results, don't search for the new company entry
                     If UCase(Trim(lsvCompany.Items(i).Text)) = UCase(Trim(txtCompanyName.Text)) Then
@@ -88,7 +88,7 @@ Public Class frmGuestCompany
 
         ' A new company is stored with GuestCompanySys 0, which marks it as having no known
         ' account.
-        If (Me.lsvCompany.Items IsNot Nothing AndAlso Me.lsvCompany.SelectedIndices(0) = 0) OrElse (Not Me.lsvCompany.Visible AndAlso String.IsNullOrWhiteSpace(Me.txtCompanyName.Text)) Then
+        If (Me.lsvCompany.Items IsNot Nothing AndAlso (Me.lsvCompany.SelectedIndices.Count = 0 OrElse Me.lsvCompany.SelectedIndices(0) = 0)) OrElse (Not Me.lsvCompany.Visible AndAlso String.IsNullOrWhiteSpace(Me.txtCompanyName.Text)) Then
             Main.o.CurrentUser.GuestCompanySys = 0
             Main.o.CurrentUser.GuestCompany = Me.txtCompanyName.Text.Trim()
         ElseIf Me.lsvCompany.SelectedIndices(0) > 0 Then

@@ -636,7 +636,7 @@ Public Class frmGuestToSee
             ' or group returns early, so the preselected answer is not filtered away.
             If Main.o.CurrentUser.IsPreRegistration Then
                 If (Me.lsvContacts?.FocusedItem IsNot Nothing) Then
-                    If (Me.lsvContacts.FocusedItem.SubItems.Count > 1) Then
+                    If Me.filterType <> VisitorContactToSeeOptions.ContactListView AndAlso (Me.lsvContacts.FocusedItem.SubItems.Count > 1) Then
                         If CLng(Me.lsvContacts.FocusedItem.SubItems(1).Text) = String.Format($"{Main.o.CurrentUser.GuestToSeeGroupSys}") Then
                             Return
                         End If

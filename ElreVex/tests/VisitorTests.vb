@@ -359,7 +359,7 @@ Public Class VisitorTests
                                                     Assert.Superset(New HashSet(Of String)({"Host", "Other"}), New HashSet(Of String)(people.Select(Function(i) i.Text)))
                                                     Pick(people.First(Function(i) i.Text = "Host"))
                                                 End Sub)
-                       ' She finds her company in the list, goes Back (her host is still picked), then enters a new company instead.
+                       ' She finds her company in the list, goes Back (her host is still picked), then clears the list's choice (ctrl-click) and enters a new company instead.
                        Assert.True(PumpUntil(Function() Showing(Of frmGuestCompany)() IsNot Nothing))
                        Dim company = Showing(Of frmGuestCompany)()
                        Member(Of TextBox)(company, "txtCompanyName").Text = "Acme"
@@ -371,7 +371,7 @@ Public Class VisitorTests
                        Idle()
                        Answer(Of frmGuestCompany)(Sub(f)
                                                       Member(Of TextBox)(f, "txtCompanyName").Text = "Newco"
-                                                      Pick(Member(Of ListView)(f, "lsvCompany").Items(0))
+                                                      Member(Of ListView)(f, "lsvCompany").SelectedItems.Clear()
                                                   End Sub)
                        Answer(Of frmAssignID)(Sub(f) Member(Of TextBox)(f, "txtUserID").Text = "B42")
                        Answer(Of frmGuestQuestionLocationList)(Sub(f)
@@ -398,6 +398,31 @@ Public Class VisitorTests
                        InvokeIDCardParsed(licence)
                        Answer(Of frmGuestSignIn)(Sub(f) Assert.Equal({"JOHN", "DOE"}, {Member(Of TextBox)(f, "txtFirstName").Text, Member(Of TextBox)(f, "txtLastName").Text}))
                        Assert.NotNull(Showing(Of frmGuestQuestionFreeForm)())
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
+    ''' <summary>A pre-registered visitor on the here-to-see list (contact list view) taps a contact, types a name and presses Search: the list is filtered.</summary>
+    <Fact>
+    Public Sub PreRegisteredVisitorSearchesTheHereToSeeList()
+        OnUIThread(Sub()
+                       SeedFullProfile()
+                       Store("DELETE FROM Questions WHERE QuestionSys <> 3;" &
+                             "INSERT INTO ExtendedPropertyValues (QuestionSys, ExtendedPropertySys, Value) VALUES (3, 41, '1')")
+                       o.CurrentUser.GuestName = "Jane Visitor"
+                       o.CurrentUser.Guest = True
+                       o.CurrentUser.IsPreRegistration = True
+                       o.LoadForm.LoadGuestLoginQuestions()
+                       o.LoadForm.GuestNextButton()
+                       Assert.True(PumpUntil(Function() Showing(Of frmGuestToSee)() IsNot Nothing))
+                       Dim f = Showing(Of frmGuestToSee)()
+                       Dim contacts = Member(Of ListView)(f, "lsvContacts")
+                       Dim host = contacts.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Host")
+                       Pick(host)
+                       contacts.FocusedItem = host
+                       Member(Of TextBox)(f, "txtSearch").Text = "Other"
+                       CallPrivate(f, "btnSearch_Click", f, EventArgs.Empty)
+                       Assert.Equal({"Other"}, contacts.Items.Cast(Of ListViewItem)().Where(Function(i) CInt(i.Tag) <> 0).Select(Function(i) i.Text))
                        NoDialogs()
                    End Sub)
     End Sub
