@@ -72,12 +72,12 @@ Public Class frmResourceSelection
                     Exit Sub
                 End If
 
-                ' A new status screen gets SelectedResource before Show, because it reads it once
-                ' while loading.
+                ' An open status screen is reused; a new or reused one is handed the selected
+                ' resource.
                 If Main.ResourceStatusForm Is Nothing OrElse Main.ResourceStatusForm.IsDisposed Then
                     Main.ResourceStatusForm = New frmResourceStatus
-                    Main.ResourceStatusForm.SelectedResource = selectedResource
                 End If
+                Main.ResourceStatusForm.SelectedResource = selectedResource
                 Main.ResourceStatusForm.Show()
 
                 Me.Close()

@@ -94,15 +94,14 @@ Public Class frmResourceSelection
 
                 If objStatus Is Nothing Then Exit Sub
 
-                ' An open status form is reused as is; SelectedResource is only set when a new one
-                ' is created.
+                ' An open status form is reused; a new or reused one is handed the selected resource.
                 If ResourceStatusForm Is Nothing OrElse ResourceStatusForm.IsDisposed Then
 
                     ResourceStatusForm = New frmResourceStatus()
-                    ResourceStatusForm.SelectedResource = objStatus
 
                 End If
 
+                ResourceStatusForm.SelectedResource = objStatus
                 ResourceStatusForm.Show()
 
                 Me.Close()

@@ -8,8 +8,8 @@ Imports DAEIOBoard
 Public Class frmResourceStatus
 
     ''' <summary>
-    ''' Must be set before the form loads, because the details and buttons are filled only once, in
-    ''' Load.
+    ''' The details and buttons are filled in Load, or at once when it is set on a form already
+    ''' loaded.
     ''' </summary>
     Private m_selectedResource As BasicData.BDResourceStatus
     Public Property SelectedResource() As BasicData.BDResourceStatus
@@ -18,6 +18,7 @@ Public Class frmResourceStatus
         End Get
         Set(ByVal value As BasicData.BDResourceStatus)
             Me.m_selectedResource = value
+            If Me.IsHandleCreated Then Me.DisplayResourceDetails()
         End Set
     End Property
 

@@ -7,7 +7,8 @@ Imports System.Text
 Public Class frmResourceStatus
 
     ''' <summary>
-    ''' Must be set before Load; when Nothing, no details are shown and no status is written.
+    ''' Shown by Load, or at once when set on a form already loaded; when Nothing, no details are
+    ''' shown and no status is written.
     ''' </summary>
     Private m_selectedResource As BDResourceStatus
 
@@ -17,6 +18,7 @@ Public Class frmResourceStatus
         End Get
         Set(value As BDResourceStatus)
             m_selectedResource = value
+            If IsHandleCreated Then DisplayResourceDetails()
         End Set
     End Property
 

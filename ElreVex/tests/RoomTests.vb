@@ -123,4 +123,25 @@ Public Class RoomTests
                    End Sub)
     End Sub
 
+    ''' <summary>
+    ''' The resource selection (opened as LoadForm.ResourcesSelection opens it) hands the room picked to the status screen;
+    ''' picked again while that screen is still open, the other room takes its place there, and In Use marks that one.
+    ''' </summary>
+    <Fact>
+    Public Sub StatusScreenStillOpenTakesTheRoomPickedNext()
+        OnUIThread(Sub()
+                       Seed("INSERT INTO Resources (ResourceSys, OrganizationSys, ResourceName) VALUES (2, 1, 'Quiet Room')")
+                       For Each room In {"Board Room", "Quiet Room"}
+                           o.LoadForm.ResourcesSelection()
+                           Dim selection = ResourceSelectionForm
+                           Member(Of ListView)(selection, "lstResources").Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = room).Selected = True
+                           CallPrivate(selection, "cmdOK_Click", selection, EventArgs.Empty)
+                           Assert.Equal(room & " (Available)", Member(Of Label)(ResourceStatusForm, "lblSummary").Text)
+                       Next
+                       CallPrivate(ResourceStatusForm, "cmdInUse_Click", Nothing, EventArgs.Empty)
+                       Assert.Equal({"Board Room Available", "Quiet Room In Use"}, daBoard.GetResourceStatuses(1, 0, Nothing).Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) r("ResourceName") & " " & r("ResourceStatusName")))
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
 End Class
