@@ -243,8 +243,8 @@ Partial Module Main
         'Migrate government ID
         question = clonedProfile.Questions.FirstOrDefault(Function(x) x.CustomColumn.MappedColumn = CustomColumnMappedColumn.VisitorID)
         If question IsNot Nothing Then
-            question.DisplayQuestion = g_GuestDOBEnabled OrElse g_GuestUniqueVisitorFilter = UniqueVisitorFilters.NameAndGovernmentID
-            question.Required = g_GuestDOBRequired OrElse g_GuestUniqueVisitorFilter = UniqueVisitorFilters.NameAndGovernmentID
+            question.DisplayQuestion = g_collectGovernmentID OrElse g_GuestUniqueVisitorFilter = UniqueVisitorFilters.NameAndGovernmentID
+            question.Required = g_GuestUniqueVisitorFilter = UniqueVisitorFilters.NameAndGovernmentID
             clonedOrTouchedQuestions.Add(question)
         End If
 
