@@ -303,10 +303,10 @@ Public Class frmReadNotes
                 strNoteText = "Workplace notes for: " & o.CurrentUser.FirstName & " " & o.CurrentUser.LastName &
                               " printed: " & FormatDateTime(Now(), DateFormat.GeneralDate) & "." & vbCrLf & vbCrLf
                 Dim i As Long = 1
-                ' Starts at lngCurrentRow, so printing begins at the row the list is currently
-                ' showing rather than at row 1.
+                ' Starts at row 1, so every unread note is printed whatever page the list is
+                ' showing.
                 g_strSQL =
-                    "EXEC eb_GetContactNotes " & o.CurrentUser.ContactSys & "," & lngCurrentRow & ",NULL," &
+                    "EXEC eb_GetContactNotes " & o.CurrentUser.ContactSys & ",1,NULL," &
                     o.CurrentUser.UserSys & ",1"
                 Dim dsData As DataSet = o.DataAccess.LoadSQLFromWeb(g_strSQL)
 

@@ -267,6 +267,26 @@ Public Class EmployeeStatusTests
                    End Sub)
     End Sub
 
+    ' Notes: Print Unread after Next page prints every note still unread, not only those from the list's page on (a page
+    ' the list shows is marked read).
+    <Fact>
+    Public Sub NotesPrintUnreadAfterNextPagePrintsEveryUnreadNote()
+        OnUIThread(Sub()
+                       For i = 1 To 9
+                           Seed("INSERT INTO Notes (ContactSys, EnteredBySys, NoteText, DateEntered) VALUES (10, 11, @t, @d)", "@t", "Note " & i, "@d", Date.Now.AddMinutes(-i))
+                       Next
+                       LogIn("E100")
+                       CallPrivate(LoggedInForm, "cmdUnreadNotes_Click", LoggedInForm, EventArgs.Empty)
+                       Dim notes = ReadNotesForm
+                       Member(Of Button)(notes, "cmdNextPage").PerformClick()
+                       Dim unread = Store("SELECT NoteText FROM Notes WHERE DateRead IS NULL").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray()
+                       Assert.NotEmpty(unread)
+                       Member(Of Button)(notes, "cmdPrintNotes").PerformClick() ' the text is built; printing itself fails here (no printer) and is logged
+                       Assert.All(unread, Sub(t) Assert.Contains(t, Member(Of String)(notes, "strNoteText")))
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
     ' A badge read with the store down: with offline caching on, the main screen kept the organisation's users and their
     ' status when it was last shown (eb_GetOrganizationUsers), and a badge logs its employee in from that cache, showing
     ' the status. After their log-offs an unknown badge leaves the main screen with its message, no login form over it.
