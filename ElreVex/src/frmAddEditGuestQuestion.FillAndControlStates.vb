@@ -100,7 +100,7 @@ Partial Public Class frmAddEditGuestQuestion
         End If
 
         If CurrentQuestion.CustomColumn.MappedColumn = DAEIOBoard.CustomColumnMappedColumn.HereToSee Then
-            Dim valueJson = GetValue(Of Integer?)(CurrentQuestion.ExtendedProperties, DAEIOBoard.ExtendedProperties.SelectionBoxData)
+            Dim valueJson = GetValue(Of Integer?)(CurrentQuestion.ExtendedProperties, DAEIOBoard.ExtendedProperties.GuestHereToSeeProfileSys)
 
             FillHereToSeeProfilesList(valueJson)
         End If

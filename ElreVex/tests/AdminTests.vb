@@ -255,6 +255,31 @@ Public Class AdminTests
                    End Sub)
     End Sub
 
+    ''' <summary>A here-to-see question saved with the second of two profiles checked shows that profile checked when it is opened again.</summary>
+    <Fact>
+    Public Sub HereToSeeQuestionOpensWithItsSavedProfile()
+        OnUIThread(Sub()
+                       Seed("INSERT INTO GuestHereToSeeProfiles (GuestHereToSeeProfileSys, OrganizationSys, ProfileName) VALUES (1, 1, 'Staff'), (2, 1, 'Visitors');" &
+                            "INSERT INTO CustomColumns (CustomColumnSys, OrganizationSys, ColumnName, SettingValueTypeSys, MappedColumn, ProfileSys) VALUES (2, 1, 'Host', 1, 9, 1);" &
+                            "INSERT INTO Questions (QuestionSys, CustomColumnSys, QuestionProfileSys, QuestionText, DisplayOrder) VALUES (2, 2, 1, 'Here to see?', 2)")
+                       Dim admin = OpenAdmin()
+                       For Each round In {"saved", "opened again"}
+                           admin.SelectTabPage(frmAdmin.AdminTabPages.GuestQuestions)
+                           PumpUntil(Function() Not Member(Of BackgroundWorker)(admin, "bwLoadTabSettings").IsBusy)
+                           Member(Of ListView)(admin, "lstGuestQuestions").Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Here to see?").Selected = True
+                           Press(admin, "btnEditQuestion")
+                           Dim question = AddEditGuestQuestion
+                           PumpUntil(Function() Not Member(Of BackgroundWorker)(question, "bwLoadQuestion").IsBusy)
+                           Application.DoEvents()
+                           Dim profiles = Member(Of ListView)(question, "lstHereToSeeProfiles")
+                           If round = "saved" Then profiles.Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems(1).Text = "Visitors").Checked = True
+                           Assert.Equal(round & ": Visitors", round & ": " & String.Join(",", profiles.CheckedItems.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text)))
+                           Press(question, "cmdSave")
+                       Next
+                       NoDialogs()
+                   End Sub)
+    End Sub
+
     ''' <summary>
     ''' The guest sign-in alert's custom list shows each person's status, one with none among them, and ticks the saved
     ''' people; the background editor's No Image is offered once Browse has put a picture in an empty slot.
