@@ -113,8 +113,7 @@ Partial Public Class frmAdmin : Inherits frmBase
             If relyDialog.ShowDialog = DialogResult.OK Then
                 If relyDialog.RelaySettings IsNot Nothing Then
                     ' The first entry of the dialog's list is dropped before anything is saved or
-                    ' kept. An empty list throws here, and only PException is caught below, so
-                    ' that exception leaves this handler.
+                    ' kept. An empty list throws here, and the Catch below shows that exception.
                     relyDialog.RelaySettings.RemoveAt(0)
                     Globals.RelayDevices = relyDialog.RelaySettings.Distinct.ToList
                     For Each item In relyDialog.RelaySettings.Distinct
@@ -162,7 +161,7 @@ Partial Public Class frmAdmin : Inherits frmBase
                 End If
             End If
             Cursor.Current = Cursors.Default
-        Catch ex As PException
+        Catch ex As Exception
             AdvMessageBox.Show("There was an exception", ex.ToString, AdvMessageBoxIcon.Error)
             Log.WriteLine(ex)
         End Try

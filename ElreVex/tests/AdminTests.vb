@@ -280,6 +280,24 @@ Public Class AdminTests
                    End Sub)
     End Sub
 
+    ''' <summary>Relay Device Manager with kiosk credentials the server no longer takes: the message box says so, and the click does not
+    ''' end in an exception.</summary>
+    <Fact>
+    Public Sub RelayDeviceManagerWithStaleKioskLoginSaysSo()
+        OnUIThread(Sub()
+                       Dim admin = OpenAdmin()
+                       g_adminUser = New DAEIOBoard.BasicData.BDLoginCheck With {.UserSys = 1}
+                       g_Password = "changed since"
+                       admin.SelectTabPage(frmAdmin.AdminTabPages.DoorControl)
+                       PumpUntil(Function() Not Member(Of BackgroundWorker)(admin, "bwLoadTabSettings").IsBusy)
+                       Dim peripheralModule = Member(Of YesNoToggle)(admin, "chk_UsingPeripheralModule")
+                       CallPrivate(peripheralModule, "On_Click", peripheralModule, EventArgs.Empty) ' the user turns it on
+                       Press(admin, "btn_RelayDeviceMgr")
+                       Assert.Contains(Kiosk.DialogsClosed, Function(d) d.Contains("Invalid username and password"))
+                       NoDialogs("Invalid username and password")
+                   End Sub)
+    End Sub
+
     ''' <summary>
     ''' The guest sign-in alert's custom list shows each person's status, one with none among them, and ticks the saved
     ''' people; the background editor's No Image is offered once Browse has put a picture in an empty slot.
