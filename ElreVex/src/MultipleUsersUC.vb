@@ -405,7 +405,7 @@ Public Class MultipleUsersUC
                             ' ("All"), and joins any other group whose key is in GroupSysList.
                             ' Example: MyFriend true and GroupSysList holding 3 puts the user in
                             ' groups 0, 1 and 3.
-                            If (group.Key = 1 AndAlso CBool(r("MyFriend"))) OrElse group.Key = 0 OrElse Not CBool(Not r("GroupSysList").Contains(group.Key)) Then
+                            If (group.Key = 1 AndAlso CBool(r("MyFriend"))) OrElse group.Key = 0 OrElse Array.IndexOf(Convert.ToString(r("GroupSysList")).Split("|"c, " "c), group.Key.ToString) >= 0 Then
                                 group.Value.BinaryAdd(New MapItem(Of Integer, DataRow)(CInt(r("UserSys")), r))
                             End If
                         End If

@@ -300,7 +300,8 @@ Public Class AdminTests
 
     ''' <summary>
     ''' The guest sign-in alert's custom list shows each person's status, one with none among them, and ticks the saved
-    ''' people; the background editor's No Image is offered once Browse has put a picture in an empty slot.
+    ''' people, and under each group its members, one in two groups under both (one of group 12 alone is not under group 2);
+    ''' the background editor's No Image is offered once Browse has put a picture in an empty slot.
     ''' </summary>
     <Fact>
     Public Sub AlertListAndBackgroundEditorOfferWhatIsThere()
@@ -308,12 +309,16 @@ Public Class AdminTests
                        SeedEmployee(10, "E10", "Ann", "Host")
                        SeedEmployee(11, "E11", "Bob", "Other")
                        Seed("INSERT INTO StatusHistory (StatusHistorySys, ContactSys, StatusSys, DateUpdated) VALUES (1, 10, 1, @d); UPDATE Users SET StatusHistorySys = 1 WHERE UserSys = 10; UPDATE Statuses SET ColorCode = '00C000'", "@d", Date.Now)
+                       Seed("INSERT INTO Groups (GroupSys, OrganizationSys, GroupName) VALUES (2, 1, 'Desk'), (12, 1, 'Night'); INSERT INTO GroupUsers (GroupSys, ContactSys) VALUES (2, 10), (12, 10), (12, 11)")
                        Using alertList As New frmGuestSignInAlertList(New List(Of Integer) From {11})
                            alertList.Show()
                            Dim users = Member(Of MultipleUsersUC)(alertList, "MultipleUsersUC1")
                            PumpUntil(Function() users.IsInitialized AndAlso Not users.IsBusy AndAlso alertList.ContactToSeeList.Count > 0, 3000)
-                           Dim people = Member(Of HelperLibrary.TreeList.TreeListView)(users, "tlvUsers").Nodes.Cast(Of HelperLibrary.TreeList.Node)().Single(Function(n) n.Id = 0).Nodes.Cast(Of HelperLibrary.TreeList.Node)()
-                           Assert.Equal({"Host Ann In", "Other Bob "}, people.Select(Function(n) String.Join(" ", Member(Of HelperLibrary.TreeList.Cell())(n, "Cells").Select(Function(c) c.Caption))))
+                           Dim people = Function(group As Integer) Member(Of HelperLibrary.TreeList.TreeListView)(users, "tlvUsers").Nodes.Cast(Of HelperLibrary.TreeList.Node)().Single(Function(n) n.Id = group).Nodes.Cast(Of HelperLibrary.TreeList.Node)().
+                                                                   Select(Function(n) String.Join(" ", Member(Of HelperLibrary.TreeList.Cell())(n, "Cells").Select(Function(c) c.Caption)))
+                           Assert.Equal({"Host Ann In", "Other Bob "}, people(0))
+                           Assert.Equal({"Host Ann In"}, people(2))
+                           Assert.Equal({"Host Ann In", "Other Bob "}, people(12))
                            Assert.Equal({11}, alertList.ContactToSeeList)
                        End Using
 

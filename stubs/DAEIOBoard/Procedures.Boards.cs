@@ -172,7 +172,7 @@ namespace DAEIOBoard
             var people = c.Query(
                 @"SELECT u.ContactSys, u.UserSys, coalesce(u.UserID, '') AS UserID, u.FirstName, u.LastName, trim(coalesce(u.FirstName, '') || ' ' || coalesce(u.LastName, '')) AS Name, u.UserTypeSys,
                          h.StatusSys, s.Status, coalesce(s.ColorCode, '') AS ColorCode, h.Comment, h.ReturningDate, h.LocationSys, l.LocationName, h.DateUpdated,
-                         coalesce((SELECT group_concat(g.GroupSys) FROM GroupUsers g WHERE g.ContactSys = u.ContactSys), '') AS GroupSysList
+                         coalesce((SELECT group_concat(g.GroupSys, '|') FROM GroupUsers g WHERE g.ContactSys = u.ContactSys), '') AS GroupSysList
                   FROM Users u LEFT JOIN StatusHistory h ON h.StatusHistorySys = u.StatusHistorySys
                   LEFT JOIN Statuses s ON s.StatusSys = h.StatusSys LEFT JOIN Locations l ON l.OrganizationLocationSys = h.LocationSys
                   WHERE u.OrganizationSys = @O AND u.CurrentValue = 1 AND (@T IS NULL OR u.UserTypeSys = @T) AND (@C IS NULL OR u.ContactSys = @C)

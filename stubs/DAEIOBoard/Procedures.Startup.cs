@@ -14,7 +14,7 @@ namespace DAEIOBoard
         private const string ContactStatusSelect =
             @"SELECT h.StatusHistorySys, u.ContactSys, h.StatusSys, s.Status, s.StatusTypeName, s.ColorCode, h.Comment, h.ReturningDate, h.ReturningTime,
                      h.LocationSys, l.LocationName, h.AccountSys, h.DateUpdated, u.ImageSys, u.SignatureSys,
-                     (SELECT group_concat(g.GroupSys) FROM GroupUsers g WHERE g.ContactSys = u.ContactSys) AS GroupSysList
+                     (SELECT group_concat(g.GroupSys, '|') FROM GroupUsers g WHERE g.ContactSys = u.ContactSys) AS GroupSysList
               FROM Users u LEFT JOIN StatusHistory h ON h.StatusHistorySys = u.StatusHistorySys
               LEFT JOIN Statuses s ON s.StatusSys = h.StatusSys
               LEFT JOIN Locations l ON l.OrganizationLocationSys = h.LocationSys
@@ -144,7 +144,7 @@ namespace DAEIOBoard
                          trim(coalesce(u.FirstName, '') || ' ' || coalesce(u.LastName, '')) AS Name,
                          trim(coalesce(u.LastName, '') || ', ' || coalesce(u.FirstName, '')) AS LastNameFirstName,
                          u.UserTypeSys, h.StatusSys, s.Status, s.ColorCode, h.Comment, h.ReturningDate, h.LocationSys, l.LocationName, h.DateUpdated,
-                         (SELECT group_concat(g.GroupSys) FROM GroupUsers g WHERE g.ContactSys = u.ContactSys) AS GroupSysList,
+                         (SELECT group_concat(g.GroupSys, '|') FROM GroupUsers g WHERE g.ContactSys = u.ContactSys) AS GroupSysList,
                          0 AS MyFriend, 1 AS ShowContactStatus
                   FROM Users u LEFT JOIN StatusHistory h ON h.StatusHistorySys = u.StatusHistorySys
                   LEFT JOIN Statuses s ON s.StatusSys = h.StatusSys
