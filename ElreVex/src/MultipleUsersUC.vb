@@ -145,6 +145,9 @@ Public Class MultipleUsersUC
     End Sub
 
     Public Sub Init()
+        ' If a fill is already running, Init does nothing: groupedUsers is not cleared while the
+        ' worker reads it, and no second fill starts.
+        If bWorker.IsBusy() Then Return
         Try
             tlvUsers.Update()
             tlvUsers.Nodes.Clear()
@@ -216,7 +219,7 @@ Public Class MultipleUsersUC
             tlvUsers.Nodes.Add(n)
             groupedUsers.BinaryAdd(New MapItem(Of Integer, MapArrayList(Of Integer, DataRow))(n.Id, New MapArrayList(Of Integer, DataRow)))
 
-            ' If a fill is already running, no second one starts.
+            ' Init has returned above if a fill was already running, so this starts one.
             If Not bWorker.IsBusy() Then
                 Me.UseWaitCursor = True
                 ' Checkboxes stay locked until the worker finishes. RunWorkerCompleted re-enables
