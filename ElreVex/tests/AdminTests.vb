@@ -197,6 +197,18 @@ Public Class AdminTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Opens a question of the Guest Questions tab in the question editor, as a user does, and waits for it to load.</summary>
+    Private Function EditQuestion(admin As frmAdmin, text As String) As frmAddEditGuestQuestion
+        admin.SelectTabPage(frmAdmin.AdminTabPages.GuestQuestions)
+        PumpUntil(Function() Not Member(Of BackgroundWorker)(admin, "bwLoadTabSettings").IsBusy)
+        Member(Of ListView)(admin, "lstGuestQuestions").Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = text).Selected = True
+        Press(admin, "btnEditQuestion")
+        Dim question = AddEditGuestQuestion
+        PumpUntil(Function() Not Member(Of BackgroundWorker)(question, "bwLoadQuestion").IsBusy)
+        Application.DoEvents()
+        Return question
+    End Function
+
     ''' <summary>The new item is stored and the admin list shows it.</summary>
     Private Sub Listed(admin As frmAdmin, list As String, text As String, stored As String)
         Assert.Contains(text, Store(stored).Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString))
@@ -216,13 +228,7 @@ Public Class AdminTests
                             "INSERT INTO Questions (QuestionSys, CustomColumnSys, QuestionProfileSys, QuestionText, DisplayOrder) VALUES (2, 2, 1, 'Badge?', 2), (3, 3, 1, 'Parking?', 3);" &
                             "INSERT INTO QuestionDecisions (QuestionSys, OptionSys, NextQuestionSys) VALUES (2, -2, 3)")
                        Dim admin = OpenAdmin()
-                       admin.SelectTabPage(frmAdmin.AdminTabPages.GuestQuestions)
-                       PumpUntil(Function() Not Member(Of BackgroundWorker)(admin, "bwLoadTabSettings").IsBusy)
-                       Member(Of ListView)(admin, "lstGuestQuestions").Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Badge?").Selected = True
-                       Press(admin, "btnEditQuestion")
-                       Dim question = AddEditGuestQuestion
-                       PumpUntil(Function() Not Member(Of BackgroundWorker)(question, "bwLoadQuestion").IsBusy)
-                       Application.DoEvents()
+                       Dim question = EditQuestion(admin, "Badge?")
                        Dim yes = Function() Member(Of DataGridView)(AddEditGuestQuestionDecision, "dgvDecisions").Rows.Cast(Of DataGridViewRow)().Single(Function(r) r.Cells(0).Value = "Yes").Cells(1)
                        Press(question, "btnDecisions")
                        Assert.Equal("Parking?", yes().Value)
@@ -264,13 +270,7 @@ Public Class AdminTests
                             "INSERT INTO Questions (QuestionSys, CustomColumnSys, QuestionProfileSys, QuestionText, DisplayOrder) VALUES (2, 2, 1, 'Here to see?', 2)")
                        Dim admin = OpenAdmin()
                        For Each round In {"saved", "opened again"}
-                           admin.SelectTabPage(frmAdmin.AdminTabPages.GuestQuestions)
-                           PumpUntil(Function() Not Member(Of BackgroundWorker)(admin, "bwLoadTabSettings").IsBusy)
-                           Member(Of ListView)(admin, "lstGuestQuestions").Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Here to see?").Selected = True
-                           Press(admin, "btnEditQuestion")
-                           Dim question = AddEditGuestQuestion
-                           PumpUntil(Function() Not Member(Of BackgroundWorker)(question, "bwLoadQuestion").IsBusy)
-                           Application.DoEvents()
+                           Dim question = EditQuestion(admin, "Here to see?")
                            Dim profiles = Member(Of ListView)(question, "lstHereToSeeProfiles")
                            If round = "saved" Then profiles.Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems(1).Text = "Visitors").Checked = True
                            Assert.Equal(round & ": Visitors", round & ": " & String.Join(",", profiles.CheckedItems.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text)))
